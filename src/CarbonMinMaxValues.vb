@@ -1,0 +1,102 @@
+''' <summary>
+''' Holds one property's range. Both fields start at 0, which CalculateMinMax reads as "no value
+''' seen yet".
+''' </summary>
+Public Class CarbonMinMax
+    Public min As Single
+    Public max As Single
+End Class
+
+''' <summary>
+''' One range per sampled property. The field names match the column names GetMinMaxForColumn
+''' accepts.
+''' </summary>
+Public Class CarbonMinMaxValues
+    Public BulkDensityKgPerLMinMax As CarbonMinMax = New CarbonMinMax
+    Public SICPercentMinMax As CarbonMinMax = New CarbonMinMax
+    Public TotalCarbonPercentMinMax As CarbonMinMax = New CarbonMinMax
+    Public TotalNitrogenPercentMinMax As CarbonMinMax = New CarbonMinMax
+    Public CNRatioMinMax As CarbonMinMax = New CarbonMinMax
+    Public OrganicMatterPercentMinMax As CarbonMinMax = New CarbonMinMax
+    Public SOCPercentMinMax As CarbonMinMax = New CarbonMinMax
+    Public ActiveCarbonMgPerKgMinMax As CarbonMinMax = New CarbonMinMax
+    Public ActiveCarbonPercentMinMax As CarbonMinMax = New CarbonMinMax
+    Public OCSTPerHaMinMax As CarbonMinMax = New CarbonMinMax
+
+    ''' <summary>
+    ''' The return type is Object. A known column gives its CarbonMinMax, so callers must cast the
+    ''' result and handle the non-range case.
+    ''' </summary>
+    Public Function GetMinMaxForColumn(ByVal columnName As String)
+        Select Case columnName
+            Case "BulkDensityKgPerL" : Return BulkDensityKgPerLMinMax
+            Case "SICPercent" : Return SICPercentMinMax
+            Case "TotalCarbonPercent" : Return TotalCarbonPercentMinMax
+            Case "TotalNitrogenPercent" : Return TotalNitrogenPercentMinMax
+            Case "CNRatio" : Return CNRatioMinMax
+            Case "OrganicMatterPercent" : Return OrganicMatterPercentMinMax
+            Case "SOCPercent" : Return SOCPercentMinMax
+            Case "ActiveCarbonMgPerKg" : Return ActiveCarbonMgPerKgMinMax
+            Case "ActiveCarbonPercent" : Return ActiveCarbonPercentMinMax
+            Case "OCSTPerHa" : Return OCSTPerHaMinMax
+            ' An unknown column name returns the number 0, not a CarbonMinMax, so a caller that
+            ' reads min or max on the result must check its type first.
+            Case Else : Return 0
+        End Select
+    End Function
+
+    ''' <summary>
+    ''' Folds the records into the existing ranges without resetting them, so a second call merges
+    ''' with the first call's results. An empty list leaves every range at 0, and Nothing throws on
+    ''' For Each.
+    ''' </summary>
+    Public Sub CalculateMinMax(ByVal carbonRecords As List(Of CarbonResult))
+        For Each carbonReult In carbonRecords
+            Dim value As Single
+
+            ' Each column name here must match a Case in GetMinMaxForColumn, or that range cannot
+            ' be looked up.
+            value = CarbonMapBuilder.CalculateCarbonValueByColumn(carbonReult, "BulkDensityKgPerL")
+            ' A bound still at 0 takes the value outright, and later values are folded in with
+            ' Math.Min or Math.Max. For example, values 2.1, 1.4 and 3.0 give min 1.4 and max 3.0.
+            If BulkDensityKgPerLMinMax.min = 0 Then BulkDensityKgPerLMinMax.min = value Else BulkDensityKgPerLMinMax.min = Math.Min(BulkDensityKgPerLMinMax.min, value)
+            If BulkDensityKgPerLMinMax.max = 0 Then BulkDensityKgPerLMinMax.max = value Else BulkDensityKgPerLMinMax.max = Math.Max(BulkDensityKgPerLMinMax.max, value)
+
+            value = CarbonMapBuilder.CalculateCarbonValueByColumn(carbonReult, "SICPercent")
+            If SICPercentMinMax.min = 0 Then SICPercentMinMax.min = value Else SICPercentMinMax.min = Math.Min(SICPercentMinMax.min, value)
+            If SICPercentMinMax.max = 0 Then SICPercentMinMax.max = value Else SICPercentMinMax.max = Math.Max(SICPercentMinMax.max, value)
+
+            value = CarbonMapBuilder.CalculateCarbonValueByColumn(carbonReult, "TotalCarbonPercent")
+            If TotalCarbonPercentMinMax.min = 0 Then TotalCarbonPercentMinMax.min = value Else TotalCarbonPercentMinMax.min = Math.Min(TotalCarbonPercentMinMax.min, value)
+            If TotalCarbonPercentMinMax.max = 0 Then TotalCarbonPercentMinMax.max = value Else TotalCarbonPercentMinMax.max = Math.Max(TotalCarbonPercentMinMax.max, value)
+
+            value = CarbonMapBuilder.CalculateCarbonValueByColumn(carbonReult, "TotalNitrogenPercent")
+            If TotalNitrogenPercentMinMax.min = 0 Then TotalNitrogenPercentMinMax.min = value Else TotalNitrogenPercentMinMax.min = Math.Min(TotalNitrogenPercentMinMax.min, value)
+            If TotalNitrogenPercentMinMax.max = 0 Then TotalNitrogenPercentMinMax.max = value Else TotalNitrogenPercentMinMax.max = Math.Max(TotalNitrogenPercentMinMax.max, value)
+
+            value = CarbonMapBuilder.CalculateCarbonValueByColumn(carbonReult, "CNRatio")
+            If CNRatioMinMax.min = 0 Then CNRatioMinMax.min = value Else CNRatioMinMax.min = Math.Min(CNRatioMinMax.min, value)
+            If CNRatioMinMax.max = 0 Then CNRatioMinMax.max = value Else CNRatioMinMax.max = Math.Max(CNRatioMinMax.max, value)
+
+            value = CarbonMapBuilder.CalculateCarbonValueByColumn(carbonReult, "OrganicMatterPercent")
+            If OrganicMatterPercentMinMax.min = 0 Then OrganicMatterPercentMinMax.min = value Else OrganicMatterPercentMinMax.min = Math.Min(OrganicMatterPercentMinMax.min, value)
+            If OrganicMatterPercentMinMax.max = 0 Then OrganicMatterPercentMinMax.max = value Else OrganicMatterPercentMinMax.max = Math.Max(OrganicMatterPercentMinMax.max, value)
+
+            value = CarbonMapBuilder.CalculateCarbonValueByColumn(carbonReult, "SOCPercent")
+            If SOCPercentMinMax.min = 0 Then SOCPercentMinMax.min = value Else SOCPercentMinMax.min = Math.Min(SOCPercentMinMax.min, value)
+            If SOCPercentMinMax.max = 0 Then SOCPercentMinMax.max = value Else SOCPercentMinMax.max = Math.Max(SOCPercentMinMax.max, value)
+
+            value = CarbonMapBuilder.CalculateCarbonValueByColumn(carbonReult, "ActiveCarbonMgPerKg")
+            If ActiveCarbonMgPerKgMinMax.min = 0 Then ActiveCarbonMgPerKgMinMax.min = value Else ActiveCarbonMgPerKgMinMax.min = Math.Min(ActiveCarbonMgPerKgMinMax.min, value)
+            If ActiveCarbonMgPerKgMinMax.max = 0 Then ActiveCarbonMgPerKgMinMax.max = value Else ActiveCarbonMgPerKgMinMax.max = Math.Max(ActiveCarbonMgPerKgMinMax.max, value)
+
+            value = CarbonMapBuilder.CalculateCarbonValueByColumn(carbonReult, "ActiveCarbonPercent")
+            If ActiveCarbonPercentMinMax.min = 0 Then ActiveCarbonPercentMinMax.min = value Else ActiveCarbonPercentMinMax.min = Math.Min(ActiveCarbonPercentMinMax.min, value)
+            If ActiveCarbonPercentMinMax.max = 0 Then ActiveCarbonPercentMinMax.max = value Else ActiveCarbonPercentMinMax.max = Math.Max(ActiveCarbonPercentMinMax.max, value)
+
+            value = CarbonMapBuilder.CalculateCarbonValueByColumn(carbonReult, "OCSTPerHa")
+            If OCSTPerHaMinMax.min = 0 Then OCSTPerHaMinMax.min = value Else OCSTPerHaMinMax.min = Math.Min(OCSTPerHaMinMax.min, value)
+            If OCSTPerHaMinMax.max = 0 Then OCSTPerHaMinMax.max = value Else OCSTPerHaMinMax.max = Math.Max(OCSTPerHaMinMax.max, value)
+        Next
+    End Sub
+End Class

@@ -1,0 +1,12 @@
+''' <summary>
+''' A crop with its variety and per-kilogram prices, filled by CropMapper.
+''' </summary>
+Public Class CropWithVariety
+    Public id As Long
+    Public guid As Guid
+    Public cropName As String
+    Public variety As String
+    Public colour As String
+    Public seedPricePerKg As Single
+    Public cropPricePerKg As Single
+End Class

@@ -1,0 +1,53 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ctxFarmAddField As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxField As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents FileMenuNew As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileMenuNewCustomer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxFarmReportBoundary As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SplitContainer3 As System.Windows.Forms.SplitContainer
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents ToolsMenuPHMapping As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents timStart As System.Windows.Forms.Timer
+    Friend WithEvents grdJobs As System.Windows.Forms.DataGridView
+    Friend WithEvents HelpMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpMenuAbout As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpMenuCheckForUpdates As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents toolJob As System.Windows.Forms.ToolStrip
+    Friend WithEvents toolJobDeleteLayer As System.Windows.Forms.ToolStripButton
+    Friend WithEvents toolJobSyncLayer As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btnViewDeviceFiles As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents FileMenuImport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileMenuImportCSV As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileMenuImportShape As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileMenuImportShapeBoundary As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileMenuImportShapeMultiBoundary As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileMenuImportShapePointData As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents openFile As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents FileMenuImportCSVBoundary As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileMenuImportCSVSoilSamples As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileMenuImportCSVPointData As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileMenuImportCSVYieldData As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents toolJobZoomLayer As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ctxFieldDeleteLocalStorage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents toolCustomerRefresh As System.Windows.Forms.ToolStripButton
+    Friend WithEvents toolJobTypes As System.Windows.Forms.ToolStrip
+    Friend WithEvents lstJobTypes As System.Windows.Forms.ListBox
+    Friend WithEvents btnAddJobType As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnEditJobType As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnDeleteJobType As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnProcessScoutData As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnDeviceRequestLog As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnReadDeviceLastLogFile As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnProcessLocalData As System.Windows.Forms.ToolStripButton
+    Friend WithEvents FileMenuImportShapeAsApplied As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents toolJobMoveAllJobs As System.Windows.Forms.ToolStripButton
+End Class

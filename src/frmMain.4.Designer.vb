@@ -1,0 +1,49 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ctxFieldDelete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ctxFarmEditFarm As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxFarmDeleteFarm As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ctxCustomerDelete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents toolJobEditDetails As System.Windows.Forms.ToolStripButton
+    Friend WithEvents toolJobSelectAll As System.Windows.Forms.ToolStripButton
+    Friend WithEvents toolJobSelectNone As System.Windows.Forms.ToolStripButton
+    Friend WithEvents toolJobDateList As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolsMenuDisplayJobSummary As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolsMenuDisplayDeviceStatus As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents toolProcessInbox As System.Windows.Forms.ToolStripButton
+    Friend WithEvents toolJobPrintReport As System.Windows.Forms.ToolStripButton
+    Friend WithEvents toolJobFilterMapData As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolsMenuDisplayMasterRecords As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolsMenuDisplayScoutRecords As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents toolJobExportToShape As System.Windows.Forms.ToolStripButton
+    Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents toolJobExportToShapeJD As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripMenuItem11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ctxFieldEditProperties As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxFieldSync As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxFarmSync As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxCustomerSync As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents toolSearchMap As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ctxFieldSurfaceMapping As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileMenuMappingOptions As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileMenuConvertUSBToAirMarine As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxFieldCreateSamplePlan As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolsMenupHMappingEditColours As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolsMenupHMappingEditLimeProducts As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxFieldBoundaryMapping As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents saveFile As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents toolJobExportToKML As System.Windows.Forms.ToolStripButton
+    Friend WithEvents FileMenuImportShapeVRT As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolsMenupHMappingOldpHSystem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem15 As System.Windows.Forms.ToolStripSeparator
+End Class

@@ -1,0 +1,50 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolsMenuRestoreLocalData As ToolStripMenuItem
+    Friend WithEvents toolJobEditSamplePlan As ToolStripButton
+    Friend WithEvents toolJobEditBoundaryPoints As ToolStripButton
+    Friend WithEvents toolJobCreateOffsetBoundary As ToolStripButton
+    Friend WithEvents toolJobCreateZoneOutlineFromBoundary As ToolStripButton
+    Friend WithEvents toolJobEditZoneMap As ToolStripButton
+    Friend WithEvents toolJobCreateSamplePlanFromZoneMap As ToolStripButton
+    Friend WithEvents EditMenu As ToolStripMenuItem
+    Friend WithEvents EditMenuCopy As ToolStripMenuItem
+    Friend WithEvents toolJobBuildConductivityMap As ToolStripButton
+    Friend WithEvents ctxFarmpH As ToolStripMenuItem
+    Friend WithEvents ctxFarmpHSummaryReport As ToolStripMenuItem
+    Friend WithEvents ctxFarmPKMgpH As ToolStripMenuItem
+    Friend WithEvents ctxFarmPKMgpHSummaryReport As ToolStripMenuItem
+    Friend WithEvents ctxFieldpH As ToolStripMenuItem
+    Friend WithEvents ctxFieldpHEnterResults As ToolStripMenuItem
+    Friend WithEvents ctxFieldpHRerunReport As ToolStripMenuItem
+    Friend WithEvents ctxFieldpHDisplaySummaryRecords As ToolStripMenuItem
+    Friend WithEvents ctxFieldPKMgpH As ToolStripMenuItem
+    Friend WithEvents ctxFieldPKMgpHEnterResults As ToolStripMenuItem
+    Friend WithEvents ctxFieldPKMgpHDisplaySummaryRecords As ToolStripMenuItem
+    Friend WithEvents tabFieldRecords As TabPage
+    Friend WithEvents FileMenuImportConductivityData As ToolStripMenuItem
+    Friend WithEvents PatchworkToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents FileImportPatchworkBBAFile As ToolStripMenuItem
+    Friend WithEvents ConductivityDataToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents FileImportPatchworkBoundary As ToolStripMenuItem
+    Friend WithEvents FileImportPatchworkConductivityData As ToolStripMenuItem
+    Friend WithEvents toolCustomerSearch As ToolStripButton
+    Friend WithEvents FileMenuImportGPSDataLog As ToolStripMenuItem
+    Friend WithEvents ToolsMenuCropSeason As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As ToolStripSeparator
+    Friend WithEvents Recording1 As RecordingWS.Recording
+    Friend WithEvents RecordingLayout As RecordingLayout
+    Friend WithEvents tabConfig As TabPage
+    Friend WithEvents Panel1 As Panel
+    Friend WithEvents titleLabel As Label
+    Friend WithEvents ConfigView As ConfigView
+    Friend WithEvents ctxFarmpHMapReport As ToolStripMenuItem
+    Friend WithEvents ctxFarmpHDetailReport As ToolStripMenuItem
+    Friend WithEvents tabDataExchange As TabPage
+    Friend WithEvents DataExchangeLayout As DataExchangeLayout
+    Friend WithEvents toolCustomerClearAllSyncStatus As ToolStripButton
+    Friend WithEvents tabReports As TabPage
+    Friend WithEvents ReportLayout As ReportLayout
+    Friend WithEvents toolJobCopyLayerToArchiveFolder As ToolStripButton
+End Class
