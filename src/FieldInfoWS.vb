@@ -1,4 +1,3 @@
-Imports System.Windows.Documents
 Imports System.Windows.Forms.VisualStyles.VisualStyleElement.Window
 Imports Boxed.Mapping
 Imports BlackBoxCore.RecordingWS
