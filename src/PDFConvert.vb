@@ -16,7 +16,7 @@ Public Class PDFConvert
     ''' </summary>
     Public Sub ConvertPDFToPNGs(ByVal pdfFilename As String, prefix As String)
         Dim stream As BinaryReader = Nothing
-        Dim viewer As New PDFViewer()
+        Dim viewer As New Apitron.PDF.Controls.PDFViewer()
         Try
             'open and load the document using file stream
             stream = New BinaryReader(File.Open(pdfFilename, FileMode.Open))
