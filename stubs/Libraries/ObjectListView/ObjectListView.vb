@@ -20,7 +20,7 @@ Namespace BrightIdeasSoftware
         Private ReadOnly emptyLabel As New Label With {.AutoSize = True, .Padding = New Padding(4)}
         Private _emptyListMsg As String
         Private editing As CellEditEventArgs
-        Private overItem As ListViewItem
+        Private overItem As OLVListItem
         Private overColumn As OLVColumn
         Private downItem As OLVListItem
         Private downColumn As OLVColumn
