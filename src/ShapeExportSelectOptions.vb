@@ -1,5 +1,5 @@
-Imports CustomerState = BlackBoxCore.CustomerStore.CustomerState
-Imports CustomerSelectedType = BlackBoxCore.CustomerStore.CustomerSelectedType
+Imports CustomerState = BlackBoxCore.CustomerState
+Imports CustomerSelectedType = BlackBoxCore.CustomerSelectedType
 Imports BlackBoxCore.GlobalEnumerations
 Imports BlackBoxCore.GlobalItems
 Imports System.Drawing

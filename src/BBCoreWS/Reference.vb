@@ -11,7 +11,7 @@ Imports System.Xml.Serialization
 Namespace BBCoreWS
 
     '''<summary>
-    ''' Proxy of the BlackBoxCore web service: sign-in, the account's licence and vouchers, and lime products.
+    ''' Proxy of the BlackBoxCore web service: sign-in, the account's licence and vouchers, the customer tree, and lime products.
     '''</summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.9032.0"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
@@ -60,6 +60,145 @@ Namespace BBCoreWS
         Public Function UnlockWithVoucherCode(ByVal apiKey As String, ByVal userGuid As String, ByVal voucherCode As String) As VoucherResponse
             Dim results() As Object = Me.Invoke("UnlockWithVoucherCode", New Object() {apiKey, userGuid, voucherCode})
             Return CType(results(0),VoucherResponse)
+        End Function
+
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/GetListOfCustomers", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function GetListOfCustomers(ByVal apiKey As String, ByVal userGuid As String) As CustomerDTO()
+            Dim results() As Object = Me.Invoke("GetListOfCustomers", New Object() {apiKey, userGuid})
+            Return CType(results(0),CustomerDTO())
+        End Function
+
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/GetListOfFarms", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function GetListOfFarms(ByVal apiKey As String, ByVal userGuid As String, ByVal customerGuid As String) As FarmDTO()
+            Dim results() As Object = Me.Invoke("GetListOfFarms", New Object() {apiKey, userGuid, customerGuid})
+            Return CType(results(0),FarmDTO())
+        End Function
+
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/GetListOfFields", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function GetListOfFields(ByVal apiKey As String, ByVal userGuid As String, ByVal farmGuid As String) As FieldDTO()
+            Dim results() As Object = Me.Invoke("GetListOfFields", New Object() {apiKey, userGuid, farmGuid})
+            Return CType(results(0),FieldDTO())
+        End Function
+
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/AddFarm", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function AddFarm(ByVal apiKey As String, ByVal userGuid As String, ByVal customerGuid As String, ByVal farmName As String) As String
+            Dim results() As Object = Me.Invoke("AddFarm", New Object() {apiKey, userGuid, customerGuid, farmName})
+            Return CType(results(0),String)
+        End Function
+
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/AddField", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function AddField(ByVal apiKey As String, ByVal userGuid As String, ByVal farmGuid As String, ByVal fieldName As String) As String
+            Dim results() As Object = Me.Invoke("AddField", New Object() {apiKey, userGuid, farmGuid, fieldName})
+            Return CType(results(0),String)
+        End Function
+
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/EditCustomer", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function EditCustomer(ByVal apiKey As String, ByVal userGuid As String, ByVal customerGuid As String, ByVal companyName As String) As Boolean
+            Dim results() As Object = Me.Invoke("EditCustomer", New Object() {apiKey, userGuid, customerGuid, companyName})
+            Return CType(results(0),Boolean)
+        End Function
+
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/EditFarm", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function EditFarm(ByVal apiKey As String, ByVal userGuid As String, ByVal farmGuid As String, ByVal farmName As String) As Boolean
+            Dim results() As Object = Me.Invoke("EditFarm", New Object() {apiKey, userGuid, farmGuid, farmName})
+            Return CType(results(0),Boolean)
+        End Function
+
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/EditField", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function EditField(ByVal apiKey As String, ByVal userGuid As String, ByVal fieldGuid As String, ByVal fieldName As String) As Boolean
+            Dim results() As Object = Me.Invoke("EditField", New Object() {apiKey, userGuid, fieldGuid, fieldName})
+            Return CType(results(0),Boolean)
+        End Function
+
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/DeleteCustomer", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function DeleteCustomer(ByVal apiKey As String, ByVal userGuid As String, ByVal customerGuid As String) As Boolean
+            Dim results() As Object = Me.Invoke("DeleteCustomer", New Object() {apiKey, userGuid, customerGuid})
+            Return CType(results(0),Boolean)
+        End Function
+
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/DeleteFarm", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function DeleteFarm(ByVal apiKey As String, ByVal userGuid As String, ByVal farmGuid As String) As Boolean
+            Dim results() As Object = Me.Invoke("DeleteFarm", New Object() {apiKey, userGuid, farmGuid})
+            Return CType(results(0),Boolean)
+        End Function
+
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/DeleteField", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function DeleteField(ByVal apiKey As String, ByVal userGuid As String, ByVal fieldGuid As String) As Boolean
+            Dim results() As Object = Me.Invoke("DeleteField", New Object() {apiKey, userGuid, fieldGuid})
+            Return CType(results(0),Boolean)
+        End Function
+
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/GetNumJobsForThisCustomer", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function GetNumJobsForThisCustomer(ByVal apiKey As String, ByVal userGuid As String, ByVal customerGuid As String) As Integer
+            Dim results() As Object = Me.Invoke("GetNumJobsForThisCustomer", New Object() {apiKey, userGuid, customerGuid})
+            Return CType(results(0),Integer)
+        End Function
+
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/GetNumJobsForThisFarm", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function GetNumJobsForThisFarm(ByVal apiKey As String, ByVal userGuid As String, ByVal farmGuid As String) As Integer
+            Dim results() As Object = Me.Invoke("GetNumJobsForThisFarm", New Object() {apiKey, userGuid, farmGuid})
+            Return CType(results(0),Integer)
+        End Function
+
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/GetNumJobsForThisField", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function GetNumJobsForThisField(ByVal apiKey As String, ByVal userGuid As String, ByVal fieldGuid As String) As Integer
+            Dim results() As Object = Me.Invoke("GetNumJobsForThisField", New Object() {apiKey, userGuid, fieldGuid})
+            Return CType(results(0),Integer)
+        End Function
+
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/SyncCustomer", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function SyncCustomer(ByVal apiKey As String, ByVal userGuid As String, ByVal customerGuid As String, ByVal sync As Integer) As Boolean
+            Dim results() As Object = Me.Invoke("SyncCustomer", New Object() {apiKey, userGuid, customerGuid, sync})
+            Return CType(results(0),Boolean)
+        End Function
+
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/SyncFarm", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function SyncFarm(ByVal apiKey As String, ByVal userGuid As String, ByVal farmGuid As String, ByVal sync As Integer) As Boolean
+            Dim results() As Object = Me.Invoke("SyncFarm", New Object() {apiKey, userGuid, farmGuid, sync})
+            Return CType(results(0),Boolean)
+        End Function
+
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/SyncField", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function SyncField(ByVal apiKey As String, ByVal userGuid As String, ByVal fieldGuid As String, ByVal sync As Integer) As Boolean
+            Dim results() As Object = Me.Invoke("SyncField", New Object() {apiKey, userGuid, fieldGuid, sync})
+            Return CType(results(0),Boolean)
+        End Function
+
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/ClearSync", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Sub ClearSync(ByVal apiKey As String, ByVal userGuid As String)
+            Me.Invoke("ClearSync", New Object() {apiKey, userGuid})
+        End Sub
+
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/GetFarmLatLng", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function GetFarmLatLng(ByVal apiKey As String, ByVal userGuid As String, ByVal customerGuid As String) As LatLngDTO
+            Dim results() As Object = Me.Invoke("GetFarmLatLng", New Object() {apiKey, userGuid, customerGuid})
+            Return CType(results(0),LatLngDTO)
+        End Function
+
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/GetLatLngFromSearch", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function GetLatLngFromSearch(ByVal apiKey As String, ByVal userGuid As String, ByVal searchText As String) As LatLngDTO
+            Dim results() As Object = Me.Invoke("GetLatLngFromSearch", New Object() {apiKey, userGuid, searchText})
+            Return CType(results(0),LatLngDTO)
         End Function
 
         '''<remarks/>
@@ -161,6 +300,93 @@ Namespace BBCoreWS
 
         '''<remarks/>
         Public ErrorMessage As String
+    End Class
+
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.9032.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class CustomerDTO
+
+        '''<remarks/>
+        Public Guid As String
+
+        '''<remarks/>
+        Public CompanyName As String
+
+        '''<remarks/>
+        Public ExternalId As String
+
+        '''<remarks/>
+        Public FarmCount As Integer
+
+        '''<remarks/>
+        Public Sync As Integer
+    End Class
+
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.9032.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class FarmDTO
+
+        '''<remarks/>
+        Public Guid As String
+
+        '''<remarks/>
+        Public Name As String
+
+        '''<remarks/>
+        Public FieldCount As Integer
+
+        '''<remarks/>
+        Public Sync As Integer
+    End Class
+
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.9032.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class FieldDTO
+
+        '''<remarks/>
+        Public Guid As String
+
+        '''<remarks/>
+        Public Name As String
+
+        '''<remarks/>
+        Public Sync As Integer
+
+        '''<remarks/>
+        Public HasJobs As Boolean
+
+        '''<remarks/>
+        Public SizeCustomer As Double
+
+        '''<remarks/>
+        Public SizeCropArea As Double
+    End Class
+
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.9032.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class LatLngDTO
+
+        '''<remarks/>
+        Public Lat As Double
+
+        '''<remarks/>
+        Public Lng As Double
     End Class
 
     '''<remarks/>
