@@ -789,6 +789,9 @@ Namespace RecordingWS
         Public CustomerId As Long
 
         '''<remarks/>
+        Public CustomerGuid As String
+
+        '''<remarks/>
         Public CompanyName As String
 
         '''<remarks/>
@@ -889,6 +892,9 @@ Namespace RecordingWS
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class ViewFarmDTO
+
+        '''<remarks/>
+        Public FarmGuid As String
 
         '''<remarks/>
         Public FarmId As Long
@@ -1008,6 +1014,9 @@ Namespace RecordingWS
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
     Partial Public Class ViewFieldDTO
         Inherits DBField
+
+        '''<remarks/>
+        Public FieldGuid As String
     End Class
 
     '''<remarks/>
