@@ -181,7 +181,7 @@ Namespace WebTrack
     ''' <summary>
     ''' One account's records.
     ''' </summary>
-    Public Class AccountData
+    Partial Public Class AccountData
         Public UserGuid As String
         Public Customers As New List(Of ViewCustomerDTO)
         Public Farms As New List(Of FarmRecord)
