@@ -45,4 +45,23 @@ Public Class OutsideLibrariesTests
         Assert.False(client.GetFile("/sampling/completed/", "missing.xml", Path.GetTempFileName()))
     End Sub
 
+    ''' <summary>
+    ''' The Airy transit circle at Greenwich (WGS84 51.477811N 0.001475W) is on the OSGB36 prime
+    ''' meridian, in square TQ at about 538880 / 177320.
+    ''' </summary>
+    <Fact>
+    Public Sub GeoUKHelperGivesTheGridReferenceOfAKnownPointAndBack()
+        Dim greenwich As New GeoUK.Coordinates.LatitudeLongitude(51.477811, -0.001475)
+        Assert.Equal("TQ 388 773", GeoUKHelper.ConvertToOSMapReferenceLong(greenwich, 3))
+
+        Dim grid = GeoUKHelper.ConvertToEastingAndNorthing("TQ 38884 77321")
+        Assert.Equal(538884, grid.Easting)
+        Assert.Equal(177321, grid.Northing)
+
+        Dim back = GeoUKHelper.ConvertToLatLongForGMap("TQ3888477321")
+        Assert.InRange(back.Lat, 51.477811 - 0.00003, 51.477811 + 0.00003)
+        Assert.InRange(back.Lng, -0.001475 - 0.00004, -0.001475 + 0.00004)
+        Assert.Throws(Of FormatException)(Function() GeoUKHelper.ConvertToEastingAndNorthing("T 123 456"))
+    End Sub
+
 End Class
