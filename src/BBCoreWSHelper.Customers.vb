@@ -154,8 +154,8 @@ Partial Public Class BBCoreWSHelper
     End Sub
 
     ''' <summary>
-    ''' Position of the customer's farm, from its postcode: X is the longitude and Y the latitude,
-    ''' both 0 when the server knows none.
+    ''' Where the customer's farm lies: X is the longitude and Y the latitude, both 0 when the
+    ''' server knows no position.
     ''' </summary>
     Public Shared Function GetFarmLatLng(ByVal customerGuid As String) As PointF
         Return ToPointF(EndPoints.GetBlackBoxCoreService().GetFarmLatLng(APIKey, UserGuidCheck().ToString(), customerGuid))
