@@ -249,7 +249,7 @@ Public Class FarmpHMapReportDialog
             'Restore the cursor and return program operations to the operator
             Me.Cursor = Cursors.Default
             If System.IO.File.Exists(PDFReportFilename) Then
-                Dim customer As Customer = CustomerStore.getState()
+                Dim customer As CustomerState = CustomerStore.getState()
                 Dim outputReportName As String
 
                 outputReportName = customer.selectedFarm.Name & "-FarmMap.pdf"
