@@ -7,7 +7,7 @@ Public Class frmEditProduct
 
     Public EditMode As Boolean
     Public Cancel As Boolean = True
-    Public ProductName As String = ""
+    Public Shadows ProductName As String = ""
     ''' <summary>
     ''' Rate added for each 0.1 pH below the target (method 0).
     ''' </summary>

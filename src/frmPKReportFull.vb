@@ -44,7 +44,7 @@ Public Class frmPKReportFull
                      {Manure1, Manure2, Manure3, Manure4}(i), {Rate1, Rate2, Rate3, Rate4}(i).ToString}, 120, 3)
 
         Dim boxwidth As Single = (pagewidth - 50) / 2
-        Dim boxheight As Single = 440
+        Dim boxheight As Single = 320
         DrawMapBox(g, "P: " & PProduct & " " & Math.Round({TotalProductPVRT1, TotalProductPVRT2, TotalProductPVRT3, TotalProductPVRT4}(i)) & " kg",
                    {PVRT1Filename, PVRT2Filename, PVRT3Filename, PVRT4Filename}(i), 30, 200, boxwidth, boxheight)
         DrawMapBox(g, "K: " & KProduct & " " & Math.Round({TotalProductKVRT1, TotalProductKVRT2, TotalProductKVRT3, TotalProductKVRT4}(i)) & " kg",
@@ -59,8 +59,8 @@ Public Class frmPKReportFull
     Private Sub DrawLimePage(g As Graphics)
         DrawHeader(g, "Lime Recommendation")
         Dim boxwidth As Single = (pagewidth - 50) / 2
-        DrawMapBox(g, "Lime Year 1: " & Math.Round(TotalProductpHVRT1 / 1000, 4) & " T", pHVRT1Filename, 30, 120, boxwidth, 440)
-        DrawMapBox(g, "Lime Year 2: " & Math.Round(TotalProductpHVRT2 / 1000, 4) & " T", pHVRT2Filename, 40 + boxwidth, 120, boxwidth, 440)
+        DrawMapBox(g, "Lime Year 1: " & Math.Round(TotalProductpHVRT1 / 1000, 4) & " T", pHVRT1Filename, 30, 120, boxwidth, 320)
+        DrawMapBox(g, "Lime Year 2: " & Math.Round(TotalProductpHVRT2 / 1000, 4) & " T", pHVRT2Filename, 40 + boxwidth, 120, boxwidth, 320)
     End Sub
 
 End Class

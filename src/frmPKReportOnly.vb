@@ -112,7 +112,7 @@ Public Class frmPKReportOnly
         DrawDetails(g, {"Customer:", "Farm:", "Field:", "Sample Date:", "Field Size (ha):"}, {CustomerName, FarmName, FieldName, SamplePlanDate, FieldSize}, 120, 3)
 
         Dim boxwidth As Single = (pagewidth - 50) / 2
-        Dim boxheight As Single = 440
+        Dim boxheight As Single = 320
         DrawMapBox(g, "P Map", PFilename, 30, 200, boxwidth, boxheight)
         DrawMapBox(g, "K Map", KFilename, 40 + boxwidth, 200, boxwidth, boxheight)
         DrawMapBox(g, "Mg Map", MgFilename, 30, 210 + boxheight, boxwidth, boxheight)

@@ -50,8 +50,8 @@ Public Class frmSingleReportNoLime
         End If
 
         Dim labels As String() = {"Customer:", "Farm:", "Field:", "Sample Date:", "Field Size (ha):", "Minimum pH:", "Maximum pH:", "Average pH:"}
-        Dim values As String() = {CustomerName, FarmName, FieldName, SamplePlanDate, FieldSize, CustomerData.CalcMinpHSampleValue.ToString,
-                                  CustomerData.CalcMaxpHSampleValue.ToString, Math.Round(CustomerData.CalcAveragepHSampleValue, 2).ToString}
+        Dim values As String() = {CustomerName, FarmName, FieldName, SamplePlanDate, FieldSize, Math.Round(CustomerData.CalcMinpHSampleValue, 2).ToString,
+                                  Math.Round(CustomerData.CalcMaxpHSampleValue, 2).ToString, Math.Round(CustomerData.CalcAveragepHSampleValue, 2).ToString}
         For i = 0 To labels.Length - 1
             ReportHelper.DrawLeftBoldText(g, labels(i), 10, 50, boxheight / 2 + 15 + i * 18)
             ReportHelper.DrawLeftText(g, values(i), 10, 170, boxheight / 2 + 15 + i * 18)
