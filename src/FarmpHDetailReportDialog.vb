@@ -132,8 +132,8 @@ Public Class FarmpHDetailReportDialog
             {"Field Size (ha):", Math.Round(record.FieldSize, 3).ToString},
             {"Lime Product:", record.LimeProductName},
             {"Target pH:", Math.Round(record.TargetpH, 1).ToString},
-            {"Minimum pH:", record.MinpH.ToString},
-            {"Maximum pH:", record.MaxpH.ToString},
+            {"Minimum pH:", Math.Round(record.MinpH, 2).ToString},
+            {"Maximum pH:", Math.Round(record.MaxpH, 2).ToString},
             {"Average pH:", Math.Round(record.AvpH, 2).ToString},
             {"Total Lime:", Math.Round((record.TotalLime + record.TotalLime2) / 1000, 4).ToString & " T"}}
         For i = 0 To details.GetLength(0) - 1

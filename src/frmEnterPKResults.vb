@@ -248,15 +248,15 @@ Public Class frmEnterPKResults
     End Sub
 
     ''' <summary>
-    ''' Handles one nutrient map, output_&lt;Nutrient&gt;.xml; for "Mg" the source is DataFolder
-    ''' &amp; "output_Mg.xml". It copies the map and its .leg, .ext, .grd and .png siblings from
-    ''' DataFolder to LocalStorage under the name from CreateXMLFileNameOnly. It then zips,
-    ''' registers the job and uploads all six files to Processed. Returns the server file name for
-    ''' the summary record.
+    ''' Handles one nutrient map, output_&lt;nutrient&gt;.xml in lower case; for "Mg" the source is
+    ''' DataFolder &amp; "output_mg.xml". It copies the map and its .leg, .ext, .grd and .png
+    ''' siblings from DataFolder to LocalStorage under the name from CreateXMLFileNameOnly. It then
+    ''' zips, registers the job and uploads all six files to Processed. Returns the server file name
+    ''' for the summary record.
     ''' </summary>
     Private Function UploadMap(Nutrient As String) As String
 
-        Dim fname As String = "output_" & Nutrient & ".xml"
+        Dim fname As String = "output_" & Nutrient.ToLower() & ".xml"
         Dim sourcefile As String = FileHelper.DataFolder & fname
         Dim p As New Patchwork.Libraries.PWXML.Win32.PWXML
 
@@ -384,8 +384,6 @@ Public Class frmEnterPKResults
         ' frmPKReportOnly is the VB default instance, and after Dispose the next access creates a
         ' fresh form. No values carry over from a previous run.
         With frmPKReportOnly
-            ' Lower-case "output_p.png" is the same file UploadMap("P") reads as output_P.png,
-            ' since Windows file names ignore case.
             .PFilename = DataFolder & "output_p.png"
             .KFilename = DataFolder & "output_k.png"
             .MgFilename = DataFolder & "output_mg.png"

@@ -50,7 +50,7 @@ Public Class frmPKSummaryReport
 
         Dim pHRows As New List(Of String())
         For Each record In BBCoreWSHelper.GetListOfPHSummaryRecordsForFarm(farmGuid).Where(Function(r) InPeriod(r.SamplePlanDate)).OrderBy(Function(r) r.FieldName).ThenBy(Function(r) r.SamplePlanDate)
-            pHRows.Add({record.FieldName, record.SamplePlanDate.ToShortDateString, Math.Round(record.FieldSize, 3).ToString, record.MinpH.ToString, record.MaxpH.ToString,
+            pHRows.Add({record.FieldName, record.SamplePlanDate.ToShortDateString, Math.Round(record.FieldSize, 3).ToString, Math.Round(record.MinpH, 2).ToString, Math.Round(record.MaxpH, 2).ToString,
                         Math.Round(record.AvpH, 2).ToString, record.LimeProductName, Math.Round((record.TotalLime + record.TotalLime2) / 1000, 3).ToString})
         Next
         y = DrawTable(doc, "pH", {"Field", "Sample Date", "Size (ha)", "Min pH", "Max pH", "Av pH", "Lime Product", "Lime (T)"},
@@ -59,7 +59,7 @@ Public Class frmPKSummaryReport
         If Not pHOnly Then
             Dim nutrientRows As New List(Of String())
             For Each record In BBCoreWSHelper.GetListOfPKMgSummaryRecordsForFarm(farmGuid).Where(Function(r) InPeriod(r.SamplePlanDate)).OrderBy(Function(r) r.FieldName).ThenBy(Function(r) r.SamplePlanDate)
-                nutrientRows.Add({record.FieldName, record.SamplePlanDate.ToShortDateString, record.Nutrient, record.MinNutrient.ToString, record.MaxNutrient.ToString,
+                nutrientRows.Add({record.FieldName, record.SamplePlanDate.ToShortDateString, record.Nutrient, Math.Round(record.MinNutrient, 1).ToString, Math.Round(record.MaxNutrient, 1).ToString,
                                   Math.Round(record.AvNutrient, 1).ToString, record.ProductName, Math.Round(record.Total1).ToString, Math.Round(record.Total2).ToString,
                                   Math.Round(record.Total3).ToString, Math.Round(record.Total4).ToString})
             Next
