@@ -1,12 +1,11 @@
 ''' <summary>
-''' Every call for a nutrient writes to the same output_&lt;nutrient&gt;.xml under DataFolder (the
-''' nutrient in lower case, the names the results forms read), so a later call replaces an earlier
-''' result.
+''' Every call for a nutrient writes to the same output_&lt;Nutrient&gt;.xml under DataFolder, so a
+''' later call replaces an earlier result.
 ''' </summary>
 Public Class PKMapBuilder
 
     Public Shared Sub BuildNutrientMapZone(ByVal Nutrient As String, ByVal ZoneMapFilename As String)
-        Dim NewXml As String = FileHelper.DataFolder & "output_" & Nutrient.ToLower() & ".xml"
+        Dim NewXml As String = FileHelper.DataFolder & "output_" & Nutrient & ".xml"
         Dim SnapshotPath As String = FileHelper.DataFolder & "sample.xml"
 
         Dim pkmapxml As New Patchwork.Libraries.PWXML.Win32.PWXML
@@ -109,7 +108,7 @@ Public Class PKMapBuilder
         pkcontour.SizeFilter = 0.0
         pkcontour.Central3ColourPercentage = 0.0
         pkcontour.MostAgressiveFilter = False
-        pkcontour.OutputFile = FileHelper.DataFolder & "output_" & Nutrient.ToLower() & ".xml"
+        pkcontour.OutputFile = FileHelper.DataFolder & "output_" & Nutrient & ".xml"
         pkcontour.ColorRangeFileName = FileHelper.DataFolder & "colors.txt"
         ' The snapshot and legend are produced only when the interpolation reports success.
         ' Otherwise nothing is written here.
@@ -151,8 +150,8 @@ Public Class PKMapBuilder
     End Sub
 
     ''' <summary>
-    ''' Every ".xml" in the name is replaced. For example, "output_p.xml" with product "Prod" and
-    ''' postfix "yr2" gives "output_p-Prodyr2.xml".
+    ''' Every ".xml" in the name is replaced. For example, "output_P.xml" with product "Prod" and
+    ''' postfix "yr2" gives "output_P-Prodyr2.xml".
     ''' </summary>
     Public Shared Function BuildVRTMapFilenameFromNutrientFilename(ByVal XmlFilename As String, ByVal productname As String, ByVal postfix As String) As String
         BuildVRTMapFilenameFromNutrientFilename = XmlFilename.Replace(".xml", "-" & productname & postfix & ".xml")

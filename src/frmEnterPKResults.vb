@@ -248,15 +248,15 @@ Public Class frmEnterPKResults
     End Sub
 
     ''' <summary>
-    ''' Handles one nutrient map, output_&lt;nutrient&gt;.xml in lower case; for "Mg" the source is
-    ''' DataFolder &amp; "output_mg.xml". It copies the map and its .leg, .ext, .grd and .png
-    ''' siblings from DataFolder to LocalStorage under the name from CreateXMLFileNameOnly. It then
-    ''' zips, registers the job and uploads all six files to Processed. Returns the server file name
-    ''' for the summary record.
+    ''' Handles one nutrient map, output_&lt;Nutrient&gt;.xml; for "Mg" the source is DataFolder
+    ''' &amp; "output_Mg.xml". It copies the map and its .leg, .ext, .grd and .png siblings from
+    ''' DataFolder to LocalStorage under the name from CreateXMLFileNameOnly. It then zips,
+    ''' registers the job and uploads all six files to Processed. Returns the server file name for
+    ''' the summary record.
     ''' </summary>
     Private Function UploadMap(Nutrient As String) As String
 
-        Dim fname As String = "output_" & Nutrient.ToLower() & ".xml"
+        Dim fname As String = "output_" & Nutrient & ".xml"
         Dim sourcefile As String = FileHelper.DataFolder & fname
         Dim p As New Patchwork.Libraries.PWXML.Win32.PWXML
 
@@ -384,10 +384,10 @@ Public Class frmEnterPKResults
         ' frmPKReportOnly is the VB default instance, and after Dispose the next access creates a
         ' fresh form. No values carry over from a previous run.
         With frmPKReportOnly
-            .PFilename = DataFolder & "output_p.png"
-            .KFilename = DataFolder & "output_k.png"
-            .MgFilename = DataFolder & "output_mg.png"
-            .pHFilename = DataFolder & "output_ph.png"
+            .PFilename = DataFolder & "output_P.png"
+            .KFilename = DataFolder & "output_K.png"
+            .MgFilename = DataFolder & "output_Mg.png"
+            .pHFilename = DataFolder & "output_pH.png"
             .CustomerName = CustomerData.Customers.Item(SelectedCustomerIndex).CompanyName
             .FarmName = CustomerData.Customers.Item(SelectedCustomerIndex).Farms.Item(SelectedFarmIndex).Name
             .FieldName = CustomerData.Customers.Item(SelectedCustomerIndex).Farms.Item(SelectedFarmIndex).Fields.Item(SelectedFieldIndex).Name
@@ -435,10 +435,10 @@ Public Class frmEnterPKResults
         BBCoreWSHelper.AddPHSummaryRecord(theJobId, mappHFileName, "", CustomerData.CalcAreaOfCurrentBoundary, CustomerData.SamplePlans.Item(SelectedSampleJobIndex).JobDate, "", 6.5, CustomerData.CalcMinpHSampleValue, CustomerData.CalcMaxpHSampleValue, CustomerData.CalcAveragepHSampleValue, 0, "", 0)
 
         With frmPKReportOnly
-            .PFilename = DataFolder & "output_p.png"
-            .KFilename = DataFolder & "output_k.png"
-            .MgFilename = DataFolder & "output_mg.png"
-            .pHFilename = DataFolder & "output_ph.png"
+            .PFilename = DataFolder & "output_P.png"
+            .KFilename = DataFolder & "output_K.png"
+            .MgFilename = DataFolder & "output_Mg.png"
+            .pHFilename = DataFolder & "output_pH.png"
             .CustomerName = CustomerData.Customers.Item(SelectedCustomerIndex).CompanyName
             .FarmName = CustomerData.Customers.Item(SelectedCustomerIndex).Farms.Item(SelectedFarmIndex).Name
             .FieldName = CustomerData.Customers.Item(SelectedCustomerIndex).Farms.Item(SelectedFarmIndex).Fields.Item(SelectedFieldIndex).Name
@@ -549,14 +549,14 @@ Public Class frmEnterPKResults
             ' mapFilenameP is shared by all four years. Each BuildVRTMapZone call must leave it
             ' naming the file just built, because the upload right after reads it as the source.
             ' The returned value is kept as Y1PUsedPerHa and stays 0 if year 1 is not ticked.
-            Y1PUsedPerHa = PKMapBuilder.BuildVRTMapZone(DataFolder & "boundary.xml", DataFolder & "output_p.xml", DataFolder, frmBuildRecommendation.SelectedCropId1, frmBuildRecommendation.SelectedCropYield1, frmBuildRecommendation.SelectedOrganicId1, frmBuildRecommendation.SelectedRate1, frmBuildRecommendation.SelectedPProductId, mapFilenameP, "P", 1)
+            Y1PUsedPerHa = PKMapBuilder.BuildVRTMapZone(DataFolder & "boundary.xml", DataFolder & "output_P.xml", DataFolder, frmBuildRecommendation.SelectedCropId1, frmBuildRecommendation.SelectedCropYield1, frmBuildRecommendation.SelectedOrganicId1, frmBuildRecommendation.SelectedRate1, frmBuildRecommendation.SelectedPProductId, mapFilenameP, "P", 1)
             progressValue = frmStatus.SetProgressValue(progressValue)
             frmStatus.UpdateProgressText("Uploading P1 VRT Map")
             mapY1PVRTFilename = UploadVRTMap(mapFilenameP, FertProducts.FertProductList(FertProducts.FindProductIndexbyId(frmBuildRecommendation.SelectedPProductId)).Name, "yr1")
             progressValue = frmStatus.SetProgressValue(progressValue)
 
             frmStatus.UpdateProgressText("Building K1 VRT Map")
-            Y1KUsedPerHa = PKMapBuilder.BuildVRTMapZone(DataFolder & "boundary.xml", DataFolder & "output_k.xml", DataFolder, frmBuildRecommendation.SelectedCropId1, frmBuildRecommendation.SelectedCropYield1, frmBuildRecommendation.SelectedOrganicId1, frmBuildRecommendation.SelectedRate1, frmBuildRecommendation.SelectedKProductId, mapFilenameK, "K", 1)
+            Y1KUsedPerHa = PKMapBuilder.BuildVRTMapZone(DataFolder & "boundary.xml", DataFolder & "output_K.xml", DataFolder, frmBuildRecommendation.SelectedCropId1, frmBuildRecommendation.SelectedCropYield1, frmBuildRecommendation.SelectedOrganicId1, frmBuildRecommendation.SelectedRate1, frmBuildRecommendation.SelectedKProductId, mapFilenameK, "K", 1)
             progressValue = frmStatus.SetProgressValue(progressValue)
             frmStatus.UpdateProgressText("Uploading K1 VRT Map")
             mapY1KVRTFilename = UploadVRTMap(mapFilenameK, FertProducts.FertProductList(FertProducts.FindProductIndexbyId(frmBuildRecommendation.SelectedKProductId)).Name, "yr1")
@@ -564,7 +564,7 @@ Public Class frmEnterPKResults
 
             ' Mg 
             frmStatus.UpdateProgressText("Building Mg1 VRT Map")
-            Y1MgUsedPerHa = PKMapBuilder.BuildVRTMapZone(DataFolder & "boundary.xml", DataFolder & "output_mg.xml", DataFolder, frmBuildRecommendation.SelectedCropId1, frmBuildRecommendation.SelectedCropYield1, frmBuildRecommendation.SelectedOrganicId1, frmBuildRecommendation.SelectedRate1, frmBuildRecommendation.SelectedMgProductId, mapFilenameMg, "Mg", 1)
+            Y1MgUsedPerHa = PKMapBuilder.BuildVRTMapZone(DataFolder & "boundary.xml", DataFolder & "output_Mg.xml", DataFolder, frmBuildRecommendation.SelectedCropId1, frmBuildRecommendation.SelectedCropYield1, frmBuildRecommendation.SelectedOrganicId1, frmBuildRecommendation.SelectedRate1, frmBuildRecommendation.SelectedMgProductId, mapFilenameMg, "Mg", 1)
             progressValue = frmStatus.SetProgressValue(progressValue)
             frmStatus.UpdateProgressText("Uploading Mg1 VRT Map")
             mapY1MgVRTFilename = UploadVRTMap(mapFilenameMg, FertProducts.FertProductList(FertProducts.FindProductIndexbyId(frmBuildRecommendation.SelectedMgProductId)).Name, "yr1")
@@ -576,14 +576,14 @@ Public Class frmEnterPKResults
             ' do Year 2 products
             ' P first
             frmStatus.UpdateProgressText("Building P2 VRT Map")
-            Y2PUsedPerHa = PKMapBuilder.BuildVRTMapZone(DataFolder & "boundary.xml", DataFolder & "output_p.xml", DataFolder, frmBuildRecommendation.SelectedCropId2, frmBuildRecommendation.SelectedCropYield2, frmBuildRecommendation.SelectedOrganicId2, frmBuildRecommendation.SelectedRate2, frmBuildRecommendation.SelectedPProductId, mapFilenameP, "P", 2)
+            Y2PUsedPerHa = PKMapBuilder.BuildVRTMapZone(DataFolder & "boundary.xml", DataFolder & "output_P.xml", DataFolder, frmBuildRecommendation.SelectedCropId2, frmBuildRecommendation.SelectedCropYield2, frmBuildRecommendation.SelectedOrganicId2, frmBuildRecommendation.SelectedRate2, frmBuildRecommendation.SelectedPProductId, mapFilenameP, "P", 2)
             progressValue = frmStatus.SetProgressValue(progressValue)
             frmStatus.UpdateProgressText("Uploading P2 VRT Map")
             mapY2PVRTFilename = UploadVRTMap(mapFilenameP, FertProducts.FertProductList(FertProducts.FindProductIndexbyId(frmBuildRecommendation.SelectedPProductId)).Name, "yr2")
             progressValue = frmStatus.SetProgressValue(progressValue)
 
             frmStatus.UpdateProgressText("Building K2 VRT Map")
-            Y2KUsedPerHa = PKMapBuilder.BuildVRTMapZone(DataFolder & "boundary.xml", DataFolder & "output_k.xml", DataFolder, frmBuildRecommendation.SelectedCropId2, frmBuildRecommendation.SelectedCropYield2, frmBuildRecommendation.SelectedOrganicId2, frmBuildRecommendation.SelectedRate2, frmBuildRecommendation.SelectedKProductId, mapFilenameK, "K", 2)
+            Y2KUsedPerHa = PKMapBuilder.BuildVRTMapZone(DataFolder & "boundary.xml", DataFolder & "output_K.xml", DataFolder, frmBuildRecommendation.SelectedCropId2, frmBuildRecommendation.SelectedCropYield2, frmBuildRecommendation.SelectedOrganicId2, frmBuildRecommendation.SelectedRate2, frmBuildRecommendation.SelectedKProductId, mapFilenameK, "K", 2)
             progressValue = frmStatus.SetProgressValue(progressValue)
             frmStatus.UpdateProgressText("Uploading K2 VRT Map")
             mapY2KVRTFilename = UploadVRTMap(mapFilenameK, FertProducts.FertProductList(FertProducts.FindProductIndexbyId(frmBuildRecommendation.SelectedKProductId)).Name, "yr2")
@@ -591,7 +591,7 @@ Public Class frmEnterPKResults
 
             ' Mg
             frmStatus.UpdateProgressText("Building Mg2 VRT Map")
-            Y2MgUsedPerHa = PKMapBuilder.BuildVRTMapZone(DataFolder & "boundary.xml", DataFolder & "output_mg.xml", DataFolder, frmBuildRecommendation.SelectedCropId2, frmBuildRecommendation.SelectedCropYield2, frmBuildRecommendation.SelectedOrganicId2, frmBuildRecommendation.SelectedRate2, frmBuildRecommendation.SelectedMgProductId, mapFilenameMg, "Mg", 2)
+            Y2MgUsedPerHa = PKMapBuilder.BuildVRTMapZone(DataFolder & "boundary.xml", DataFolder & "output_Mg.xml", DataFolder, frmBuildRecommendation.SelectedCropId2, frmBuildRecommendation.SelectedCropYield2, frmBuildRecommendation.SelectedOrganicId2, frmBuildRecommendation.SelectedRate2, frmBuildRecommendation.SelectedMgProductId, mapFilenameMg, "Mg", 2)
             progressValue = frmStatus.SetProgressValue(progressValue)
             frmStatus.UpdateProgressText("Uploading Mg2 VRT Map")
             mapY2MgVRTFilename = UploadVRTMap(mapFilenameMg, FertProducts.FertProductList(FertProducts.FindProductIndexbyId(frmBuildRecommendation.SelectedMgProductId)).Name, "yr2")
@@ -603,14 +603,14 @@ Public Class frmEnterPKResults
             ' do Year 3 products
             ' P first
             frmStatus.UpdateProgressText("Building P3 VRT Map")
-            Y3PUsedPerHa = PKMapBuilder.BuildVRTMapZone(DataFolder & "boundary.xml", DataFolder & "output_p.xml", DataFolder, frmBuildRecommendation.SelectedCropId3, frmBuildRecommendation.SelectedCropYield3, frmBuildRecommendation.SelectedOrganicId3, frmBuildRecommendation.SelectedRate3, frmBuildRecommendation.SelectedPProductId, mapFilenameP, "P", 3)
+            Y3PUsedPerHa = PKMapBuilder.BuildVRTMapZone(DataFolder & "boundary.xml", DataFolder & "output_P.xml", DataFolder, frmBuildRecommendation.SelectedCropId3, frmBuildRecommendation.SelectedCropYield3, frmBuildRecommendation.SelectedOrganicId3, frmBuildRecommendation.SelectedRate3, frmBuildRecommendation.SelectedPProductId, mapFilenameP, "P", 3)
             progressValue = frmStatus.SetProgressValue(progressValue)
             frmStatus.UpdateProgressText("Uploading P3 VRT Map")
             mapY3PVRTFilename = UploadVRTMap(mapFilenameP, FertProducts.FertProductList(FertProducts.FindProductIndexbyId(frmBuildRecommendation.SelectedPProductId)).Name, "yr3")
             progressValue = frmStatus.SetProgressValue(progressValue)
 
             frmStatus.UpdateProgressText("Building K3 VRT Map")
-            Y3KUsedPerHa = PKMapBuilder.BuildVRTMapZone(DataFolder & "boundary.xml", DataFolder & "output_k.xml", DataFolder, frmBuildRecommendation.SelectedCropId3, frmBuildRecommendation.SelectedCropYield3, frmBuildRecommendation.SelectedOrganicId3, frmBuildRecommendation.SelectedRate3, frmBuildRecommendation.SelectedKProductId, mapFilenameK, "K", 3)
+            Y3KUsedPerHa = PKMapBuilder.BuildVRTMapZone(DataFolder & "boundary.xml", DataFolder & "output_K.xml", DataFolder, frmBuildRecommendation.SelectedCropId3, frmBuildRecommendation.SelectedCropYield3, frmBuildRecommendation.SelectedOrganicId3, frmBuildRecommendation.SelectedRate3, frmBuildRecommendation.SelectedKProductId, mapFilenameK, "K", 3)
             progressValue = frmStatus.SetProgressValue(progressValue)
             frmStatus.UpdateProgressText("Uploading K3 VRT Map")
             mapY3KVRTFilename = UploadVRTMap(mapFilenameK, FertProducts.FertProductList(FertProducts.FindProductIndexbyId(frmBuildRecommendation.SelectedKProductId)).Name, "yr3")
@@ -618,7 +618,7 @@ Public Class frmEnterPKResults
 
             ' Mg
             frmStatus.UpdateProgressText("Building Mg3 VRT Map")
-            Y3MgUsedPerHa = PKMapBuilder.BuildVRTMapZone(DataFolder & "boundary.xml", DataFolder & "output_mg.xml", DataFolder, frmBuildRecommendation.SelectedCropId3, frmBuildRecommendation.SelectedCropYield3, frmBuildRecommendation.SelectedOrganicId3, frmBuildRecommendation.SelectedRate3, frmBuildRecommendation.SelectedMgProductId, mapFilenameMg, "Mg", 3)
+            Y3MgUsedPerHa = PKMapBuilder.BuildVRTMapZone(DataFolder & "boundary.xml", DataFolder & "output_Mg.xml", DataFolder, frmBuildRecommendation.SelectedCropId3, frmBuildRecommendation.SelectedCropYield3, frmBuildRecommendation.SelectedOrganicId3, frmBuildRecommendation.SelectedRate3, frmBuildRecommendation.SelectedMgProductId, mapFilenameMg, "Mg", 3)
             progressValue = frmStatus.SetProgressValue(progressValue)
             frmStatus.UpdateProgressText("Uploading Mg3 VRT Map")
             mapY3MgVRTFilename = UploadVRTMap(mapFilenameMg, FertProducts.FertProductList(FertProducts.FindProductIndexbyId(frmBuildRecommendation.SelectedMgProductId)).Name, "yr3")
@@ -630,14 +630,14 @@ Public Class frmEnterPKResults
             ' do Year 4 products
             ' P first
             frmStatus.UpdateProgressText("Building P4 VRT Map")
-            Y4PUsedPerHa = PKMapBuilder.BuildVRTMapZone(DataFolder & "boundary.xml", DataFolder & "output_p.xml", DataFolder, frmBuildRecommendation.SelectedCropId4, frmBuildRecommendation.SelectedCropYield4, frmBuildRecommendation.SelectedOrganicId4, frmBuildRecommendation.SelectedRate4, frmBuildRecommendation.SelectedPProductId, mapFilenameP, "P", 4)
+            Y4PUsedPerHa = PKMapBuilder.BuildVRTMapZone(DataFolder & "boundary.xml", DataFolder & "output_P.xml", DataFolder, frmBuildRecommendation.SelectedCropId4, frmBuildRecommendation.SelectedCropYield4, frmBuildRecommendation.SelectedOrganicId4, frmBuildRecommendation.SelectedRate4, frmBuildRecommendation.SelectedPProductId, mapFilenameP, "P", 4)
             progressValue = frmStatus.SetProgressValue(progressValue)
             frmStatus.UpdateProgressText("Uploading P4 VRT Map")
             mapY4PVRTFilename = UploadVRTMap(mapFilenameP, FertProducts.FertProductList(FertProducts.FindProductIndexbyId(frmBuildRecommendation.SelectedPProductId)).Name, "yr4")
             progressValue = frmStatus.SetProgressValue(progressValue)
 
             frmStatus.UpdateProgressText("Building K4 VRT Map")
-            Y4KUsedPerHa = PKMapBuilder.BuildVRTMapZone(DataFolder & "boundary.xml", DataFolder & "output_k.xml", DataFolder, frmBuildRecommendation.SelectedCropId4, frmBuildRecommendation.SelectedCropYield4, frmBuildRecommendation.SelectedOrganicId4, frmBuildRecommendation.SelectedRate4, frmBuildRecommendation.SelectedKProductId, mapFilenameK, "K", 4)
+            Y4KUsedPerHa = PKMapBuilder.BuildVRTMapZone(DataFolder & "boundary.xml", DataFolder & "output_K.xml", DataFolder, frmBuildRecommendation.SelectedCropId4, frmBuildRecommendation.SelectedCropYield4, frmBuildRecommendation.SelectedOrganicId4, frmBuildRecommendation.SelectedRate4, frmBuildRecommendation.SelectedKProductId, mapFilenameK, "K", 4)
             progressValue = frmStatus.SetProgressValue(progressValue)
             frmStatus.UpdateProgressText("Uploading K4 VRT Map")
             mapY4KVRTFilename = UploadVRTMap(mapFilenameK, FertProducts.FertProductList(FertProducts.FindProductIndexbyId(frmBuildRecommendation.SelectedKProductId)).Name, "yr4")
@@ -645,7 +645,7 @@ Public Class frmEnterPKResults
 
             ' Mg
             frmStatus.UpdateProgressText("Building Mg4 VRT Map")
-            Y4MgUsedPerHa = PKMapBuilder.BuildVRTMapZone(DataFolder & "boundary.xml", DataFolder & "output_mg.xml", DataFolder, frmBuildRecommendation.SelectedCropId4, frmBuildRecommendation.SelectedCropYield4, frmBuildRecommendation.SelectedOrganicId4, frmBuildRecommendation.SelectedRate4, frmBuildRecommendation.SelectedMgProductId, mapFilenameMg, "Mg", 4)
+            Y4MgUsedPerHa = PKMapBuilder.BuildVRTMapZone(DataFolder & "boundary.xml", DataFolder & "output_Mg.xml", DataFolder, frmBuildRecommendation.SelectedCropId4, frmBuildRecommendation.SelectedCropYield4, frmBuildRecommendation.SelectedOrganicId4, frmBuildRecommendation.SelectedRate4, frmBuildRecommendation.SelectedMgProductId, mapFilenameMg, "Mg", 4)
             progressValue = frmStatus.SetProgressValue(progressValue)
             frmStatus.UpdateProgressText("Uploading Mg4 VRT Map")
             mapY4MgVRTFilename = UploadVRTMap(mapFilenameMg, FertProducts.FertProductList(FertProducts.FindProductIndexbyId(frmBuildRecommendation.SelectedMgProductId)).Name, "yr4")
@@ -668,7 +668,7 @@ Public Class frmEnterPKResults
         ' The boolean is the only difference between the two lime builds; the False build is
         ' uploaded as yr1 and the True build as yr2. limeType must come back naming the built map
         ' file, since it is passed straight to UploadVRTMap as the source file name.
-        pHyr1PerHa = pHMapBuilder.BuildLimeFrompHMapZone(DataFolder & "boundary.xml", DataFolder & "output_ph.xml", DataFolder, SelectedLimeProductIndex, warningMsg, False, limeType)
+        pHyr1PerHa = pHMapBuilder.BuildLimeFrompHMapZone(DataFolder & "boundary.xml", DataFolder & "output_pH.xml", DataFolder, SelectedLimeProductIndex, warningMsg, False, limeType)
 
         progressValue = frmStatus.SetProgressValue(progressValue)
         frmStatus.UpdateProgressText("Uploading pH1 VRT Map")
@@ -676,7 +676,7 @@ Public Class frmEnterPKResults
 
         progressValue = frmStatus.SetProgressValue(progressValue)
         frmStatus.UpdateProgressText("Building pH2 VRT Map")
-        pHyr2PerHa = pHMapBuilder.BuildLimeFrompHMapZone(DataFolder & "boundary.xml", DataFolder & "output_ph.xml", DataFolder, SelectedLimeProductIndex, warningMsg, True, limeType)
+        pHyr2PerHa = pHMapBuilder.BuildLimeFrompHMapZone(DataFolder & "boundary.xml", DataFolder & "output_pH.xml", DataFolder, SelectedLimeProductIndex, warningMsg, True, limeType)
 
         progressValue = frmStatus.SetProgressValue(progressValue)
         frmStatus.UpdateProgressText("Uploading pH2 VRT Map")
@@ -743,30 +743,30 @@ Public Class frmEnterPKResults
 
             ' These names are composed here, not taken from mapFilenameP, so they must match the
             ' names the VRT builders write. With product "Prod", year 1 P is DataFolder &
-            ' "output_p-Prodyr1.png", with no dash before "yr". Paths are set for all four years,
+            ' "output_P-Prodyr1.png", with no dash before "yr". Paths are set for all four years,
             ' but only ticked years are built.
-            .PVRT1Filename = DataFolder & "output_p-" & Yr1PProductname & "yr1.png"
-            .PVRT2Filename = DataFolder & "output_p-" & Yr1PProductname & "yr2.png"
-            .PVRT3Filename = DataFolder & "output_p-" & Yr1PProductname & "yr3.png"
-            .PVRT4Filename = DataFolder & "output_p-" & Yr1PProductname & "yr4.png"
+            .PVRT1Filename = DataFolder & "output_P-" & Yr1PProductname & "yr1.png"
+            .PVRT2Filename = DataFolder & "output_P-" & Yr1PProductname & "yr2.png"
+            .PVRT3Filename = DataFolder & "output_P-" & Yr1PProductname & "yr3.png"
+            .PVRT4Filename = DataFolder & "output_P-" & Yr1PProductname & "yr4.png"
 
-            .KVRT1Filename = DataFolder & "output_k-" & Yr1KProductname & "yr1.png"
-            .KVRT2Filename = DataFolder & "output_k-" & Yr1KProductname & "yr2.png"
-            .KVRT3Filename = DataFolder & "output_k-" & Yr1KProductname & "yr3.png"
-            .KVRT4Filename = DataFolder & "output_k-" & Yr1KProductname & "yr4.png"
+            .KVRT1Filename = DataFolder & "output_K-" & Yr1KProductname & "yr1.png"
+            .KVRT2Filename = DataFolder & "output_K-" & Yr1KProductname & "yr2.png"
+            .KVRT3Filename = DataFolder & "output_K-" & Yr1KProductname & "yr3.png"
+            .KVRT4Filename = DataFolder & "output_K-" & Yr1KProductname & "yr4.png"
 
-            .MgVRT1Filename = DataFolder & "output_mg-" & Yr1MgProductname & "yr1.png"
-            .MgVRT2Filename = DataFolder & "output_mg-" & Yr1MgProductname & "yr2.png"
-            .MgVRT3Filename = DataFolder & "output_mg-" & Yr1MgProductname & "yr3.png"
-            .MgVRT4Filename = DataFolder & "output_mg-" & Yr1MgProductname & "yr4.png"
+            .MgVRT1Filename = DataFolder & "output_Mg-" & Yr1MgProductname & "yr1.png"
+            .MgVRT2Filename = DataFolder & "output_Mg-" & Yr1MgProductname & "yr2.png"
+            .MgVRT3Filename = DataFolder & "output_Mg-" & Yr1MgProductname & "yr3.png"
+            .MgVRT4Filename = DataFolder & "output_Mg-" & Yr1MgProductname & "yr4.png"
 
-            .pHVRT1Filename = DataFolder & "output_ph-limeyr1.png"
-            .pHVRT2Filename = DataFolder & "output_ph-limeyr2.png"
+            .pHVRT1Filename = DataFolder & "output_pH-limeyr1.png"
+            .pHVRT2Filename = DataFolder & "output_pH-limeyr2.png"
 
-            .PFilename = DataFolder & "output_p.png"
-            .KFilename = DataFolder & "output_k.png"
-            .MgFilename = DataFolder & "output_mg.png"
-            .pHFilename = DataFolder & "output_ph.png"
+            .PFilename = DataFolder & "output_P.png"
+            .KFilename = DataFolder & "output_K.png"
+            .MgFilename = DataFolder & "output_Mg.png"
+            .pHFilename = DataFolder & "output_pH.png"
             .CustomerName = CustomerData.Customers.Item(SelectedCustomerIndex).CompanyName
             .FarmName = CustomerData.Customers.Item(SelectedCustomerIndex).Farms.Item(SelectedFarmIndex).Name
             .FieldName = CustomerData.Customers.Item(SelectedCustomerIndex).Farms.Item(SelectedFarmIndex).Fields.Item(SelectedFieldIndex).Name
@@ -870,7 +870,7 @@ Public Class frmEnterPKResults
             ' mapFilenameP is reused for every year and must name the file this call just built,
             ' since UploadVRTMap reads it next. The return value is stored for the summary record
             ' and the report.
-            Y1PUsedPerHa = PKMapBuilder.BuildVRTMapGrid(DataFolder & "boundary.xml", DataFolder & "output_p.xml", DataFolder, frmBuildRecommendation.SelectedCropId1, frmBuildRecommendation.SelectedCropYield1, frmBuildRecommendation.SelectedOrganicId1, frmBuildRecommendation.SelectedRate1, frmBuildRecommendation.SelectedPProductId, mapFilenameP, "P", 1)
+            Y1PUsedPerHa = PKMapBuilder.BuildVRTMapGrid(DataFolder & "boundary.xml", DataFolder & "output_P.xml", DataFolder, frmBuildRecommendation.SelectedCropId1, frmBuildRecommendation.SelectedCropYield1, frmBuildRecommendation.SelectedOrganicId1, frmBuildRecommendation.SelectedRate1, frmBuildRecommendation.SelectedPProductId, mapFilenameP, "P", 1)
             progressValue = frmStatus.SetProgressValue(progressValue)
             frmStatus.UpdateProgressText("Uploading P1 VRT Map")
             mapY1PVRTFilename = UploadVRTMap(mapFilenameP, FertProducts.FertProductList(FertProducts.FindProductIndexbyId(frmBuildRecommendation.SelectedPProductId)).Name, "yr1")
@@ -878,7 +878,7 @@ Public Class frmEnterPKResults
 
 
             frmStatus.UpdateProgressText("Building K1 VRT Map")
-            Y1KUsedPerHa = PKMapBuilder.BuildVRTMapGrid(DataFolder & "boundary.xml", DataFolder & "output_k.xml", DataFolder, frmBuildRecommendation.SelectedCropId1, frmBuildRecommendation.SelectedCropYield1, frmBuildRecommendation.SelectedOrganicId1, frmBuildRecommendation.SelectedRate1, frmBuildRecommendation.SelectedKProductId, mapFilenameK, "K", 1)
+            Y1KUsedPerHa = PKMapBuilder.BuildVRTMapGrid(DataFolder & "boundary.xml", DataFolder & "output_K.xml", DataFolder, frmBuildRecommendation.SelectedCropId1, frmBuildRecommendation.SelectedCropYield1, frmBuildRecommendation.SelectedOrganicId1, frmBuildRecommendation.SelectedRate1, frmBuildRecommendation.SelectedKProductId, mapFilenameK, "K", 1)
             progressValue = frmStatus.SetProgressValue(progressValue)
             frmStatus.UpdateProgressText("Uploading K1 VRT Map")
             mapY1KVRTFilename = UploadVRTMap(mapFilenameK, FertProducts.FertProductList(FertProducts.FindProductIndexbyId(frmBuildRecommendation.SelectedKProductId)).Name, "yr1")
@@ -886,7 +886,7 @@ Public Class frmEnterPKResults
 
             ' Mg 
             frmStatus.UpdateProgressText("Building Mg1 VRT Map")
-            Y1MgUsedPerHa = PKMapBuilder.BuildVRTMapGrid(DataFolder & "boundary.xml", DataFolder & "output_mg.xml", DataFolder, frmBuildRecommendation.SelectedCropId1, frmBuildRecommendation.SelectedCropYield1, frmBuildRecommendation.SelectedOrganicId1, frmBuildRecommendation.SelectedRate1, frmBuildRecommendation.SelectedMgProductId, mapFilenameMg, "Mg", 1)
+            Y1MgUsedPerHa = PKMapBuilder.BuildVRTMapGrid(DataFolder & "boundary.xml", DataFolder & "output_Mg.xml", DataFolder, frmBuildRecommendation.SelectedCropId1, frmBuildRecommendation.SelectedCropYield1, frmBuildRecommendation.SelectedOrganicId1, frmBuildRecommendation.SelectedRate1, frmBuildRecommendation.SelectedMgProductId, mapFilenameMg, "Mg", 1)
             progressValue = frmStatus.SetProgressValue(progressValue)
             frmStatus.UpdateProgressText("Uploading Mg1 VRT Map")
             mapY1MgVRTFilename = UploadVRTMap(mapFilenameMg, FertProducts.FertProductList(FertProducts.FindProductIndexbyId(frmBuildRecommendation.SelectedMgProductId)).Name, "yr1")
@@ -898,14 +898,14 @@ Public Class frmEnterPKResults
             ' do Year 2 products
             ' P first
             frmStatus.UpdateProgressText("Building P2 VRT Map")
-            Y2PUsedPerHa = PKMapBuilder.BuildVRTMapGrid(DataFolder & "boundary.xml", DataFolder & "output_p.xml", DataFolder, frmBuildRecommendation.SelectedCropId2, frmBuildRecommendation.SelectedCropYield2, frmBuildRecommendation.SelectedOrganicId2, frmBuildRecommendation.SelectedRate2, frmBuildRecommendation.SelectedPProductId, mapFilenameP, "P", 2)
+            Y2PUsedPerHa = PKMapBuilder.BuildVRTMapGrid(DataFolder & "boundary.xml", DataFolder & "output_P.xml", DataFolder, frmBuildRecommendation.SelectedCropId2, frmBuildRecommendation.SelectedCropYield2, frmBuildRecommendation.SelectedOrganicId2, frmBuildRecommendation.SelectedRate2, frmBuildRecommendation.SelectedPProductId, mapFilenameP, "P", 2)
             progressValue = frmStatus.SetProgressValue(progressValue)
             frmStatus.UpdateProgressText("Uploading P2 VRT Map")
             mapY2PVRTFilename = UploadVRTMap(mapFilenameP, FertProducts.FertProductList(FertProducts.FindProductIndexbyId(frmBuildRecommendation.SelectedPProductId)).Name, "yr2")
             progressValue = frmStatus.SetProgressValue(progressValue)
 
             frmStatus.UpdateProgressText("Building K2 VRT Map")
-            Y2KUsedPerHa = PKMapBuilder.BuildVRTMapGrid(DataFolder & "boundary.xml", DataFolder & "output_k.xml", DataFolder, frmBuildRecommendation.SelectedCropId2, frmBuildRecommendation.SelectedCropYield2, frmBuildRecommendation.SelectedOrganicId2, frmBuildRecommendation.SelectedRate2, frmBuildRecommendation.SelectedKProductId, mapFilenameK, "K", 2)
+            Y2KUsedPerHa = PKMapBuilder.BuildVRTMapGrid(DataFolder & "boundary.xml", DataFolder & "output_K.xml", DataFolder, frmBuildRecommendation.SelectedCropId2, frmBuildRecommendation.SelectedCropYield2, frmBuildRecommendation.SelectedOrganicId2, frmBuildRecommendation.SelectedRate2, frmBuildRecommendation.SelectedKProductId, mapFilenameK, "K", 2)
             progressValue = frmStatus.SetProgressValue(progressValue)
             frmStatus.UpdateProgressText("Uploading K2 VRT Map")
             mapY2KVRTFilename = UploadVRTMap(mapFilenameK, FertProducts.FertProductList(FertProducts.FindProductIndexbyId(frmBuildRecommendation.SelectedKProductId)).Name, "yr2")
@@ -913,7 +913,7 @@ Public Class frmEnterPKResults
 
             ' Mg
             frmStatus.UpdateProgressText("Building Mg2 VRT Map")
-            Y2MgUsedPerHa = PKMapBuilder.BuildVRTMapGrid(DataFolder & "boundary.xml", DataFolder & "output_mg.xml", DataFolder, frmBuildRecommendation.SelectedCropId2, frmBuildRecommendation.SelectedCropYield2, frmBuildRecommendation.SelectedOrganicId2, frmBuildRecommendation.SelectedRate2, frmBuildRecommendation.SelectedMgProductId, mapFilenameMg, "Mg", 2)
+            Y2MgUsedPerHa = PKMapBuilder.BuildVRTMapGrid(DataFolder & "boundary.xml", DataFolder & "output_Mg.xml", DataFolder, frmBuildRecommendation.SelectedCropId2, frmBuildRecommendation.SelectedCropYield2, frmBuildRecommendation.SelectedOrganicId2, frmBuildRecommendation.SelectedRate2, frmBuildRecommendation.SelectedMgProductId, mapFilenameMg, "Mg", 2)
             progressValue = frmStatus.SetProgressValue(progressValue)
             frmStatus.UpdateProgressText("Uploading Mg2 VRT Map")
             mapY2MgVRTFilename = UploadVRTMap(mapFilenameMg, FertProducts.FertProductList(FertProducts.FindProductIndexbyId(frmBuildRecommendation.SelectedMgProductId)).Name, "yr2")
@@ -924,14 +924,14 @@ Public Class frmEnterPKResults
             ' do Year 3 products
             ' P first
             frmStatus.UpdateProgressText("Building P3 VRT Map")
-            Y3PUsedPerHa = PKMapBuilder.BuildVRTMapGrid(DataFolder & "boundary.xml", DataFolder & "output_p.xml", DataFolder, frmBuildRecommendation.SelectedCropId3, frmBuildRecommendation.SelectedCropYield3, frmBuildRecommendation.SelectedOrganicId3, frmBuildRecommendation.SelectedRate3, frmBuildRecommendation.SelectedPProductId, mapFilenameP, "P", 3)
+            Y3PUsedPerHa = PKMapBuilder.BuildVRTMapGrid(DataFolder & "boundary.xml", DataFolder & "output_P.xml", DataFolder, frmBuildRecommendation.SelectedCropId3, frmBuildRecommendation.SelectedCropYield3, frmBuildRecommendation.SelectedOrganicId3, frmBuildRecommendation.SelectedRate3, frmBuildRecommendation.SelectedPProductId, mapFilenameP, "P", 3)
             progressValue = frmStatus.SetProgressValue(progressValue)
             frmStatus.UpdateProgressText("Uploading P3 VRT Map")
             mapY3PVRTFilename = UploadVRTMap(mapFilenameP, FertProducts.FertProductList(FertProducts.FindProductIndexbyId(frmBuildRecommendation.SelectedPProductId)).Name, "yr3")
             progressValue = frmStatus.SetProgressValue(progressValue)
 
             frmStatus.UpdateProgressText("Building K3 VRT Map")
-            Y3KUsedPerHa = PKMapBuilder.BuildVRTMapGrid(DataFolder & "boundary.xml", DataFolder & "output_k.xml", DataFolder, frmBuildRecommendation.SelectedCropId3, frmBuildRecommendation.SelectedCropYield3, frmBuildRecommendation.SelectedOrganicId3, frmBuildRecommendation.SelectedRate3, frmBuildRecommendation.SelectedKProductId, mapFilenameK, "K", 3)
+            Y3KUsedPerHa = PKMapBuilder.BuildVRTMapGrid(DataFolder & "boundary.xml", DataFolder & "output_K.xml", DataFolder, frmBuildRecommendation.SelectedCropId3, frmBuildRecommendation.SelectedCropYield3, frmBuildRecommendation.SelectedOrganicId3, frmBuildRecommendation.SelectedRate3, frmBuildRecommendation.SelectedKProductId, mapFilenameK, "K", 3)
             progressValue = frmStatus.SetProgressValue(progressValue)
             frmStatus.UpdateProgressText("Uploading K3 VRT Map")
             mapY3KVRTFilename = UploadVRTMap(mapFilenameK, FertProducts.FertProductList(FertProducts.FindProductIndexbyId(frmBuildRecommendation.SelectedKProductId)).Name, "yr3")
@@ -939,7 +939,7 @@ Public Class frmEnterPKResults
 
             ' Mg
             frmStatus.UpdateProgressText("Building Mg3 VRT Map")
-            Y3MgUsedPerHa = PKMapBuilder.BuildVRTMapGrid(DataFolder & "boundary.xml", DataFolder & "output_mg.xml", DataFolder, frmBuildRecommendation.SelectedCropId3, frmBuildRecommendation.SelectedCropYield3, frmBuildRecommendation.SelectedOrganicId3, frmBuildRecommendation.SelectedRate3, frmBuildRecommendation.SelectedMgProductId, mapFilenameMg, "Mg", 3)
+            Y3MgUsedPerHa = PKMapBuilder.BuildVRTMapGrid(DataFolder & "boundary.xml", DataFolder & "output_Mg.xml", DataFolder, frmBuildRecommendation.SelectedCropId3, frmBuildRecommendation.SelectedCropYield3, frmBuildRecommendation.SelectedOrganicId3, frmBuildRecommendation.SelectedRate3, frmBuildRecommendation.SelectedMgProductId, mapFilenameMg, "Mg", 3)
             progressValue = frmStatus.SetProgressValue(progressValue)
             frmStatus.UpdateProgressText("Uploading Mg3 VRT Map")
             mapY3MgVRTFilename = UploadVRTMap(mapFilenameMg, FertProducts.FertProductList(FertProducts.FindProductIndexbyId(frmBuildRecommendation.SelectedMgProductId)).Name, "yr3")
@@ -950,14 +950,14 @@ Public Class frmEnterPKResults
             ' do Year 4 products
             ' P first
             frmStatus.UpdateProgressText("Building P4 VRT Map")
-            Y4PUsedPerHa = PKMapBuilder.BuildVRTMapGrid(DataFolder & "boundary.xml", DataFolder & "output_p.xml", DataFolder, frmBuildRecommendation.SelectedCropId4, frmBuildRecommendation.SelectedCropYield4, frmBuildRecommendation.SelectedOrganicId4, frmBuildRecommendation.SelectedRate4, frmBuildRecommendation.SelectedPProductId, mapFilenameP, "P", 4)
+            Y4PUsedPerHa = PKMapBuilder.BuildVRTMapGrid(DataFolder & "boundary.xml", DataFolder & "output_P.xml", DataFolder, frmBuildRecommendation.SelectedCropId4, frmBuildRecommendation.SelectedCropYield4, frmBuildRecommendation.SelectedOrganicId4, frmBuildRecommendation.SelectedRate4, frmBuildRecommendation.SelectedPProductId, mapFilenameP, "P", 4)
             progressValue = frmStatus.SetProgressValue(progressValue)
             frmStatus.UpdateProgressText("Uploading P4 VRT Map")
             mapY4PVRTFilename = UploadVRTMap(mapFilenameP, FertProducts.FertProductList(FertProducts.FindProductIndexbyId(frmBuildRecommendation.SelectedPProductId)).Name, "yr4")
             progressValue = frmStatus.SetProgressValue(progressValue)
 
             frmStatus.UpdateProgressText("Building K4 VRT Map")
-            Y4KUsedPerHa = PKMapBuilder.BuildVRTMapGrid(DataFolder & "boundary.xml", DataFolder & "output_k.xml", DataFolder, frmBuildRecommendation.SelectedCropId4, frmBuildRecommendation.SelectedCropYield4, frmBuildRecommendation.SelectedOrganicId4, frmBuildRecommendation.SelectedRate4, frmBuildRecommendation.SelectedKProductId, mapFilenameK, "K", 4)
+            Y4KUsedPerHa = PKMapBuilder.BuildVRTMapGrid(DataFolder & "boundary.xml", DataFolder & "output_K.xml", DataFolder, frmBuildRecommendation.SelectedCropId4, frmBuildRecommendation.SelectedCropYield4, frmBuildRecommendation.SelectedOrganicId4, frmBuildRecommendation.SelectedRate4, frmBuildRecommendation.SelectedKProductId, mapFilenameK, "K", 4)
             progressValue = frmStatus.SetProgressValue(progressValue)
             frmStatus.UpdateProgressText("Uploading K4 VRT Map")
             mapY4KVRTFilename = UploadVRTMap(mapFilenameK, FertProducts.FertProductList(FertProducts.FindProductIndexbyId(frmBuildRecommendation.SelectedKProductId)).Name, "yr4")
@@ -965,7 +965,7 @@ Public Class frmEnterPKResults
 
             ' Mg
             frmStatus.UpdateProgressText("Building Mg4 VRT Map")
-            Y4MgUsedPerHa = PKMapBuilder.BuildVRTMapGrid(DataFolder & "boundary.xml", DataFolder & "output_mg.xml", DataFolder, frmBuildRecommendation.SelectedCropId4, frmBuildRecommendation.SelectedCropYield4, frmBuildRecommendation.SelectedOrganicId4, frmBuildRecommendation.SelectedRate4, frmBuildRecommendation.SelectedMgProductId, mapFilenameMg, "Mg", 4)
+            Y4MgUsedPerHa = PKMapBuilder.BuildVRTMapGrid(DataFolder & "boundary.xml", DataFolder & "output_Mg.xml", DataFolder, frmBuildRecommendation.SelectedCropId4, frmBuildRecommendation.SelectedCropYield4, frmBuildRecommendation.SelectedOrganicId4, frmBuildRecommendation.SelectedRate4, frmBuildRecommendation.SelectedMgProductId, mapFilenameMg, "Mg", 4)
             progressValue = frmStatus.SetProgressValue(progressValue)
             frmStatus.UpdateProgressText("Uploading Mg4 VRT Map")
             mapY4MgVRTFilename = UploadVRTMap(mapFilenameMg, FertProducts.FertProductList(FertProducts.FindProductIndexbyId(frmBuildRecommendation.SelectedMgProductId)).Name, "yr4")
@@ -986,14 +986,14 @@ Public Class frmEnterPKResults
         frmStatus.UpdateProgressText("Building pH1 VRT Map")
         ' Same lime rule as the zone path: False gives the yr1 map, True the yr2 map. limeType
         ' must name the file just built before each upload.
-        pHyr1PerHa = pHMapBuilder.BuildLimeFrompHMapGrid(DataFolder & "boundary.xml", DataFolder & "output_ph.xml", DataFolder, SelectedLimeProductIndex, warningMsg, False, limeType)
+        pHyr1PerHa = pHMapBuilder.BuildLimeFrompHMapGrid(DataFolder & "boundary.xml", DataFolder & "output_pH.xml", DataFolder, SelectedLimeProductIndex, warningMsg, False, limeType)
         progressValue = frmStatus.SetProgressValue(progressValue)
         frmStatus.UpdateProgressText("Uploading pH1 VRT Map")
         pHyr1VRTMapFilename = UploadVRTMap(limeType, "Lime", "yr1")
         progressValue = frmStatus.SetProgressValue(progressValue)
 
         frmStatus.UpdateProgressText("Building pH2 VRT Map")
-        pHyr2PerHa = pHMapBuilder.BuildLimeFrompHMapGrid(DataFolder & "boundary.xml", DataFolder & "output_ph.xml", DataFolder, SelectedLimeProductIndex, warningMsg, True, limeType)
+        pHyr2PerHa = pHMapBuilder.BuildLimeFrompHMapGrid(DataFolder & "boundary.xml", DataFolder & "output_pH.xml", DataFolder, SelectedLimeProductIndex, warningMsg, True, limeType)
         progressValue = frmStatus.SetProgressValue(progressValue)
         frmStatus.UpdateProgressText("Uploading pH2 VRT Map")
         pHyr2VRTMapFilename = UploadVRTMap(limeType, "Lime", "yr2")
@@ -1056,28 +1056,28 @@ Public Class frmEnterPKResults
 
             ' Same naming rule as the zone path: product name then "yr" and the year with no dash,
             ' and it must match what BuildVRTMapGrid writes.
-            .PVRT1Filename = DataFolder & "output_p-" & Yr1PProductname & "yr1.png"
-            .PVRT2Filename = DataFolder & "output_p-" & Yr1PProductname & "yr2.png"
-            .PVRT3Filename = DataFolder & "output_p-" & Yr1PProductname & "yr3.png"
-            .PVRT4Filename = DataFolder & "output_p-" & Yr1PProductname & "yr4.png"
+            .PVRT1Filename = DataFolder & "output_P-" & Yr1PProductname & "yr1.png"
+            .PVRT2Filename = DataFolder & "output_P-" & Yr1PProductname & "yr2.png"
+            .PVRT3Filename = DataFolder & "output_P-" & Yr1PProductname & "yr3.png"
+            .PVRT4Filename = DataFolder & "output_P-" & Yr1PProductname & "yr4.png"
 
-            .KVRT1Filename = DataFolder & "output_k-" & Yr1KProductname & "yr1.png"
-            .KVRT2Filename = DataFolder & "output_k-" & Yr1KProductname & "yr2.png"
-            .KVRT3Filename = DataFolder & "output_k-" & Yr1KProductname & "yr3.png"
-            .KVRT4Filename = DataFolder & "output_k-" & Yr1KProductname & "yr4.png"
+            .KVRT1Filename = DataFolder & "output_K-" & Yr1KProductname & "yr1.png"
+            .KVRT2Filename = DataFolder & "output_K-" & Yr1KProductname & "yr2.png"
+            .KVRT3Filename = DataFolder & "output_K-" & Yr1KProductname & "yr3.png"
+            .KVRT4Filename = DataFolder & "output_K-" & Yr1KProductname & "yr4.png"
 
-            .MgVRT1Filename = DataFolder & "output_mg-" & Yr1MgProductname & "yr1.png"
-            .MgVRT2Filename = DataFolder & "output_mg-" & Yr1MgProductname & "yr2.png"
-            .MgVRT3Filename = DataFolder & "output_mg-" & Yr1MgProductname & "yr3.png"
-            .MgVRT4Filename = DataFolder & "output_mg-" & Yr1MgProductname & "yr4.png"
+            .MgVRT1Filename = DataFolder & "output_Mg-" & Yr1MgProductname & "yr1.png"
+            .MgVRT2Filename = DataFolder & "output_Mg-" & Yr1MgProductname & "yr2.png"
+            .MgVRT3Filename = DataFolder & "output_Mg-" & Yr1MgProductname & "yr3.png"
+            .MgVRT4Filename = DataFolder & "output_Mg-" & Yr1MgProductname & "yr4.png"
 
-            .pHVRT1Filename = DataFolder & "output_ph-limeyr1.png"
-            .pHVRT2Filename = DataFolder & "output_ph-limeyr2.png"
+            .pHVRT1Filename = DataFolder & "output_pH-limeyr1.png"
+            .pHVRT2Filename = DataFolder & "output_pH-limeyr2.png"
 
-            .PFilename = DataFolder & "output_p.png"
-            .KFilename = DataFolder & "output_k.png"
-            .MgFilename = DataFolder & "output_mg.png"
-            .pHFilename = DataFolder & "output_ph.png"
+            .PFilename = DataFolder & "output_P.png"
+            .KFilename = DataFolder & "output_K.png"
+            .MgFilename = DataFolder & "output_Mg.png"
+            .pHFilename = DataFolder & "output_pH.png"
             .CustomerName = CustomerData.Customers.Item(SelectedCustomerIndex).CompanyName
             .FarmName = CustomerData.Customers.Item(SelectedCustomerIndex).Farms.Item(SelectedFarmIndex).Name
             .FieldName = CustomerData.Customers.Item(SelectedCustomerIndex).Farms.Item(SelectedFarmIndex).Fields.Item(SelectedFieldIndex).Name

@@ -416,7 +416,7 @@ Public Class frmEnterpHResults
 
     ''' <summary>
     ''' The zone map is fetched before building, because BuildNutrientMapZone takes its file name.
-    ''' The pH result is written as output_ph.xml, which UploadMap and the lime builds read.
+    ''' The pH result is written as output_pH.xml, which UploadMap and the lime builds read.
     ''' </summary>
     Private Sub ProcessZoneSamples()
         'get zone map and save locally
@@ -436,11 +436,11 @@ Public Class frmEnterpHResults
             If (chkSavepHMap.Checked) Then
                 fullphoutputfilename = UploadMap("pH")
             Else
-                fullphoutputfilename = DataFolder & "output_ph.xml"
+                fullphoutputfilename = DataFolder & "output_pH.xml"
             End If
             BBCoreWSHelper.AddPHSummaryRecord(CustomerData.SamplePlans(SelectedSampleJobIndex).JobId, fullphoutputfilename, "", CustomerData.CalcAreaOfCurrentBoundary(), CustomerData.SamplePlans(SelectedSampleJobIndex).JobDate, LimeProducts.LimeProductList(SelectedLimeProductIndex).Name, LimeProducts.LimeProductList(SelectedLimeProductIndex).TargetpH, CustomerData.CalcMinpHSampleValue, CustomerData.CalcMaxpHSampleValue, CustomerData.CalcAveragepHSampleValue, 0, "", 0)
             'Generate report and show
-            frmSingleReportNoLime.phFilename = DataFolder & "output_ph.png"
+            frmSingleReportNoLime.phFilename = DataFolder & "output_pH.png"
             frmSingleReportNoLime.CustomerName = selectedCustomer.CompanyName
             frmSingleReportNoLime.FarmName = selectedFarm.Name
             frmSingleReportNoLime.FieldName = selectedField.Name
@@ -462,16 +462,16 @@ Public Class frmEnterpHResults
             If (chkSavepHMap.Checked) Then
                 fullphoutputfilename = UploadMap("pH")
             Else
-                fullphoutputfilename = DataFolder & "output_ph.xml"
+                fullphoutputfilename = DataFolder & "output_pH.xml"
             End If
 
             'Calaculate VRT lime application map from pH map
-            limetotal1 = pHMapBuilder.BuildLimeFrompHMapZone(DataFolder & "boundary.xml", DataFolder & "output_ph.xml", DataFolder, SelectedLimeProductIndex, applyLEgends, False, limeoutputfilename1)
+            limetotal1 = pHMapBuilder.BuildLimeFrompHMapZone(DataFolder & "boundary.xml", DataFolder & "output_pH.xml", DataFolder, SelectedLimeProductIndex, applyLEgends, False, limeoutputfilename1)
 
             ' The year-1 upload must run before the year-2 build overwrites limeoutputfilename1.
             vrtfilename1 = UploadVRTMap(limeoutputfilename1, "Lime", "yr1")
 
-            limetotal2 = pHMapBuilder.BuildLimeFrompHMapZone(DataFolder & "boundary.xml", DataFolder & "output_ph.xml", DataFolder, SelectedLimeProductIndex, applyLEgends, True, limeoutputfilename1)
+            limetotal2 = pHMapBuilder.BuildLimeFrompHMapZone(DataFolder & "boundary.xml", DataFolder & "output_pH.xml", DataFolder, SelectedLimeProductIndex, applyLEgends, True, limeoutputfilename1)
 
             vrtfilename2 = UploadVRTMap(limeoutputfilename1, "Lime", "yr2")
 
@@ -481,7 +481,7 @@ Public Class frmEnterpHResults
             If (chkSavepHMap.Checked) Then
                 frmSingleReport.phFilename = LocalStorage & fullphoutputfilename.Replace("xml", "png")
             Else
-                frmSingleReport.phFilename = DataFolder & "output_ph.png"
+                frmSingleReport.phFilename = DataFolder & "output_pH.png"
             End If
 
             frmSingleReport.LimeFilename1 = LocalStorage & vrtfilename1.Replace("xml", "png")
@@ -504,11 +504,11 @@ Public Class frmEnterpHResults
     End Sub
 
     ''' <summary>
-    ''' Nutrient picks the DataFolder file, so "pH" reads output_ph.xml. The name is also used as
+    ''' Nutrient picks the DataFolder file, so "pH" reads output_pH.xml. The name is also used as
     ''' the job label when the map is logged.
     ''' </summary>
     Private Function UploadMap(Nutrient As String) As String
-        Dim fulloutputfilename As String = "output_" & Nutrient.ToLower() & ".xml"
+        Dim fulloutputfilename As String = "output_" & Nutrient & ".xml"
         Dim fullPwxoutputfilename As String = DataFolder & fulloutputfilename
 
         Dim xmlfiletoupload As String = ""
