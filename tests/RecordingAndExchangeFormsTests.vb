@@ -51,6 +51,103 @@ Public Class RecordingAndExchangeFormsTests
         Return mapper.Map(added.data)
     End Function
 
+    ''' <summary>
+    ''' A new field of a new farm and customer, selected in the tree as the views see it.
+    ''' </summary>
+    Private Function AddAndSelectField() As Field
+        Dim externalId = Guid.NewGuid().ToString("N")
+        Dim customer As New Customer With {.CompanyName = "Hill Farms Ltd"}
+        customer.Guid = CustomerInfoWS.AddCustomerWithExternalId(customer.CompanyName, "C-" & externalId).data.CustomerGuid
+        Dim farm As New Farm With {.Name = "Top Farm"}
+        farm.Guid = FarmInfoWS.AddFarmWithExternalId(customer.Guid, farm.Name, "F-" & externalId).data.FarmGuid
+        Dim field As New Field With {.Name = "North Field"}
+        field.Guid = FieldInfoWS.AddFieldWithExternalId(farm.Guid, field.Name, externalId).data.FieldGuid
+        CustomerStore.SetState(New CustomerAction(CustomerActionType.UPDATE_SELECTED_FIELD, New CustomerPayload(customer, farm, field)))
+        Return field
+    End Function
+
+    <Fact>
+    Public Sub FieldInfoIsAddedThroughFieldInfoDialogThenEditedAndABadGridReferenceIsRefused()
+        SoilStore.SetSoilStates(SoilWS.GetSoilTypes(), SoilWS.GetSoilTextures())
+        Dim field = AddAndSelectField()
+        Dim updated As New List(Of FieldInfo)
+        Dim handler As FieldInfoDialog.fieldInfoUpdatedEventHandler = Sub(fieldInfo) updated.Add(fieldInfo)
+        AddHandler FieldInfoDialog.fieldInfoUpdated, handler
+        Try
+            ' The view's starting info, before the service has answered: the field has none yet.
+            Dim dialog As New FieldInfoDialog With {.fieldInfo = New FieldInfo}
+            dialog.Show()
+            Find(Of TextBox)(dialog, "ReferenceInput").Text = "SU 12 A"
+            Find(Of TextBox)(dialog, "AreaInput").Text = "7.25"
+            Find(Of ComboBox)(dialog, "SoilTypeComboBox").SelectedIndex = 1
+            Find(Of Button)(dialog, "OK_Button").PerformClick()
+            Assert.Empty(updated)
+            Assert.False(dialog.IsDisposed)
+
+            Find(Of TextBox)(dialog, "ReferenceInput").Text = "SU 123 456"
+            Find(Of Button)(dialog, "OK_Button").PerformClick()
+            Assert.True(dialog.IsDisposed)
+            Dim added = updated.Single()
+            Assert.Equal("SU 123 456", added.fieldReference.Reference)
+            Assert.Equal(51.21, added.fieldReference.Latitude, 2)
+            Assert.Equal(SoilStore.GetSoilTypesState()(0).type, added.soilType.type)
+            Assert.Equal(7.25, CustomerStore.GetState().selectedField.sizeCustomer)
+
+            ' Opened again with the saved info, the dialog shows it and edits it.
+            dialog = New FieldInfoDialog With {.fieldInfo = added}
+            dialog.Show()
+            Assert.Equal("SU 123 456", Find(Of TextBox)(dialog, "ReferenceInput").Text)
+            Assert.Equal(1, Find(Of ComboBox)(dialog, "SoilTypeComboBox").SelectedIndex)
+            Find(Of TextBox)(dialog, "AreaInput").Text = "8"
+            Find(Of Button)(dialog, "OK_Button").PerformClick()
+        Finally
+            RemoveHandler FieldInfoDialog.fieldInfoUpdated, handler
+        End Try
+
+        Assert.Equal(2, updated.Count)
+        Dim stored = FieldInfoWS.GetFieldInfoByFieldGuid(field.Guid).data
+        Assert.Equal("SU 123 456", stored.FieldRef)
+        Assert.Equal(8.0, FieldInfoWS.GetFieldSizeByGuid(field.Guid).data.SizeCustomer)
+    End Sub
+
+    <Fact>
+    Public Sub CroppingFieldIsAddedThroughCropFieldDialogAndEditedInIt()
+        Dim field = AddAndSelectField()
+        Dim season = CropSeasonWS.AddCropSeason("Season " & Guid.NewGuid().ToString("N"), New Date(2024, 9, 1), New Date(2025, 8, 31))
+        CropSeasonStore.SetCropSeasonStateForForm("Recording", season)
+        Dim saved As New List(Of CroppingField)
+        Dim handler As CropFieldDialog.croppingFieldSavedEventHandler = Sub(cropField) saved.Add(cropField)
+        AddHandler CropFieldDialog.croppingFieldSaved, handler
+        Try
+            Dim dialog As New CropFieldDialog
+            dialog.Show()
+            Find(Of ComboBox)(dialog, "CropComboBox").SelectedIndex = 1
+            Find(Of TextBox)(dialog, "CropAreaInput").Text = "6"
+            Find(Of TextBox)(dialog, "SuffixInput").Text = "B"
+            Dim planned = Find(Of DateTimePicker)(dialog, "PlannedDatePicker")
+            planned.Value = New Date(2025, 3, 10)
+            planned.Checked = True
+            Find(Of Button)(dialog, "OK_Button").PerformClick()
+
+            ' Opened on the saved cropping field, the dialog shows it and edits it.
+            dialog = New CropFieldDialog With {.existingCroppingFieldRecord = saved.Single()}
+            dialog.Show()
+            Assert.Equal(1, Find(Of ComboBox)(dialog, "CropComboBox").SelectedIndex)
+            Assert.Equal("B", Find(Of TextBox)(dialog, "SuffixInput").Text)
+            Find(Of TextBox)(dialog, "CropAreaInput").Text = "7"
+            Find(Of Button)(dialog, "OK_Button").PerformClick()
+        Finally
+            RemoveHandler CropFieldDialog.croppingFieldSaved, handler
+        End Try
+
+        Dim cropping = FieldInfoWS.GetCroppingFieldsByCropSeason(field.Guid, season.Guid).Single()
+        Assert.Equal(saved(0).guid, cropping.guid)
+        Assert.Equal(7.0F, cropping.cropArea)
+        Assert.Equal("B", cropping.getSuffix())
+        Assert.Equal(New Date(2025, 3, 10), cropping.plannedDate)
+        Assert.Equal("-", cropping.getActualDate())
+    End Sub
+
     <Fact>
     Public Sub JobRecordWithASprayProductIsAddedThroughJobInfoFormAndEditedWithItsProductsKept()
         Dim croppingField = AddCroppingField()
