@@ -10,4 +10,19 @@ if ! command -v mono >/dev/null || ! command -v xvfb-run >/dev/null || ! command
 fi
 dotnet build tests/BlackBoxCore.Tests.vbproj -nologo -v:q
 RUNNER="$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
-MONO_IOMAP=all xvfb-run -a mono "$RUNNER" tests/bin/Debug/net48/BlackBoxCore.Tests.dll -parallel none "$@"
+LOG="$(mktemp)"
+MONO_IOMAP=all xvfb-run -a mono "$RUNNER" tests/bin/Debug/net48/BlackBoxCore.Tests.dll -parallel none "$@" > >(tee "$LOG") 2>&1 &
+PID=$!
+# Mono sometimes spins for ever while unloading the tests' AppDomain, after every test has
+# finished. Give the runner 30 seconds after it reports the end, then stop it and judge the run
+# by what it reported.
+while kill -0 "$PID" 2>/dev/null && ! grep -q "^  Finished:" "$LOG"; do sleep 1; done
+for _ in $(seq 30); do kill -0 "$PID" 2>/dev/null || break; sleep 1; done
+if kill -0 "$PID" 2>/dev/null; then
+  pkill -KILL -P "$PID" 2>/dev/null || true
+  wait "$PID" 2>/dev/null || true
+  echo "(runner stopped after the end of the run)"
+  if grep -q "\[FAIL\]" "$LOG"; then exit 1; fi
+else
+  wait "$PID"
+fi
