@@ -63,6 +63,10 @@ Namespace WebTrack
                         store.Crops.Add(New Crop_RecordDef With {.pkCropId = CLng(values(1)), .CropGuid = values(2), .CropName = values(3), .Variety = values(4), .Colour = values(5),
                                                                  .SeedPricePerKg = Single.Parse(values(6), Globalization.CultureInfo.InvariantCulture),
                                                                  .CropPricePerKg = Single.Parse(values(7), Globalization.CultureInfo.InvariantCulture)})
+                    Case "devicetype"
+                        store.DeviceTypes.Add(New BlackBoxWS.IdNameDTO With {.Id = CInt(values(1)), .Name = values(2)})
+                    Case "devicemodel"
+                        store.DeviceModels.Add(New BlackBoxWS.IdNameDTO With {.Id = CInt(values(1)), .Name = values(2)})
                 End Select
             Next
             Return store
