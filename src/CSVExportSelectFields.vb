@@ -11,13 +11,11 @@ Public Class CSVExportSelectFields
     Implements IsWizardForm
 
     Dim wizardForm As WizardView
-    Dim exportTemplate As CSVExportTemplate
 
     Private Sub CSVExportSelectFields_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' A later step is loaded as the wizard places it on itself, before it moves into the
         ' content panel.
         wizardForm = DirectCast(Me.Parent, WizardView)
-        exportTemplate = CType(wizardForm.wizardData(0), CSVExportTemplate)
         TemplateSettingsHelper.Load()
         ExportFolderText.Text = TemplateSettingsHelper.settings.CSVExportFolder
 
@@ -114,6 +112,10 @@ Public Class CSVExportSelectFields
             ShowError("The output folder doesn't exist")
             Return False
         End If
+
+        ' The template is read here, as the options step may have been revisited since this one
+        ' loaded.
+        Dim exportTemplate As CSVExportTemplate = wizardForm.wizardData(0)
 
         Cursor = Cursors.WaitCursor
         UtilHelper.ShowPleaseWait("Exporting files")

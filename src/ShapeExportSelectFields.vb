@@ -10,13 +10,11 @@ Public Class ShapeExportSelectFields
     Implements IsWizardForm
 
     Dim wizardForm As WizardView
-    Dim exportTemplate As ShapeExportTemplate
 
     Private Sub ShapeExportSelectFields_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' A later step is loaded as the wizard places it on itself, before it moves into the
         ' content panel.
         wizardForm = DirectCast(Me.Parent, WizardView)
-        exportTemplate = CType(wizardForm.wizardData(0), ShapeExportTemplate)
         TemplateSettingsHelper.Load()
         ExportFolderText.Text = TemplateSettingsHelper.settings.ShapeExportFolder
 
@@ -114,6 +112,10 @@ Public Class ShapeExportSelectFields
             ShowError("The output folder doesn't exist")
             Return False
         End If
+
+        ' The template is read here, as the options step may have been revisited since this one
+        ' loaded.
+        Dim exportTemplate As ShapeExportTemplate = wizardForm.wizardData(0)
 
         Cursor = Cursors.WaitCursor
         UtilHelper.ShowPleaseWait("Exporting files")
