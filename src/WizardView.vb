@@ -62,7 +62,10 @@ Public Class WizardView
         Dim form = wizardForms.Item(currentFormIndex)
         form.Dock = DockStyle.Top
         form.Anchor = AnchorStyles.Left Or AnchorStyles.Top
-        form.Parent = Me
+        ' A step shown while the wizard is open loads here, with the wizard as its parent. The
+        ' first step, added while the wizard is hidden, must load inside formContent; Mono loads a
+        ' control under a hidden parent at once, so it goes straight into formContent.
+        If Me.Visible Then form.Parent = Me
         ' Every step must implement IsWizardForm or this cast throws. The step decides how the
         ' Next button looks.
         Me.UpdateWizardButton(CType(form, IsWizardForm))
