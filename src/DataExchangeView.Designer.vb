@@ -51,13 +51,14 @@ Partial Class DataExchangeView
         '
         'ImportLabel
         '
-        Me.ImportLabel.AutoSize = True
-        Me.ImportLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 20.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.ImportLabel.Location = New System.Drawing.Point(3, 0)
+        Me.ImportLabel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ImportLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.ImportLabel.Location = New System.Drawing.Point(17, 0)
         Me.ImportLabel.Name = "ImportLabel"
-        Me.ImportLabel.Padding = New System.Windows.Forms.Padding(10, 10, 0, 0)
-        Me.ImportLabel.Size = New System.Drawing.Size(99, 41)
+        Me.ImportLabel.Margin = New System.Windows.Forms.Padding(17, 0, 3, 0)
+        Me.ImportLabel.Size = New System.Drawing.Size(1021, 41)
         Me.ImportLabel.TabIndex = 0
+        Me.ImportLabel.TextAlign = System.Drawing.ContentAlignment.BottomLeft
         Me.ImportLabel.Text = "Import"
         '
         'ShapeImportButton
@@ -73,13 +74,14 @@ Partial Class DataExchangeView
         '
         'ExportLabel
         '
-        Me.ExportLabel.AutoSize = True
-        Me.ExportLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 20.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.ExportLabel.Location = New System.Drawing.Point(3, 106)
+        Me.ExportLabel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ExportLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.ExportLabel.Location = New System.Drawing.Point(17, 106)
         Me.ExportLabel.Name = "ExportLabel"
-        Me.ExportLabel.Padding = New System.Windows.Forms.Padding(10, 10, 0, 0)
-        Me.ExportLabel.Size = New System.Drawing.Size(96, 41)
+        Me.ExportLabel.Margin = New System.Windows.Forms.Padding(17, 0, 3, 0)
+        Me.ExportLabel.Size = New System.Drawing.Size(1021, 41)
         Me.ExportLabel.TabIndex = 2
+        Me.ExportLabel.TextAlign = System.Drawing.ContentAlignment.BottomLeft
         Me.ExportLabel.Text = "Export"
         '
         'ExportView
