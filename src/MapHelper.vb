@@ -1787,10 +1787,10 @@ Public Class MapHelper
 
                             Dim distance As Double
 
-                            distance = GPSHelper.CalcDistance(mypwxml.PWXMLPoints(CInt(loop_point)).Longitude, _
-                                                              mypwxml.PWXMLPoints(CInt(loop_point)).Latitude, _
-                                                              mypwxml.PWXMLPoints(CInt(loop_point + 1)).Longitude, _
-                                                              mypwxml.PWXMLPoints(CInt(loop_point + 1)).Latitude, "")
+                            distance = GPSHelper.CalcDistance(mypwxml.PWXMLPoints(CInt(loop_point)).Latitude, _
+                                                              mypwxml.PWXMLPoints(CInt(loop_point)).Longitude, _
+                                                              mypwxml.PWXMLPoints(CInt(loop_point + 1)).Latitude, _
+                                                              mypwxml.PWXMLPoints(CInt(loop_point + 1)).Longitude, "")
 
                             ' With the filter on, a step longer than 50 in CalcDistance's units
                             ' fails the filter.

@@ -1,0 +1,48 @@
+''' <summary>
+''' One cell of a gridded zone map, in UTM metres: its outline, the grid square it came from and
+''' whether a sample point lies in it.
+''' </summary>
+Public Class ZonePolygon
+    Public points As New List(Of DoublePoint)
+    Public GridRef As Point
+    Public HasSamplePoint As Boolean
+    ''' <summary>
+    ''' Area in square metres, set by CalcSize.
+    ''' </summary>
+    Public Size As Double
+
+    Public Sub AddPoint(ByVal x As Double, ByVal y As Double)
+        points.Add(New DoublePoint(x, y))
+    End Sub
+
+    ''' <summary>
+    ''' Shoelace area of the outline, open or closed.
+    ''' </summary>
+    Public Sub CalcSize()
+        Dim sum As Double = 0
+        For i As Integer = 0 To points.Count - 1
+            Dim nextPoint As DoublePoint = points((i + 1) Mod points.Count)
+            sum += points(i).X * nextPoint.Y - nextPoint.X * points(i).Y
+        Next
+        Size = Math.Abs(sum) / 2
+    End Sub
+
+    Public Function InPoly(ByVal x As Double, ByVal y As Double) As Boolean
+        Return InRing(x, y, points.Select(Function(p) p.X).ToList(), points.Select(Function(p) p.Y).ToList())
+    End Function
+
+    ''' <summary>
+    ''' Even-odd ray test of a position against a ring of corners, open or closed.
+    ''' </summary>
+    Public Shared Function InRing(ByVal x As Double, ByVal y As Double, ByVal xs As IList(Of Double), ByVal ys As IList(Of Double)) As Boolean
+        Dim inside As Boolean = False
+        Dim j As Integer = xs.Count - 1
+        For i As Integer = 0 To xs.Count - 1
+            If (ys(i) > y) <> (ys(j) > y) AndAlso x < (xs(j) - xs(i)) * (y - ys(i)) / (ys(j) - ys(i)) + xs(i) Then
+                inside = Not inside
+            End If
+            j = i
+        Next
+        Return inside
+    End Function
+End Class
