@@ -39,7 +39,7 @@ Partial Public Class Snapshot
                 For i As Integer = 0 To samples.PWXMLPointValues.PointValuesCount - 1
                     Dim reading As PWXMLPointValueType = samples.PWXMLPointValues.PointValues(i)
                     canvas.DrawDot(reading.Point.Longitude, reading.Point.Latitude, colour, 4)
-                    If labelSamples AndAlso column >= 0 AndAlso column < reading.Values.Length Then canvas.DrawLabel(reading.Point.Longitude, reading.Point.Latitude, reading.Values(column).ToString(), 0)
+                    If labelSamples AndAlso column >= 0 AndAlso column < reading.Values.Length Then canvas.DrawLabel(reading.Point.Longitude, reading.Point.Latitude, reading.Values(column).ToString("0.##"), 0)
                 Next
             End If
             If title <> "" Then canvas.Surface.DrawString(title, New Font("Arial", 10, FontStyle.Bold), Brushes.Black, 5, 5)
@@ -78,9 +78,9 @@ Partial Public Class Snapshot
         Private ReadOnly Scale As Double
 
         Public Sub New(ByVal area As MapExtents, ByVal width As Integer, ByVal height As Integer)
-            ' 5% margin each side, and at least about 50 m, so a single point still has an area.
-            Dim padX As Double = Math.Max((area.MaxX - area.MinX) * 0.05, 0.0005)
-            Dim padY As Double = Math.Max((area.MaxY - area.MinY) * 0.05, 0.0005)
+            ' 5% margin each side; a single point gets about 50 m.
+            Dim padX As Double = If(area.MaxX > area.MinX, (area.MaxX - area.MinX) * 0.05, 0.0005)
+            Dim padY As Double = If(area.MaxY > area.MinY, (area.MaxY - area.MinY) * 0.05, 0.0005)
             Dim x0 As Double = MercatorX(area.MinX - padX), x1 As Double = MercatorX(area.MaxX + padX)
             Dim y0 As Double = MercatorY(area.MaxY + padY), y1 As Double = MercatorY(area.MinY - padY)
             Scale = Math.Min(width / (x1 - x0), height / (y1 - y0))
