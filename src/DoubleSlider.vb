@@ -31,9 +31,7 @@ Public Class DoubleSlider
         End Get
         Set(value As Double)
             MinimumValue = value
-            SelectedMinimum = SelectedMinimumValue
-            SelectedMaximum = SelectedMaximumValue
-            Invalidate()
+            KeepSelectionInRange()
         End Set
     End Property
 
@@ -43,11 +41,15 @@ Public Class DoubleSlider
         End Get
         Set(value As Double)
             MaximumValue = value
-            SelectedMinimum = SelectedMinimumValue
-            SelectedMaximum = SelectedMaximumValue
-            Invalidate()
+            KeepSelectionInRange()
         End Set
     End Property
+
+    Private Sub KeepSelectionInRange()
+        SelectedMinimum = SelectedMinimumValue
+        SelectedMaximum = SelectedMaximumValue
+        Invalidate()
+    End Sub
 
     ''' <summary>
     ''' Kept between Minimum and Maximum.

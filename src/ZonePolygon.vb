@@ -1,3 +1,5 @@
+Imports NetTopologySuite.Algorithm
+
 ''' <summary>
 ''' One cell of a gridded zone map, in UTM metres: its outline, the grid square it came from and
 ''' whether a sample point lies in it.
@@ -32,17 +34,12 @@ Public Class ZonePolygon
     End Function
 
     ''' <summary>
-    ''' Even-odd ray test of a position against a ring of corners, open or closed.
+    ''' Whether a position lies inside (or on the edge of) a ring of corners, open or closed.
     ''' </summary>
     Public Shared Function InRing(ByVal x As Double, ByVal y As Double, ByVal xs As IList(Of Double), ByVal ys As IList(Of Double)) As Boolean
-        Dim inside As Boolean = False
-        Dim j As Integer = xs.Count - 1
-        For i As Integer = 0 To xs.Count - 1
-            If (ys(i) > y) <> (ys(j) > y) AndAlso x < (xs(j) - xs(i)) * (y - ys(i)) / (ys(j) - ys(i)) + xs(i) Then
-                inside = Not inside
-            End If
-            j = i
-        Next
-        Return inside
+        If xs.Count < 3 Then Return False
+        Dim ring As List(Of NetTopologySuite.Geometries.Coordinate) = Enumerable.Range(0, xs.Count).Select(Function(i) New NetTopologySuite.Geometries.Coordinate(xs(i), ys(i))).ToList()
+        ring.Add(ring(0))
+        Return PointLocation.IsInRing(New NetTopologySuite.Geometries.Coordinate(x, y), ring.ToArray())
     End Function
 End Class
