@@ -11,7 +11,8 @@ Imports System.Xml.Serialization
 Namespace ReportingWS
 
     '''<summary>
-    ''' Proxy of the Reporting web service: a farm's fields and the pH report records of chosen fields.
+    ''' Proxy of the Reporting web service: a farm's fields and the pH and P, K, Mg report records of
+    ''' chosen fields.
     ''' Every reply carries err and its data.
     '''</summary>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.9032.0"),  _
@@ -53,6 +54,13 @@ Namespace ReportingWS
         Public Function GetFarmphReportRecords(ByVal apiKey As String, ByVal userGuid As String, ByVal fieldGuids As String()) As FarmpHReportListResponse
             Dim results() As Object = Me.Invoke("GetFarmphReportRecords", New Object() {apiKey, userGuid, fieldGuids})
             Return CType(results(0),FarmpHReportListResponse)
+        End Function
+
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/GetFarmPKReportRecords", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function GetFarmPKReportRecords(ByVal apiKey As String, ByVal userGuid As String, ByVal fieldGuids As String()) As FarmPKReportListResponse
+            Dim results() As Object = Me.Invoke("GetFarmPKReportRecords", New Object() {apiKey, userGuid, fieldGuids})
+            Return CType(results(0),FarmPKReportListResponse)
         End Function
 
     End Class
@@ -115,6 +123,21 @@ Namespace ReportingWS
 
         '''<remarks/>
         Public data As FarmpHReportDTO()
+    End Class
+
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.8.9032.0"),  _
+     System.SerializableAttribute(),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/")>  _
+    Partial Public Class FarmPKReportListResponse
+
+        '''<remarks/>
+        Public err As WebServiceHelperEnum
+
+        '''<remarks/>
+        Public data As FarmPKReportDTO()
     End Class
 
     '''<remarks/>
