@@ -39,10 +39,15 @@ Namespace WebTrack
                                                               End Function, saves:=True)
         End Function
 
+        ''' <summary>
+        ''' A customer already added under this external id is the one returned.
+        ''' </summary>
         <OperationContract(Action:="http://tempuri.org/AddCustomerUsingExternalId"), XmlSerializerFormat>
         Public Function AddCustomerUsingExternalId(apiKey As String, userGuid As String, customerName As String, externalId As String) As CustomerResponse
             Return store.Reply(Of CustomerResponse)(userGuid, Function(account, reply)
-                                                                  If customerName = "" OrElse AccountData.ExternalIdTaken(externalId, account.Customers.Select(Function(customer) customer.ExternalId)) Then Return Outcome.INVALID_REQUEST
+                                                                  If customerName = "" Then Return Outcome.INVALID_REQUEST
+                                                                  reply.data = account.Customers.FirstOrDefault(Function(customer) externalId <> "" AndAlso customer.ExternalId = externalId)
+                                                                  If reply.data IsNot Nothing Then Return Outcome.SUCCESS
                                                                   reply.data = New ViewCustomerDTO With {.CustomerId = store.NewId(), .CustomerGuid = Guid.NewGuid().ToString(), .CompanyName = customerName, .ExternalId = externalId}
                                                                   account.Customers.Add(reply.data)
                                                                   Return Outcome.SUCCESS
@@ -70,11 +75,16 @@ Namespace WebTrack
                                                           End Function, saves:=True)
         End Function
 
+        ''' <summary>
+        ''' A farm already added under this external id is the one returned.
+        ''' </summary>
         <OperationContract(Action:="http://tempuri.org/AddFarmUsingExternalId"), XmlSerializerFormat>
         Public Function AddFarmUsingExternalId(apiKey As String, userGuid As String, customerGuid As String, farmName As String, externalId As String) As FarmResponse
             Return store.Reply(Of FarmResponse)(userGuid, Function(account, reply)
                                                               If account.FindCustomer(customerGuid) Is Nothing Then Return Outcome.NOT_FOUND
-                                                              If farmName = "" OrElse AccountData.ExternalIdTaken(externalId, account.Farms.Select(Function(farm) farm.ExternalId)) Then Return Outcome.INVALID_REQUEST
+                                                              If farmName = "" Then Return Outcome.INVALID_REQUEST
+                                                              reply.data = account.Farms.FirstOrDefault(Function(farm) externalId <> "" AndAlso farm.ExternalId = externalId)?.Farm
+                                                              If reply.data IsNot Nothing Then Return Outcome.SUCCESS
                                                               reply.data = New ViewFarmDTO With {.FarmId = store.NewId(), .FarmGuid = Guid.NewGuid().ToString(), .FarmName = farmName, .AddressSameAsCustomer = True}
                                                               account.Farms.Add(New FarmRecord With {.CustomerGuid = customerGuid, .ExternalId = externalId, .Farm = reply.data})
                                                               Return Outcome.SUCCESS
@@ -99,11 +109,16 @@ Namespace WebTrack
                                                            End Function)
         End Function
 
+        ''' <summary>
+        ''' A field already added under this external id is the one returned.
+        ''' </summary>
         <OperationContract(Action:="http://tempuri.org/AddFieldUsingExternalId"), XmlSerializerFormat>
         Public Function AddFieldUsingExternalId(apiKey As String, userGuid As String, farmGuid As String, fieldName As String, externalId As String) As FieldResponse
             Return store.Reply(Of FieldResponse)(userGuid, Function(account, reply)
                                                                If account.FindFarm(farmGuid) Is Nothing Then Return Outcome.NOT_FOUND
-                                                               If fieldName = "" OrElse AccountData.ExternalIdTaken(externalId, account.Fields.Select(Function(field) field.Field.ExternalId)) Then Return Outcome.INVALID_REQUEST
+                                                               If fieldName = "" Then Return Outcome.INVALID_REQUEST
+                                                               reply.data = account.Fields.FirstOrDefault(Function(field) externalId <> "" AndAlso field.Field.ExternalId = externalId)?.Field
+                                                               If reply.data IsNot Nothing Then Return Outcome.SUCCESS
                                                                reply.data = New ViewFieldDTO With {.FieldGuid = Guid.NewGuid().ToString(), .ExternalId = externalId}
                                                                account.Fields.Add(New FieldRecord With {.FarmGuid = farmGuid, .Name = fieldName, .Field = reply.data})
                                                                Return Outcome.SUCCESS

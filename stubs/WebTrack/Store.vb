@@ -20,7 +20,7 @@ Namespace WebTrack
     ''' All stored data, one AccountData per account, and the ids handed out so far. The accounts
     ''' and the reference lists come from the stand-in's text files, not from the store.
     ''' </summary>
-    Public Class WebTrackStore
+    Partial Public Class WebTrackStore
         Public NextId As Long = 1
         Public AccountsData As New List(Of AccountData)
 
@@ -63,6 +63,8 @@ Namespace WebTrack
                         store.Crops.Add(New Crop_RecordDef With {.pkCropId = CLng(values(1)), .CropGuid = values(2), .CropName = values(3), .Variety = values(4), .Colour = values(5),
                                                                  .SeedPricePerKg = Single.Parse(values(6), Globalization.CultureInfo.InvariantCulture),
                                                                  .CropPricePerKg = Single.Parse(values(7), Globalization.CultureInfo.InvariantCulture)})
+                    Case "fertproduct", "organicproduct", "recommendationcrop"
+                        store.AddRecommendationData(values)
                 End Select
             Next
             Return store
@@ -181,7 +183,7 @@ Namespace WebTrack
     ''' <summary>
     ''' One account's records.
     ''' </summary>
-    Public Class AccountData
+    Partial Public Class AccountData
         Public UserGuid As String
         Public Customers As New List(Of ViewCustomerDTO)
         Public Farms As New List(Of FarmRecord)
@@ -218,13 +220,6 @@ Namespace WebTrack
 
         Public Function FindJob(jobListId As Long) As JobRecord
             Return Jobs.FirstOrDefault(Function(job) job.Job.JobListId = jobListId)
-        End Function
-
-        ''' <summary>
-        ''' True when an external id is given and some record already has it.
-        ''' </summary>
-        Public Shared Function ExternalIdTaken(externalId As String, externalIds As IEnumerable(Of String)) As Boolean
-            Return externalId <> "" AndAlso externalIds.Contains(externalId)
         End Function
     End Class
 
