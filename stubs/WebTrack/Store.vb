@@ -65,6 +65,10 @@ Namespace WebTrack
                                                                  .CropPricePerKg = Single.Parse(values(7), Globalization.CultureInfo.InvariantCulture)})
                     Case "fertproduct", "organicproduct", "recommendationcrop"
                         store.AddRecommendationData(values)
+                    Case "devicetype"
+                        store.DeviceTypes.Add(New BlackBoxWS.IdNameDTO With {.Id = CInt(values(1)), .Name = values(2)})
+                    Case "devicemodel"
+                        store.DeviceModels.Add(New BlackBoxWS.IdNameDTO With {.Id = CInt(values(1)), .Name = values(2)})
                 End Select
             Next
             Return store
