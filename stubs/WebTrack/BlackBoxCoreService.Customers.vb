@@ -39,7 +39,7 @@ Namespace WebTrack
             store.Run(userGuid, Function(account)
                                     list = account.FieldsOfFarm(farmGuid).Select(Function(field) New FieldDTO With {
                                         .Guid = field.Field.FieldGuid, .Name = field.Name, .Sync = account.SyncOf(field.Field.FieldGuid),
-                                        .SizeCustomer = field.Size.SizeCustomer, .SizeCropArea = field.Size.SizeCropArea}).ToArray()
+                                        .SizeCustomer = field.Size.SizeCustomer, .SizeCropArea = field.Size.SizeCropArea, .HasJobs = account.MapJobsOfField(field.Field.FieldGuid).Count > 0}).ToArray()
                                     Return Outcome.SUCCESS
                                 End Function)
             Return list
@@ -264,13 +264,14 @@ Namespace WebTrack
         End Sub
 
         ''' <summary>
-        ''' Removes the field with its cropping fields and their job records.
+        ''' Removes the field with its jobs, its cropping fields and their job records.
         ''' </summary>
         Public Sub RemoveField(field As FieldRecord)
             For Each cropping In CroppingFields.Where(Function(found) WebTrackStore.SameGuid(found.FieldGuid, field.Field.FieldGuid)).ToList()
                 Jobs.RemoveAll(Function(job) WebTrackStore.SameGuid(job.CroppingFieldGuid, cropping.CroppingField.CroppingFieldGuid))
                 CroppingFields.Remove(cropping)
             Next
+            MapJobs.RemoveAll(Function(job) WebTrackStore.SameGuid(job.FieldGuid, field.Field.FieldGuid))
             Fields.Remove(field)
             SetSync(field.Field.FieldGuid, 0)
         End Sub

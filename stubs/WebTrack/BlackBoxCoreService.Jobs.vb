@@ -128,6 +128,33 @@ Namespace WebTrack
                                        End Function, saves:=True) = Outcome.SUCCESS
         End Function
 
+        <OperationContract(Action:="http://tempuri.org/GetNumJobsForThisCustomer"), XmlSerializerFormat>
+        Public Function GetNumJobsForThisCustomer(apiKey As String, userGuid As String, customerGuid As String) As Integer
+            Return CountJobs(userGuid, Function(account) account.FieldsOfCustomer(customerGuid))
+        End Function
+
+        <OperationContract(Action:="http://tempuri.org/GetNumJobsForThisFarm"), XmlSerializerFormat>
+        Public Function GetNumJobsForThisFarm(apiKey As String, userGuid As String, farmGuid As String) As Integer
+            Return CountJobs(userGuid, Function(account) account.FieldsOfFarm(farmGuid))
+        End Function
+
+        <OperationContract(Action:="http://tempuri.org/GetNumJobsForThisField"), XmlSerializerFormat>
+        Public Function GetNumJobsForThisField(apiKey As String, userGuid As String, fieldGuid As String) As Integer
+            Return CountJobs(userGuid, Function(account) account.Fields.Where(Function(field) WebTrackStore.SameGuid(field.Field.FieldGuid, fieldGuid)).ToList())
+        End Function
+
+        ''' <summary>
+        ''' The number of jobs of the fields.
+        ''' </summary>
+        Private Function CountJobs(userGuid As String, fieldsOf As Func(Of AccountData, List(Of FieldRecord))) As Integer
+            Dim count As Integer = 0
+            store.Run(userGuid, Function(account)
+                                    count = fieldsOf(account).Sum(Function(field) account.MapJobsOfField(field.Field.FieldGuid).Count)
+                                    Return Outcome.SUCCESS
+                                End Function)
+            Return count
+        End Function
+
 #End Region
 
 #Region "Files and inbox"
