@@ -318,13 +318,18 @@ Namespace Patchwork.Libraries.PWXML.Win32
         End Sub
 
         ''' <summary>
-        ''' The boundary ring becomes the one zone of a zone map.
+        ''' The boundary ring becomes the one zone of a zone map, closed: its first point is
+        ''' repeated at the end when the boundary left the ring open.
         ''' </summary>
         Public Sub ConvertThisBoundaryJobToZoneJob()
             Dim zone As Integer = AddNewZonePolygon()
             For i As Integer = 0 To PWXMLPointCount - 1
                 AddPointToZonePolygonAsLatLng(zone, PWXMLPoints(i).Longitude, PWXMLPoints(i).Latitude)
             Next
+            Dim last As Integer = PWXMLPointCount - 1
+            If last > 0 AndAlso (PWXMLPoints(0).Longitude <> PWXMLPoints(last).Longitude OrElse PWXMLPoints(0).Latitude <> PWXMLPoints(last).Latitude) Then
+                AddPointToZonePolygonAsLatLng(zone, PWXMLPoints(0).Longitude, PWXMLPoints(0).Latitude)
+            End If
             PWXMLPoints = {}
             PWXMLPointCount = 0
             PWXMLHeader.OptypeId = 6
