@@ -2077,10 +2077,10 @@ Public Class MapHelper
 
                             Dim distance As Double
 
-                            distance = GPSHelper.CalcDistance(mypwxml.PWXMLPoints(CInt(loop_point)).Longitude, _
-                                                              mypwxml.PWXMLPoints(CInt(loop_point)).Latitude, _
-                                                              mypwxml.PWXMLPoints(CInt(loop_point + 1)).Longitude, _
-                                                              mypwxml.PWXMLPoints(CInt(loop_point + 1)).Latitude, "")
+                            distance = GPSHelper.CalcDistance(mypwxml.PWXMLPoints(CInt(loop_point)).Latitude, _
+                                                              mypwxml.PWXMLPoints(CInt(loop_point)).Longitude, _
+                                                              mypwxml.PWXMLPoints(CInt(loop_point + 1)).Latitude, _
+                                                              mypwxml.PWXMLPoints(CInt(loop_point + 1)).Longitude, "")
 
                             If distance > 50 Then PassesCurrentFilter = False
 
@@ -2333,7 +2333,7 @@ Public Class MapHelper
                                 If FilterMapByDistance = True Then
                                     Dim distance As Double
                                     ' Only the distance filter applies here.
-                                    distance = GPSHelper.CalcDistance(prevxpos, prevypos, easting, northing, "")
+                                    distance = GPSHelper.CalcDistance(prevypos, prevxpos, northing, easting, "")
                                     If distance > 50 Then PassesCurrentFilter = False
                                 End If
 
@@ -2608,7 +2608,7 @@ Public Class MapHelper
                             Dim PassesCurrentFilter As Boolean = True
                             If FilterMapByDistance = True Then
                                 Dim distance As Double
-                                distance = GPSHelper.CalcDistance(prevxpos, prevypos, easting, northing, "")
+                                distance = GPSHelper.CalcDistance(prevypos, prevxpos, northing, easting, "")
                                 If distance > 50 Then PassesCurrentFilter = False
                             End If
 
