@@ -8,7 +8,6 @@ Imports System.Windows.Forms
 Public Class DevicesTests
 
     Public Sub New(webTrack As WebTrackFixture)
-        EndPoints.GetBlackBoxService().Url = EndPoints.GetBlackBoxCoreService().Url.Replace("BlackBoxCore.asmx", "BlackBox.asmx")
         webTrack.SignIn()
     End Sub
 

@@ -37,6 +37,7 @@ Public Class WebTrackFixture
         EndPoints.GetRecordingService().Url = baseUrl & "Recording.asmx"
         EndPoints.GetReportingService().Url = baseUrl & "Reporting.asmx"
         EndPoints.GetBlackBoxCoreService().Url = baseUrl & "BlackBoxCore.asmx"
+        EndPoints.GetBlackBoxService().Url = baseUrl & "BlackBox.asmx"
     End Sub
 
     ''' <summary>
