@@ -1,0 +1,190 @@
+Imports System.Diagnostics
+Imports System.IO
+Imports System.Windows.Forms
+Imports Patchwork.Libraries.PWXML.Win32
+
+''' <summary>
+''' The report and sampling forms driven through their callers' buttons against the WebTrack
+''' stand-in, on a customer, farm and field of each test's own with a 300 m square boundary. A modal
+''' dialog the code opens is answered by WhenShown, from a timer that runs in the dialog's own loop;
+''' what it sees is checked once the dialog has closed.
+''' </summary>
+<Collection("WebTrack")>
+Public Class ReportAndSamplingFormsTests
+
+    Private ReadOnly field As Field
+
+    Public Sub New(webTrack As WebTrackFixture)
+        FileHelper.DataFolder = Path.Combine(Path.GetTempPath(), "ReportAndSamplingFormsTest" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
+        SetupProgramDirectories()
+        webTrack.SignIn()
+
+        Dim customerGuid As String = CustomerInfoWS.AddCustomerWithExternalId("Sampling Test " & Guid.NewGuid().ToString("N"), "").data.CustomerGuid
+        Dim farmGuid As String = FarmInfoWS.AddFarmWithExternalId(customerGuid, "Home Farm", "").data.FarmGuid
+        Dim fieldGuid As String = FieldInfoWS.AddFieldWithExternalId(farmGuid, "North Field", "").data.FieldGuid
+        BBCoreWSHelper.UpdateListOfCustomersFaster()
+        BBCoreWSHelper.UpdateListOfFarmsFaster(customerGuid)
+        BBCoreWSHelper.UpdateListOfFieldsFaster(customerGuid, farmGuid)
+        field = CustomerData.GetFieldFromGuid(customerGuid, farmGuid, fieldGuid)
+        CustomerStore.SetState(New CustomerAction(CustomerActionType.UPDATE_SELECTED_FIELD,
+                                                  New CustomerPayload(CustomerData.GetCustomerFromGuid(customerGuid), CustomerData.GetFarmFromGuid(customerGuid, farmGuid), field)))
+
+        ' The field's local boundary, as the map keeps it once the field is opened.
+        Dim boundary As New PWXML
+        boundary.PWXMLHeader.OptypeId = 0
+        boundary.PWXMLHeader.OpTypeName = "Boundary"
+        Dim corners As Double(,) = {{-1.0, 52.0}, {-0.9956, 52.0}, {-0.9956, 52.0027}, {-1.0, 52.0027}}
+        For i = 0 To 3
+            boundary.AddPointToJob(corners(i, 0), corners(i, 1), 0, 0, 0, 0, 0, 0, "")
+        Next
+        boundary.WriteXMLDataToDisk(FileHelper.LocalStorage & fieldGuid & ".bnd", "BBCore", True, "WT3")
+
+        ' As the program's start does for the mapping features.
+        ColorRanges.ColorRangeList.Clear()
+        ColorRanges.BuildPRange()
+        ColorRanges.BuildKRange()
+        ColorRanges.BuildMgRange()
+        ColorRanges.BuildpHRange()
+        ColorRanges.SaveColorRanges("colors.txt")
+        BBCoreWSHelper.GetListOfLimeProducts()
+        BBCoreWSHelper.GetListOfFertProducts()
+        BBCoreWSHelper.GetListOfOrganicProducts()
+        BBCoreWSHelper.GetListOfCrops()
+    End Sub
+
+    Private Shared Function Find(Of T As Control)(form As Control, name As String) As T
+        Return CType(form.Controls.Find(name, True).Single(), T)
+    End Function
+
+    ''' <summary>
+    ''' Runs answer on the next T shown, from a timer on this thread; it fires inside the modal loop
+    ''' of the ShowDialog that shows it.
+    ''' </summary>
+    Private Shared Sub WhenShown(Of T As Form)(answer As Action(Of T))
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   Dim shown As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(form) form.Visible)
+                                   If shown Is Nothing Then Return
+                                   timer.Dispose()
+                                   answer(shown)
+                               End Sub
+        timer.Start()
+    End Sub
+
+    Private Shared Function PdfText(filename As String) As String
+        Using pdftotext As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & filename & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Return pdftotext.StandardOutput.ReadToEnd()
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' A 100 m grid plan over the field through frmBuildPlanFromField; returns it as the plan list
+    ''' holds it.
+    ''' </summary>
+    Private Function BuildPlan() As SamplePlan
+        Using form As New frmBuildPlanFromField
+            form.Show()
+            Find(Of TextBox)(form, "txtGridSize").Text = "100"
+            Find(Of Button)(form, "btnBuild").PerformClick()
+        End Using
+        BBCoreWSHelper.GetListOfSamplePlans(field.Guid)
+        Return CustomerData.SamplePlans.Single()
+    End Function
+
+    <Fact>
+    Public Sub PlanBuiltFromTheFieldTakesItspHResultsAndShowsThepHReport()
+        Using form As New frmEnterpHResults
+            form.Show()
+            WhenShown(Of frmBuildPlanFromField)(Sub(dialog)
+                                                    Find(Of TextBox)(dialog, "txtGridSize").Text = "100"
+                                                    Find(Of Button)(dialog, "btnBuild").PerformClick()
+                                                End Sub)
+            Find(Of Button)(form, "btnNew").PerformClick()
+
+            ' Nine 100 m cells' centres lie inside the 300 m square.
+            Dim drpSamplePlan As ComboBox = Find(Of ComboBox)(form, "drpSamplePlan")
+            Dim plan As SamplePlan = drpSamplePlan.Items.Cast(Of SamplePlan)().Single()
+            Assert.Equal(9, plan.NumSamples)
+            drpSamplePlan.SelectedIndex = 0
+            Dim grid As DataGridView = Find(Of DataGridView)(form, "gridResults")
+            Assert.Equal(9, grid.Rows.Count)
+            For i = 0 To grid.Rows.Count - 1
+                grid.Rows(i).Cells(1).Value = (5.6 + i * 0.1).ToString()
+            Next
+            ' Entry 0 is no lime: the pH map alone, on the report without lime.
+            Find(Of ComboBox)(form, "drpLimeProduct").SelectedIndex = 0
+            Dim reportedMap As String = Nothing
+            WhenShown(Of frmSingleReportNoLime)(Sub(report)
+                                                    reportedMap = report.phFilename
+                                                    report.Close()
+                                                End Sub)
+            Find(Of Button)(form, "btnProcess").PerformClick()
+            Assert.True(File.Exists(reportedMap))
+        End Using
+
+        BBCoreWSHelper.GetListOfPHSummaryRecordsForField(field.Guid)
+        Dim record As ReportpHHistoryRecord = ReportHistoryHelper.ReportpHList.Single()
+        Assert.Equal(5.6, record.MinpH, 3)
+        Assert.Equal(6.4, record.MaxpH, 3)
+        Assert.NotEqual("", BBCoreWSHelper.GetFilenameForJob(record.phJobId))
+    End Sub
+
+    <Fact>
+    Public Sub SummaryReportListsTheFarmsRecordsOfThePeriodInAPdf()
+        Dim plan As SamplePlan = BuildPlan()
+        BBCoreWSHelper.AddPHSummaryRecord(plan.JobId, "", "", 9.0, Today, "Summary Lime", 6.5, 5.5, 6.5, 6.0, 2500, "", 1250)
+        BBCoreWSHelper.AddPKMgSummaryRecord(plan.JobId, "", "", "", "", "", 9.0, Today.AddYears(-2), "Old TSP", 10, 30, 20, 100, 0, 0, 0, "", "P")
+
+        Using form As New frmPKSummaryReportSelectPeriod
+            form.Show()
+            Find(Of ComboBox)(form, "drpSamplePlan").SelectedIndex = 3
+            WhenShown(Of frmPKSummaryReport)(Sub(report) report.Close())
+            Find(Of Button)(form, "btnShowReport").PerformClick()
+        End Using
+
+        ' Last Year holds the pH record (lime 2500 + 1250 kg) and not the two-year-old P record.
+        Dim text As String = PdfText(FileHelper.TempFolder & "SummaryReport.pdf")
+        Assert.Contains("Summary Lime", text)
+        Assert.Contains("3.75", text)
+        Assert.DoesNotContain("Old TSP", text)
+    End Sub
+
+    <Fact>
+    Public Sub LimeProductEditedThroughEditProductIsKeptOnTheServer()
+        Dim name As String = "Test Lime " & Guid.NewGuid().ToString("N")
+        BBCoreWSHelper.AddLimeProduct(name, 0.5, 6.5, 0, 5, New List(Of LimeProductsRange))
+        BBCoreWSHelper.GetListOfLimeProducts()
+
+        Using form As New frmLimeProducts
+            form.Show()
+            Find(Of ListBox)(form, "lstProducts").SelectedIndex = LimeProducts.LimeProductList.FindIndex(Function(listed) listed.Name = name)
+            Dim shownName As String = Nothing
+            Dim shownTargetpH As Decimal
+            WhenShown(Of frmEditProduct)(Sub(dialog)
+                                             shownName = Find(Of TextBox)(dialog, "txtName").Text
+                                             shownTargetpH = Find(Of NumericUpDown)(dialog, "numTargetpH").Value
+                                             Find(Of TextBox)(dialog, "txtName").Text = name & " edited"
+                                             Find(Of NumericUpDown)(dialog, "numTargetpH").Value = 6.8D
+                                             Find(Of RadioButton)(dialog, "radRanges").Checked = True
+                                             Dim ranges As DataGridView = Find(Of DataGridView)(dialog, "gridRanges")
+                                             ranges.Rows.Add("6.5", "14", "0", "#00FF00")
+                                             ranges.Rows.Add("5.5", "6.5", "2.5", "#FF0000")
+                                             Find(Of CheckBox)(dialog, "chkCustomColours").Checked = True
+                                             Find(Of Button)(dialog, "btnOK").PerformClick()
+                                         End Sub)
+            Find(Of Button)(form, "btnEdit").PerformClick()
+            Assert.Equal(name, shownName)
+            Assert.Equal(6.5D, shownTargetpH)
+        End Using
+
+        BBCoreWSHelper.GetListOfLimeProducts()
+        Dim product As LimeProduct = LimeProducts.LimeProductList.Single(Function(found) found.Name = name & " edited")
+        Assert.Equal(6.8F, product.TargetPh)
+        Assert.Equal(1S, product.RangeMethod)
+        Assert.True(product.CustomColours)
+        Assert.Equal(2, product.RangeList.Count)
+        Assert.Equal(2.5, product.RangeList(1).Rate)
+        Assert.Equal("#FF0000", product.RangeList(1).Colour)
+    End Sub
+
+End Class
