@@ -1,0 +1,72 @@
+Imports System.IO
+Imports System.Windows.Forms
+
+''' <summary>
+''' The sign-in forms driven through their own buttons against the WebTrack stand-in. Each form is
+''' shown non-modally, so no test waits on a dialog; the data folder is a new temp folder.
+''' </summary>
+<Collection("WebTrack")>
+Public Class SignInFormsTests
+
+    Public Sub New(webTrack As WebTrackFixture)
+        FileHelper.DataFolder = Path.Combine(Path.GetTempPath(), "SignInFormsTest" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
+        GeneralSettingsHelper.GeneralSettingsFilename = FileHelper.DataFolder & "GeneralSettings.set"
+        SetupProgramDirectories()
+        Users.UserList.Clear()
+        BlackBoxCore.Settings.username = ""
+        BlackBoxCore.Settings.password = ""
+    End Sub
+
+    ''' <summary>
+    ''' A control of the form by its designer name (the designer's fields are Friend).
+    ''' </summary>
+    Friend Shared Function Find(Of T As Control)(form As Form, name As String) As T
+        Return CType(form.Controls.Find(name, True).Single(), T)
+    End Function
+
+    <Fact>
+    Public Sub AddUserRefusesAWrongPasswordThenSignsInAndSavesTheUser()
+        Using form As New frmAddUser With {.FirstSetup = True}
+            form.Show()
+            Find(Of TextBox)(form, "txtUsername").Text = WebTrackFixture.Username
+            Find(Of TextBox)(form, "txtFriendlyName").Text = "Demo farm"
+            Find(Of TextBox)(form, "txtPassword").Text = "not the password"
+            Find(Of Button)(form, "OK_Button").PerformClick()
+
+            Assert.True(form.Visible)
+            Assert.True(Find(Of Label)(form, "ErrorLabel").Visible)
+            Assert.Equal("", BBCoreWSHelper.UserGuid)
+            Assert.False(BlackBoxCore.Settings.ReadSettings())
+
+            Find(Of TextBox)(form, "txtPassword").Text = WebTrackFixture.Password
+            Find(Of Button)(form, "OK_Button").PerformClick()
+            Assert.Equal(DialogResult.OK, form.DialogResult)
+            Assert.NotEqual("", BBCoreWSHelper.UserGuid)
+        End Using
+
+        ' Read back as the program reads them at start.
+        BlackBoxCore.Settings.username = ""
+        Assert.True(BlackBoxCore.Settings.ReadSettings())
+        Assert.Equal(WebTrackFixture.Password, BlackBoxCore.Settings.password)
+        Assert.Equal("Demo farm", Users.UserList(Users.FindUserIndexByUserName(WebTrackFixture.Username)).Name)
+    End Sub
+
+    <Fact>
+    Public Sub ChangePasswordSavesTheNewPasswordThatLoginSignsInWith()
+        BlackBoxCore.Settings.username = WebTrackFixture.Username
+        BlackBoxCore.Settings.password = "an old password"
+        BlackBoxCore.Settings.WriteSettings()
+
+        Using form As New frmChangePassword With {.username = WebTrackFixture.Username}
+            form.Show()
+            Find(Of TextBox)(form, "txtPassword").Text = WebTrackFixture.Password
+            Find(Of Button)(form, "OK_Button").PerformClick()
+        End Using
+
+        BlackBoxCore.Settings.password = ""
+        Assert.True(BlackBoxCore.Settings.ReadSettings())
+        Assert.Equal(WebTrackFixture.Password, BlackBoxCore.Settings.password)
+        Assert.NotEqual("", BBCoreWSHelper.Login())
+    End Sub
+
+End Class
