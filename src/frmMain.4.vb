@@ -538,7 +538,8 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub toolJobMoveAllJobs_Click(sender As Object, e As EventArgs) Handles toolJobMoveAllJobs.Click
-        frmMoveJobs.ShowDialog()
+        frmMoveListOfJobs.ListOfJobGuids = (From row As DataGridViewRow In grdJobs.Rows Select CStr(row.Cells(6).Value)).ToList()
+        frmMoveListOfJobs.ShowDialog()
         ' Jobs may have moved to another field, so the overlay is cleared and the list is reloaded
         ' from the server.
         MapHelper.ClearSingleJobOverlay()
