@@ -69,4 +69,29 @@ Public Class SignInFormsTests
         Assert.NotEqual("", BBCoreWSHelper.Login())
     End Sub
 
+    <Fact>
+    Public Sub SettingsSignsInAsTheSavedUserAndLeftWithNoUserClearsTheLogin()
+        Users.UserList.Add(New Users.User With {.Username = "someone else", .Name = "Other"})
+        Users.UserList.Add(New Users.User With {.Username = WebTrackFixture.Username, .Name = "Demo"})
+        BlackBoxCore.Settings.username = WebTrackFixture.Username
+        BlackBoxCore.Settings.password = WebTrackFixture.Password
+        BBCoreWSHelper.UserGuid = ""
+
+        Using form As New frmSettings
+            form.Show()
+            Assert.Equal(1, Find(Of ListBox)(form, "lstUsers").SelectedIndex)
+            Find(Of Button)(form, "OK_Button").PerformClick()
+        End Using
+        Assert.NotEqual("", BBCoreWSHelper.UserGuid)
+
+        Users.UserList.Clear()
+        Using form As New frmSettings
+            form.Show()
+            Find(Of Button)(form, "OK_Button").PerformClick()
+        End Using
+        Assert.Equal("", BlackBoxCore.Settings.username)
+        Assert.Equal("", BlackBoxCore.Settings.password)
+        Assert.False(BlackBoxCore.Settings.ReadSettings())
+    End Sub
+
 End Class
