@@ -314,4 +314,11 @@ Partial Public Class BBCoreWSHelper
 
 #End Region
 
+    ''' <summary>
+    ''' Renames the job's layer, as the job grid shows it. True when the server has stored it.
+    ''' </summary>
+    Public Shared Function EditJobLayerName(ByVal jobGuid As String, ByVal layerName As String) As Boolean
+        Return EndPoints.GetBlackBoxCoreService().EditJobLayerName(APIKey, UserGuidCheck().ToString(), jobGuid, layerName)
+    End Function
+
 End Class

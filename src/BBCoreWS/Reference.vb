@@ -296,6 +296,13 @@ Namespace BBCoreWS
         End Function
 
         '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/EditJobLayerName", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function EditJobLayerName(ByVal apiKey As String, ByVal userGuid As String, ByVal jobGuid As String, ByVal layerName As String) As Boolean
+            Dim results() As Object = Me.Invoke("EditJobLayerName", New Object() {apiKey, userGuid, jobGuid, layerName})
+            Return CType(results(0),Boolean)
+        End Function
+
+        '''<remarks/>
         <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/GetFilenameForJob", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
         Public Function GetFilenameForJob(ByVal apiKey As String, ByVal userGuid As String, ByVal jobId As Long) As String
             Dim results() As Object = Me.Invoke("GetFilenameForJob", New Object() {apiKey, userGuid, jobId})
