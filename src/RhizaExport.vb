@@ -30,7 +30,7 @@ Public Class RhizaExport
 
         If state.getSelectedType().Equals(CustomerSelectedType.FIELD) Then
             ' Guid.Parse throws if the selected field's Guid is not a valid GUID.
-            Dim foundField As DBField = FieldInfoWS.GetFieldByGUID(Guid.Parse(state.selectedField.Guid))
+            Dim foundField As RecordingWS.DBField = FieldInfoWS.GetFieldByGUID(Guid.Parse(state.selectedField.Guid))
             ' A field with no ExternalId cannot be exported, so the list and the Next button stay
             ' hidden.
             If foundField.ExternalId = "" Then
