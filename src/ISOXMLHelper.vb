@@ -71,7 +71,9 @@ Public Class ISOXMLHelper
             tasks.Add(task)
         Next
         taskData.Add(tasks)
-        taskData.Save(Path.Combine(taskDataFolder, "TASKDATA.XML"))
+        Using writer As New StreamWriter(Path.Combine(taskDataFolder, "TASKDATA.XML"), False, New Text.UTF8Encoding(False))
+            taskData.Save(writer)
+        End Using
 
         If zipAtEnd Then
             Dim zipFilename As String = Path.Combine(outputFolder, FileHelper.SanitizeFileName(farmName, " ") & ".zip")
@@ -93,7 +95,7 @@ Public Class ISOXMLHelper
             field.Add(New XElement("PLN", New XAttribute("A", 1), New XAttribute("C", areaM2),
                                    New XElement("LSG", New XAttribute("A", 1),
                                                 From point In boundary.PWXMLPoints.Take(boundary.PWXMLPointCount)
-                                                Select New XElement("PNT", New XAttribute("A", 2), New XAttribute("C", point.Latitude), New XAttribute("D", point.Longitude)))))
+                                                Select New XElement("PNT", New XAttribute("A", 2), New XAttribute("C", DecimalText(point.Latitude)), New XAttribute("D", DecimalText(point.Longitude))))))
         End If
         Return field
     End Function
@@ -124,7 +126,8 @@ Public Class ISOXMLHelper
 
         Dim Zone = Function(code As Integer, rate As Double) New XElement("TZN", New XAttribute("A", code), New XAttribute("B", rate.ToString()),
                                                                         New XElement("PDV", New XAttribute("A", RateDDI), New XAttribute("B", CLng(rate * rateFactor)), New XAttribute("C", productId)))
-        Dim grid As New XElement("GRD", New XAttribute("A", header.MinY), New XAttribute("B", header.MinX), New XAttribute("C", cellNorth), New XAttribute("D", cellEast),
+        Dim grid As New XElement("GRD", New XAttribute("A", DecimalText(header.MinY)), New XAttribute("B", DecimalText(header.MinX)),
+                                 New XAttribute("C", DecimalText(cellNorth)), New XAttribute("D", DecimalText(cellEast)),
                                  New XAttribute("E", columns), New XAttribute("F", rows), New XAttribute("G", gridName))
         Using writer As New BinaryWriter(File.Create(gridFilename))
             If gridType = 1 Then
@@ -149,6 +152,13 @@ Public Class ISOXMLHelper
         grid.Add(New XAttribute("H", New FileInfo(gridFilename).Length), New XAttribute("I", gridType))
         task.Add(grid)
     End Sub
+
+    ''' <summary>
+    ''' Degrees as the task data's decimals hold them: nine places at most, never an exponent.
+    ''' </summary>
+    Private Shared Function DecimalText(ByVal value As Double) As String
+        Return value.ToString("0.#########", Globalization.CultureInfo.InvariantCulture)
+    End Function
 
     Private Shared Function ClosedRing(ByVal points As IEnumerable(Of PWXMLPolyPointType)) As Coordinate()
         Dim ring As List(Of Coordinate) = points.Select(Function(p) New Coordinate(p.Longitude, p.Latitude)).ToList()
