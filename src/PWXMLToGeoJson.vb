@@ -65,7 +65,9 @@ Public Class PWXMLToGeoJson
     Private Shared Function Polygon(ByVal corners As IEnumerable(Of Double())) As JObject
         Dim ring As New JArray(corners.Select(Function(c) New JArray(c(0), c(1))))
         If ring.Count > 0 AndAlso Not JToken.DeepEquals(ring.First, ring.Last) Then ring.Add(ring.First.DeepClone())
-        Return New JObject From {{"type", "Polygon"}, {"coordinates", New JArray(ring)}}
+        Dim rings As New JArray
+        rings.Add(ring)
+        Return New JObject From {{"type", "Polygon"}, {"coordinates", rings}}
     End Function
 
     Private Shared Function Values(ByVal names() As String, ByVal numbers() As Double) As JObject
