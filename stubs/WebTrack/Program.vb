@@ -23,6 +23,7 @@ Namespace WebTrack
             Host(New ReportingService(store), New Uri(baseAddress, "Reporting.asmx"))
             Host(New BlackBoxCoreService(store), New Uri(baseAddress, "BlackBoxCore.asmx"))
             Host(New BlackBoxService(store), New Uri(baseAddress, "BlackBox.asmx"))
+            Host(New DataExchangeImportExportService(store), New Uri(baseAddress, "DataExchangeImportExport.asmx"))
 
             Console.WriteLine("WebTrack stand-in ready at " & baseAddress.ToString() & ", data in " & Path.GetFullPath(dataFolder))
             Threading.Thread.Sleep(Threading.Timeout.Infinite)
