@@ -24,7 +24,6 @@ Public Class ImportExportTests
 
     Public Sub New(webTrack As WebTrackFixture)
         webTrack.SignIn()
-        EndPoints.GetDataExchangeService().Url = EndPoints.GetRecordingService().Url.Replace("Recording.asmx", "DataExchangeImportExport.asmx")
         FileHelper.DataFolder = Path.Combine(Path.GetTempPath(), "ImportExportTest" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
         SetupProgramDirectories()
         work = FileHelper.DataFolder

@@ -38,6 +38,7 @@ Public Class WebTrackFixture
         EndPoints.GetReportingService().Url = baseUrl & "Reporting.asmx"
         EndPoints.GetBlackBoxCoreService().Url = baseUrl & "BlackBoxCore.asmx"
         EndPoints.GetBlackBoxService().Url = baseUrl & "BlackBox.asmx"
+        EndPoints.GetDataExchangeService().Url = baseUrl & "DataExchangeImportExport.asmx"
     End Sub
 
     ''' <summary>

@@ -10,9 +10,10 @@ Namespace Patchwork.Libraries.PWXML.Win32
     ''' </summary>
     Public Class PWXMLHeaderType
         Public CustomerId As String
-        Public CustomerName As String
+        ''' <summary>A property, as callers write CustomerName() = ...</summary>
+        Public Property CustomerName As String
         Public FarmId As String
-        Public FarmName As String
+        Public Property FarmName As String
         Public FieldId As String
         Public FieldName As String
         Public PartFieldId As String
