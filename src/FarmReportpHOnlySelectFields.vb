@@ -207,7 +207,7 @@ Public Class FarmReportpHOnlySelectFields
         Dim posCounter As Short = 0
         frmStatus.SetProgressValue(posCounter)
 
-        For Each chr In summaryRecords
+        For Each chr As ReportingWS.FarmpHReportDTO In summaryRecords
             With chr
 
                 WebSync.CheckLocalFileAndDownload(.FieldBoundaryFilename, False) : posCounter = frmStatus.SetProgressValue(posCounter)
@@ -223,7 +223,7 @@ Public Class FarmReportpHOnlySelectFields
     End Sub
 
     Private Sub CalculateMinMaxOfLimeMaps(ByRef summaryRecords As BlackBoxCore.ReportingWS.FarmpHReportDTO(), template As FarmReportpHOnlyTemplate)
-        For Each chr In summaryRecords
+        For Each chr As ReportingWS.FarmpHReportDTO In summaryRecords
             With chr
                 If template.Year1 Then Call CalculateMinMaxOfMap(.pH.VRTYear1.Filename, .pH.VRTYear1)
                 If template.Year2 Then Call CalculateMinMaxOfMap(.pH.VRTYear2.Filename, .pH.VRTYear2)
