@@ -187,4 +187,75 @@ Public Class ReportAndSamplingFormsTests
         Assert.Equal("#FF0000", product.RangeList(1).Colour)
     End Sub
 
+    <Fact>
+    Public Sub DetailReportShowsTheFieldsNewestpHRecordInAPdf()
+        Dim limeName As String = "Lime " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        BBCoreWSHelper.AddLimeProduct(limeName, 0.5, 6.5, 0, 5, New List(Of LimeProductsRange))
+        BBCoreWSHelper.GetListOfLimeProducts()
+        BuildPlan()
+        Using form As New frmEnterpHResults
+            form.Show()
+            Find(Of ComboBox)(form, "drpSamplePlan").SelectedIndex = 0
+            Dim grid As DataGridView = Find(Of DataGridView)(form, "gridResults")
+            For i = 0 To grid.Rows.Count - 1
+                grid.Rows(i).Cells(1).Value = (5.6 + i * 0.1).ToString()
+            Next
+            Find(Of ComboBox)(form, "drpLimeProduct").SelectedIndex = LimeProducts.LimeProductList.FindIndex(Function(listed) listed.Name = limeName)
+            WhenShown(Of frmSingleReport)(Sub(report) report.Close())
+            Find(Of Button)(form, "btnProcess").PerformClick()
+        End Using
+
+        Using form As New FarmpHDetailReportDialog
+            form.Init(New GMap.NET.PointLatLng(52.001, -0.998), 15)
+            form.Show()
+            Find(Of Button)(form, "SelectAllButton").PerformClick()
+            WhenShown(Of PDFViewer)(Sub(viewer) viewer.Close())
+            Find(Of Button)(form, "RunReportButton").PerformClick()
+        End Using
+
+        Dim text As String = PdfText(FileHelper.TempFolder & "FarmDetailReport.pdf")
+        Assert.Contains("North Field", text)
+        Assert.Contains(limeName, text)
+        Assert.Contains("Lime Map Year 1", text)
+        Assert.Contains("6.4", text)
+    End Sub
+
+    <Fact>
+    Public Sub RecommendationRunBuildsTheVRTsOfTheYearsChosen()
+        BuildPlan()
+        Dim reportedVRT As String = Nothing
+        Using form As New frmEnterPKResults
+            form.Show()
+            Find(Of ComboBox)(form, "drpSamplePlan").SelectedIndex = 0
+            Dim grid As DataGridView = Find(Of DataGridView)(form, "gridResults")
+            For i = 0 To grid.Rows.Count - 1
+                grid.Rows(i).Cells(1).Value = (8 + i).ToString()
+                grid.Rows(i).Cells(2).Value = (90 + i * 10).ToString()
+                grid.Rows(i).Cells(3).Value = (40 + i * 5).ToString()
+                grid.Rows(i).Cells(4).Value = "6.0"
+            Next
+            ' Years 1 and 2 of the first crop, with no manure; TSP, MOP and CalMag.
+            WhenShown(Of frmBuildRecommendation)(Sub(dialog)
+                                                     Find(Of CheckBox)(dialog, "chkYear2").Checked = True
+                                                     Find(Of ComboBox)(dialog, "drpKProduct").SelectedIndex = 1
+                                                     Find(Of ComboBox)(dialog, "drpMgProduct").SelectedIndex = 2
+                                                     Find(Of Button)(dialog, "btnOK").PerformClick()
+                                                 End Sub)
+            WhenShown(Of frmPKReportFull)(Sub(report)
+                                              reportedVRT = report.PVRT2Filename
+                                              report.Close()
+                                          End Sub)
+            Find(Of Button)(form, "btnBuildMapsAndRecs").PerformClick()
+        End Using
+
+        Assert.True(File.Exists(reportedVRT))
+        BBCoreWSHelper.GetListOfJobs(field.Guid)
+        Dim vrtLayers As List(Of String) = CustomerData.Jobs.Where(Function(job) job.OperationTypeId = 7).Select(Function(job) job.LayerName).ToList()
+        Assert.Equal({"CalMag-yr1", "CalMag-yr2", "Lime-yr1", "Lime-yr2", "MOP-yr1", "MOP-yr2", "TSP-yr1", "TSP-yr2"}, vrtLayers.OrderBy(Function(layer) layer))
+        Dim pRecord As ReportPKMgHistoryRecord = BBCoreWSHelper.GetListOfPKMgSummaryRecordsForFarm(CustomerStore.GetState().selectedFarm.Guid).Single(Function(record) record.Nutrient = "P")
+        Assert.Equal("TSP", pRecord.ProductName)
+        Assert.True(pRecord.Total1 > 0)
+        Assert.Equal(0, pRecord.Total3)
+    End Sub
+
 End Class
