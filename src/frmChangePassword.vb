@@ -15,7 +15,6 @@ Public Class frmChangePassword
     End Sub
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
-        If txtPassword.Text = "" Then MsgBox("Please enter a password", MsgBoxStyle.OkOnly, "Problem") : Exit Sub
 
         ' The saved sign-in is one username with its password, so both are written together.
         Settings.username = username
