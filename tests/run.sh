@@ -18,11 +18,16 @@ PID=$!
 # by what it reported.
 while kill -0 "$PID" 2>/dev/null && ! grep -q "^  Finished:" "$LOG"; do sleep 1; done
 for _ in $(seq 30); do kill -0 "$PID" 2>/dev/null || break; sleep 1; done
+STATUS=0
 if kill -0 "$PID" 2>/dev/null; then
   pkill -KILL -P "$PID" 2>/dev/null || true
   wait "$PID" 2>/dev/null || true
   echo "(runner stopped after the end of the run)"
-  if grep -q "\[FAIL\]" "$LOG"; then exit 1; fi
 else
-  wait "$PID"
+  wait "$PID" || STATUS=$?
+  # Mono may also end the runner with an error while finalizing that AppDomain, before the
+  # summary: then too the run is judged by what it reported.
+  if grep -q "^  Finished:" "$LOG" && ! grep -q "TEST EXECUTION SUMMARY" "$LOG"; then STATUS=0; fi
 fi
+if grep -q "\[FAIL\]" "$LOG"; then STATUS=1; fi
+exit $STATUS
