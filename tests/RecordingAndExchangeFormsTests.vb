@@ -1,5 +1,7 @@
+Imports System.IO
 Imports System.Windows.Forms
 Imports Boxed.Mapping
+Imports Patchwork.Libraries.PWXML.Win32
 Imports BlackBoxCore.RecordingWS
 
 ''' <summary>
@@ -65,6 +67,92 @@ Public Class RecordingAndExchangeFormsTests
         CustomerStore.SetState(New CustomerAction(CustomerActionType.UPDATE_SELECTED_FIELD, New CustomerPayload(customer, farm, field)))
         Return field
     End Function
+
+    ''' <summary>
+    ''' A farm of a new customer, in a data folder of its own, whose field has a 200 m square
+    ''' boundary and a 50 m grid sample plan made as frmNewBoundary and frmCreateSamplePlan make
+    ''' them; the farm is selected in the tree, as the export wizards ask.
+    ''' </summary>
+    Private Shared Function AddAndSelectFarmWithBoundedField() As Field
+        FileHelper.DataFolder = Path.Combine(Path.GetTempPath(), "ExchangeFormsTest" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
+        SetupProgramDirectories()
+        Dim customerGuid As String = CustomerInfoWS.AddCustomerWithExternalId("Export Test " & Guid.NewGuid().ToString("N"), "").data.CustomerGuid
+        Dim farmGuid As String = BBCoreWSHelper.AddFarm(customerGuid, "Home Farm")
+        Dim fieldGuid As String = BBCoreWSHelper.AddField(farmGuid, "North Field")
+        BBCoreWSHelper.UpdateListOfCustomersFaster()
+        BBCoreWSHelper.UpdateListOfFarmsFaster(customerGuid)
+        BBCoreWSHelper.UpdateListOfFieldsFaster(customerGuid, farmGuid)
+        NewBoundary.ClearNewBoundaryPoints()
+        For Each corner In {(-1.0, 52.0), (-0.9971, 52.0), (-0.9971, 52.0018), (-1.0, 52.0018)}
+            NewBoundary.AddNewBoundaryPoint(corner.Item1, corner.Item2)
+        Next
+        Assert.True(NewBoundary.BuildXML(customerGuid, farmGuid, fieldGuid))
+        BoundaryHelper.SaveBoundaryFromNewBoundary(fieldGuid)
+        BoundaryHelper.CheckForLocalBoundary(fieldGuid)
+        NewPointJob.BuildNormalGrid(50)
+        Assert.True(NewPointJob.BuildXML(customerGuid, farmGuid, fieldGuid, "Normal Grid"))
+
+        Dim customer As Customer = CustomerData.GetCustomerFromGuid(customerGuid)
+        CustomerStore.SetState(New CustomerAction(CustomerActionType.UPDATE_SELECTED_FARM, New CustomerPayload(customer, customer.Farms.Single())))
+        Return customer.Farms.Single().Fields.Single()
+    End Function
+
+    ''' <summary>
+    ''' Opens an export wizard on its pages as ExportView's tile does, in a Data Exchange layout
+    ''' that sits in a tab as in frmMain (whose own layout loads no page until frmMain has been
+    ''' shown and started); returns the wizard and its form.
+    ''' </summary>
+    Private Shared Function OpenExportWizard(title As String, ParamArray pages As UserControl()) As (Wizard As WizardView, Form As Form)
+        Dim layout As New DataExchangeLayout With {.Dock = DockStyle.Fill}
+        Dim tab As New TabPage(title)
+        tab.Controls.Add(layout)
+        Dim tabs As New TabControl With {.Dock = DockStyle.Fill}
+        tabs.TabPages.Add(New TabPage("Map"))
+        tabs.TabPages.Add(tab)
+        tabs.SelectedTab = tab
+        Dim form = Host(tabs)
+        layout.showWizardView(pages.ToList(), title, {title})
+        Return (layout.wizardView, form)
+    End Function
+
+    ''' <summary>
+    ''' Names the template in the Save As prompt and closes the message that follows, as the user
+    ''' would, from a timer that runs in the dialogs' own loops.
+    ''' </summary>
+    Private Shared Function AnswerTemplatePrompts(templateName As String) As Timer
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   For Each dialog In Application.OpenForms.Cast(Of Form)().Where(Function(open) open.Modal).ToList()
+                                       Dim nameBox = AllControls(dialog).OfType(Of TextBox)().FirstOrDefault()
+                                       If nameBox IsNot Nothing AndAlso dialog.AcceptButton IsNot Nothing Then
+                                           nameBox.Text = templateName
+                                           dialog.AcceptButton.PerformClick()
+                                       Else
+                                           dialog.Close()
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
+
+    Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(child) {child}.Concat(AllControls(child)))
+    End Function
+
+    ''' <summary>
+    ''' On the options page as ticked: saves the ticks as a new template through Save As, then
+    ''' Next; on the fields page: ticks every field, gives the folder and presses Export.
+    ''' </summary>
+    Private Shared Sub ExportThroughWizard(wizard As WizardView, templateName As String, folder As String)
+        Using AnswerTemplatePrompts(templateName & " " & Guid.NewGuid().ToString("N"))
+            Find(Of Button)(wizard, "SaveAsTemplateButton").PerformClick()
+        End Using
+        Find(Of Button)(wizard, "NextButton").PerformClick()
+        Find(Of Button)(wizard, "SelectAllButton").PerformClick()
+        Find(Of TextBox)(wizard, "ExportFolderText").Text = folder
+        Find(Of Button)(wizard, "NextButton").PerformClick()
+    End Sub
 
     <Fact>
     Public Sub FieldInfoIsAddedThroughFieldInfoDialogThenEditedAndABadGridReferenceIsRefused()
@@ -198,6 +286,47 @@ Public Class RecordingAndExchangeFormsTests
         Assert.Equal(200.0, edited.waterRate)
         Assert.Equal("Medium", edited.sprayQualityValue)
         Assert.Equal(product.id, edited.jobProducts.Single().product.id)
+    End Sub
+
+    <Fact>
+    Public Sub ShapeExportWizardWritesTheTickedFieldsBoundaryAsShapeFiles()
+        Dim field = AddAndSelectFarmWithBoundedField()
+        Dim folder As String = Directory.CreateDirectory(FileHelper.ExportFolder & "shape").FullName
+
+        Dim opened = OpenExportWizard("Shape File Export", New ShapeExportSelectOptions, New ShapeExportSelectFields)
+        Using opened.Form
+            Find(Of CheckedListBox)(opened.Wizard, "ExportOptionsCheckBoxes").SetItemChecked(0, True)
+            ExportThroughWizard(opened.Wizard, "Boundaries", folder)
+        End Using
+
+        Dim shape As New PWShape
+        shape.ReadShapeFile(Path.Combine(folder, "NorthField-BoundaryJob.shp"))
+        Dim ring As List(Of PWShapePointType) = shape.PWShapePolygons.Single().PWShapePoints
+        Assert.Contains(ring, Function(p) p.PWShapeX = -0.9971 And p.PWShapeY = 52.0018)
+        Assert.True(File.Exists(Path.Combine(folder, "NorthField-BoundaryJob.shx")))
+        Dim table As New PWDBase
+        table.DBFReadFile(Path.Combine(folder, "NorthField-BoundaryJob.dbf"))
+        Assert.Equal(field.Name, table.DBFRecords.Single().DBFRecordField(1).Trim())
+    End Sub
+
+    <Fact>
+    Public Sub CsvExportWizardWritesTheTickedFieldsBoundaryAndSamples()
+        AddAndSelectFarmWithBoundedField()
+        Dim folder As String = Directory.CreateDirectory(FileHelper.ExportFolder & "csv").FullName
+
+        Dim opened = OpenExportWizard("CSV File Export", New CSVExportSelectOptions, New CSVExportSelectFields)
+        Using opened.Form
+            Dim options = Find(Of CheckedListBox)(opened.Wizard, "ExportOptionsCheckBoxes")
+            options.SetItemChecked(0, True)
+            options.SetItemChecked(1, True)
+            ExportThroughWizard(opened.Wizard, "Boundaries and samples", folder)
+        End Using
+
+        Dim boundary As String() = File.ReadAllLines(Path.Combine(folder, "Home Farm-North Field-Boundary.csv"))
+        Assert.Equal({"Longitude,Latitude", "-1,52", "-0.9971,52"}, boundary.Take(3).ToArray())
+        Dim samples As String() = File.ReadAllLines(Path.Combine(folder, "Home Farm-North Field-Samples.csv"))
+        Assert.Equal("Sample,Longitude,Latitude", samples(0))
+        Assert.StartsWith("1,", samples(1))
     End Sub
 
 End Class
