@@ -16,8 +16,8 @@ Public Class CustomerFormsTests
         Dim name As String = "Added " & Guid.NewGuid().ToString("N").Substring(0, 8)
         Using form As New frmAddCustomer
             form.Show()
-            SignInFormsTests.Find(Of TextBox)(form, "txtCompanyName").Text = name
-            SignInFormsTests.Find(Of Button)(form, "btnAdd").PerformClick()
+            Find(Of TextBox)(form, "txtCompanyName").Text = name
+            Find(Of Button)(form, "btnAdd").PerformClick()
             Assert.Equal(DialogResult.OK, form.DialogResult)
         End Using
 

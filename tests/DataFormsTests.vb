@@ -65,7 +65,7 @@ Public Class DataFormsTests
 
     Private Shared Sub Click(form As Form, buttonName As String)
         form.Show()
-        SignInFormsTests.Find(Of Button)(form, buttonName).PerformClick()
+        Find(Of Button)(form, buttonName).PerformClick()
     End Sub
 
     <Fact>
@@ -74,7 +74,7 @@ Public Class DataFormsTests
         BBCoreWSHelper.SyncField(field.Guid, 1)
 
         Using form As New frmPrepareCard
-            SignInFormsTests.Find(Of TextBox)(form, "txtCardFolder").Text = card
+            Find(Of TextBox)(form, "txtCardFolder").Text = card
             Click(form, "btnPrepare")
         End Using
 
@@ -88,7 +88,7 @@ Public Class DataFormsTests
         Dim recorded As String = Path.GetFileName(WriteJob(Path.Combine(card, "Jobs"), 7, "VRT"))
 
         Using form As New frmSyncBB
-            SignInFormsTests.Find(Of TextBox)(form, "txtCardFolder").Text = card
+            Find(Of TextBox)(form, "txtCardFolder").Text = card
             Click(form, "btnSync")
         End Using
 
@@ -106,7 +106,7 @@ Public Class DataFormsTests
         frmPrepareCard.PrepareCard(card)
 
         Using form As New frmConvertUSBToAirMarine
-            SignInFormsTests.Find(Of TextBox)(form, "txtUSBFolder").Text = card
+            Find(Of TextBox)(form, "txtUSBFolder").Text = card
             Click(form, "btnConvert")
         End Using
 
@@ -120,7 +120,7 @@ Public Class DataFormsTests
 
         Using form As New frmEditJob With {.SelectedJobGuid = CustomerData.Jobs(0).Guid, .SelectedJobIndex = 0, .SelectedJobFileName = boundary}
             form.Show()
-            SignInFormsTests.Find(Of TextBox)(form, "txtLayerName").Text = "North edge"
+            Find(Of TextBox)(form, "txtLayerName").Text = "North edge"
             Click(form, "btnEdit")
             Assert.Equal(DialogResult.OK, form.DialogResult)
         End Using

@@ -29,7 +29,7 @@ Public Class JobsAndSamplingTests
     ''' <summary>
     ''' A 200 m square drawn for the field and finished as frmNewBoundary does.
     ''' </summary>
-    Private Sub DrawBoundary()
+    Friend Shared Sub DrawBoundary(customerGuid As String, farmGuid As String, fieldGuid As String)
         NewBoundary.ClearNewBoundaryPoints()
         For Each corner In {(-1.0, 52.0), (-0.9971, 52.0), (-0.9971, 52.0018), (-1.0, 52.0018)}
             NewBoundary.AddNewBoundaryPoint(corner.Item1, corner.Item2)
@@ -42,8 +42,8 @@ Public Class JobsAndSamplingTests
     ''' A 50 m grid sample plan made for the boundary as frmCreateSamplePlan does, as the results
     ''' forms list it.
     ''' </summary>
-    Private Function MakeGridPlan() As SamplePlan
-        DrawBoundary()
+    Friend Shared Function MakeGridPlan(customerGuid As String, farmGuid As String, fieldGuid As String) As SamplePlan
+        DrawBoundary(customerGuid, farmGuid, fieldGuid)
         BoundaryHelper.CheckForLocalBoundary(fieldGuid)
         NewPointJob.BuildNormalGrid(50)
         Assert.True(NewPointJob.BuildXML(customerGuid, farmGuid, fieldGuid, "Normal Grid"))
@@ -94,7 +94,7 @@ Public Class JobsAndSamplingTests
 
     <Fact>
     Public Sub DrawnBoundaryIsTheFieldsBoundaryJobAndComesBackFromTheServer()
-        DrawBoundary()
+        DrawBoundary(customerGuid, farmGuid, fieldGuid)
         BBCoreWSHelper.GetListOfJobs(fieldGuid)
         Dim boundaryJob As Job = CustomerData.Jobs.Single()
         Assert.Equal(0, boundaryJob.OperationTypeId)
@@ -153,7 +153,7 @@ Public Class JobsAndSamplingTests
 
     <Fact>
     Public Sub JobIsMovedToAnotherFieldThenDeletedWithItsFiles()
-        DrawBoundary()
+        DrawBoundary(customerGuid, farmGuid, fieldGuid)
         Dim otherFieldGuid = BBCoreWSHelper.AddField(farmGuid, "South Field")
         BBCoreWSHelper.GetListOfJobs(fieldGuid)
         Dim job As Job = CustomerData.Jobs.Single()
@@ -172,7 +172,7 @@ Public Class JobsAndSamplingTests
 
     <Fact>
     Public Sub PlanMadeFromAZoneMapIsSampledByThatZoneMap()
-        DrawBoundary()
+        DrawBoundary(customerGuid, farmGuid, fieldGuid)
         BBCoreWSHelper.GetListOfJobs(fieldGuid)
         ZoneMapHelper.CreateZoneMapFromBoundaryMap(customerGuid, farmGuid, fieldGuid, 0)
         BBCoreWSHelper.GetListOfJobs(fieldGuid)
@@ -201,7 +201,7 @@ Public Class JobsAndSamplingTests
     <Fact>
     Public Sub pHResultsBecomeApHMapALimeVRTAndASummaryRecord()
         MakeColourRanges()
-        Dim plan = MakeGridPlan()
+        Dim plan = MakeGridPlan(customerGuid, farmGuid, fieldGuid)
         Assert.Equal(0L, BBCoreWSHelper.GetListOfpHValues(plan.JobId))
         Assert.True(plan.NumSamples > 4)
         Assert.Equal(plan.NumSamples, CustomerData.SampleResults.Count)
@@ -274,7 +274,7 @@ Public Class JobsAndSamplingTests
 
     <Fact>
     Public Sub PKMgResultsBecomeTheirNutrientMaps()
-        Dim plan = MakeGridPlan()
+        Dim plan = MakeGridPlan(customerGuid, farmGuid, fieldGuid)
         Dim maps = BuildNutrientMaps(plan)
 
         Assert.Equal(100.0F, CustomerData.SampleResults(1).SampleKValue)
@@ -293,7 +293,7 @@ Public Class JobsAndSamplingTests
 
     <Fact>
     Public Sub FarmReportPdfIsBuiltFromTheFieldsReportRecords()
-        Dim plan = MakeGridPlan()
+        Dim plan = MakeGridPlan(customerGuid, farmGuid, fieldGuid)
         Dim maps = BuildNutrientMaps(plan)
         For Each nutrient In {"P", "K", "Mg"}
             BBCoreWSHelper.AddPKMgSummaryRecord(plan.JobId, UploadMap(maps(nutrient), 9, "Contour", nutrient), "", "", "", "", CustomerData.CalcAreaOfCurrentBoundary(), plan.JobDate, "",

@@ -32,14 +32,14 @@ Public Class MainFormStartTests
                 Dim dialog = Application.OpenForms.OfType(Of frmExpiredAccount)().FirstOrDefault(Function(open) open.Visible)
                 If dialog Is Nothing Then Exit Sub
                 expiredShown = True
-                SignInFormsTests.Find(Of Button)(dialog, "ContinueButton").PerformClick()
+                Find(Of Button)(dialog, "ContinueButton").PerformClick()
             End Sub
         clicker.Start()
 
         ' The main form as the application makes it (My.Forms.frmMain).
         Dim forms = GetType(frmMain).Assembly.GetType("BlackBoxCore.My.MyProject").GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
         Dim main = CType(forms.GetType().GetProperty("frmMain").GetValue(forms), frmMain)
-        Dim tree = SignInFormsTests.Find(Of TreeView)(main, "treFarmFieldList")
+        Dim tree = Find(Of TreeView)(main, "treFarmFieldList")
         Try
             WebTrackFixture.RunOnMessageLoop(AddressOf main.Show, Function() tree.Nodes.Cast(Of TreeNode)().Any(Function(node) node.Text = customerName))
             Assert.True(expiredShown)

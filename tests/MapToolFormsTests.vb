@@ -45,10 +45,6 @@ Public Class MapToolFormsTests
         messageCloser.Dispose()
     End Sub
 
-    Private Shared Function Find(Of T As Control)(form As Form, name As String) As T
-        Return CType(form.Controls.Find(name, True)(0), T)
-    End Function
-
     Private Shared Sub Click(form As Form, buttonName As String)
         Find(Of Button)(form, buttonName).PerformClick()
     End Sub

@@ -22,13 +22,6 @@ Public Class RecordingAndExchangeFormsTests
     End Function
 
     ''' <summary>
-    ''' A control of a form or view, by its designer name.
-    ''' </summary>
-    Private Shared Function Find(Of T As Control)(parent As Control, name As String) As T
-        Return CType(parent.Controls.Find(name, True).Single(), T)
-    End Function
-
-    ''' <summary>
     ''' Shows a view on a form of its own, so its controls are live.
     ''' </summary>
     Private Shared Function Host(view As Control) As Form
@@ -82,15 +75,7 @@ Public Class RecordingAndExchangeFormsTests
         BBCoreWSHelper.UpdateListOfCustomersFaster()
         BBCoreWSHelper.UpdateListOfFarmsFaster(customerGuid)
         BBCoreWSHelper.UpdateListOfFieldsFaster(customerGuid, farmGuid)
-        NewBoundary.ClearNewBoundaryPoints()
-        For Each corner In {(-1.0, 52.0), (-0.9971, 52.0), (-0.9971, 52.0018), (-1.0, 52.0018)}
-            NewBoundary.AddNewBoundaryPoint(corner.Item1, corner.Item2)
-        Next
-        Assert.True(NewBoundary.BuildXML(customerGuid, farmGuid, fieldGuid))
-        BoundaryHelper.SaveBoundaryFromNewBoundary(fieldGuid)
-        BoundaryHelper.CheckForLocalBoundary(fieldGuid)
-        NewPointJob.BuildNormalGrid(50)
-        Assert.True(NewPointJob.BuildXML(customerGuid, farmGuid, fieldGuid, "Normal Grid"))
+        JobsAndSamplingTests.MakeGridPlan(customerGuid, farmGuid, fieldGuid)
 
         Dim customer As Customer = CustomerData.GetCustomerFromGuid(customerGuid)
         CustomerStore.SetState(New CustomerAction(CustomerActionType.UPDATE_SELECTED_FARM, New CustomerPayload(customer, customer.Farms.Single())))

@@ -52,10 +52,6 @@ Public Class ReportAndSamplingFormsTests
         BBCoreWSHelper.GetListOfCrops()
     End Sub
 
-    Private Shared Function Find(Of T As Control)(form As Control, name As String) As T
-        Return CType(form.Controls.Find(name, True).Single(), T)
-    End Function
-
     ''' <summary>
     ''' Runs answer on the next T shown, from a timer on this thread; it fires inside the modal loop
     ''' of the ShowDialog that shows it.

@@ -17,13 +17,6 @@ Public Class SignInFormsTests
         BlackBoxCore.Settings.password = ""
     End Sub
 
-    ''' <summary>
-    ''' A control of the form by its designer name (the designer's fields are Friend).
-    ''' </summary>
-    Friend Shared Function Find(Of T As Control)(form As Form, name As String) As T
-        Return CType(form.Controls.Find(name, True).Single(), T)
-    End Function
-
     <Fact>
     Public Sub AddUserRefusesAWrongPasswordThenSignsInAndSavesTheUser()
         Using form As New frmAddUser With {.FirstSetup = True}
