@@ -17,4 +17,9 @@ Public Class Customer
     Public Sync As Integer
     Public InCurrentView As Boolean = True
     Public Property Farms As New List(Of Farm)
+    Public ReadOnly Property DeviceDisplayName As String
+        Get
+            Return CompanyName
+        End Get
+    End Property
 End Class

@@ -12,4 +12,9 @@ Public Class Farm
     Public Sync As Integer
     Public InCurrentView As Boolean = True
     Public Property Fields As New List(Of Field)
+    Public ReadOnly Property DeviceDisplayName As String
+        Get
+            Return Name
+        End Get
+    End Property
 End Class

@@ -16,4 +16,9 @@ Public Class Field
     Public InCurrentView As Boolean = True
     Public sizeCustomer As Double
     Public sizeCropArea As Double
+    Public ReadOnly Property DeviceDisplayName As String
+        Get
+            Return Name
+        End Get
+    End Property
 End Class

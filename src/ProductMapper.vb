@@ -25,7 +25,7 @@ Public Class ProductMapper
         destination.magnesiumPercent = source.MgPercent
 
         destination.limePercent = source.LimePercent
-        destination.sulphurPercent = source.LimePercent
+        destination.sulphurPercent = source.SulphurPerecent
 
         ' Unlisted enum values fall back to an empty string here, unlike the dash used in the job
         ' mappers.

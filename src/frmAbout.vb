@@ -25,7 +25,7 @@ Public Class frmAbout
         AddItemToGrid("PKMgpH Mapping", BooleanToUnlocked(License.CheckPKMgpHMapping()))
         AddItemToGrid("Surface Mapping", BooleanToUnlocked(License.CheckSurfaceMapping()))
         AddItemToGrid("Field Recording", BooleanToUnlocked(License.CheckFieldRecording()))
-        AddItemToGrid("NVZ Management", BooleanToUnlocked(License.CheckPKMgpHMapping()))
+        AddItemToGrid("NVZ Management", BooleanToUnlocked(License.CheckNVZManagement()))
         AddItemToGrid("Conductivity Mapping", BooleanToUnlocked(License.CheckConductivityMapping()))
         AddItemToGrid("Number Seats", License.MaxSeats.ToString)
         AddItemToGrid("Number Users", License.MaxUsers.ToString)

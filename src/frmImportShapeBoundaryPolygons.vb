@@ -186,6 +186,10 @@ Public Class frmImportShapeBoundaryPolygons
 		End If
 	End Sub
 
+	Private Sub drpColumn1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles drpColumn1.SelectedIndexChanged
+		SelectedColumn = drpColumn1.SelectedIndex
+	End Sub
+
 	Private Sub btnConvertAndUpload_Click(sender As Object, e As EventArgs) Handles btnConvertAndUpload.Click
 		Dim NewFilename As String = ""
 		Dim FolderAndFilename As String = ""

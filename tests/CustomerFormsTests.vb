@@ -26,4 +26,24 @@ Public Class CustomerFormsTests
         Assert.Single(CustomerData.Customers, Function(customer) customer.CompanyName = name)
     End Sub
 
+    <Fact>
+    Public Sub MoveAllJobsListsTheCustomerFarmAndFieldByName()
+        Dim name As String = "Move To " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim customerGuid As String = CustomerInfoWS.AddCustomerWithExternalId(name, "").data.CustomerGuid
+        Dim farmGuid As String = FarmInfoWS.AddFarmWithExternalId(customerGuid, "Home Farm", "").data.FarmGuid
+        FieldInfoWS.AddFieldWithExternalId(farmGuid, "North Field", "")
+        BBCoreWSHelper.UpdateListOfCustomersFaster()
+        BBCoreWSHelper.UpdateListOfFarmsFaster(customerGuid)
+        BBCoreWSHelper.UpdateListOfFieldsFaster(customerGuid, farmGuid)
+
+        Using form As New frmMoveListOfJobs
+            form.Show()
+            Dim customers = Find(Of ComboBox)(form, "drpCustomer")
+            customers.SelectedIndex = CustomerData.GetCustomerIndexFromGuid(customerGuid)
+            Assert.Equal(name, customers.Text)
+            Assert.Equal("Home Farm", Find(Of ComboBox)(form, "drpFarm").Text)
+            Assert.Equal("North Field", Find(Of ComboBox)(form, "drpField").Text)
+        End Using
+    End Sub
+
 End Class

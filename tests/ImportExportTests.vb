@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Windows.Forms
 Imports System.Xml.Linq
 Imports Newtonsoft.Json.Linq
 Imports Patchwork.Libraries.PWXML.Win32
@@ -118,6 +119,55 @@ Public Class ImportExportTests
     Public Sub ShapeBoundaryIsImportedForTheSelectedField()
         ImportBoundary()
         Assert.Equal(1.5, JobsOfType(0).Single().JobSize, 1)
+    End Sub
+
+    <Fact>
+    Public Sub ShapeYieldPotentialRatesComeFromTheColumnPicked()
+        ' A label column before the rates.
+        Dim shape As New PWShape(1000, ShapeLibarary.ShapeType.POLYGON, 0, 0, 0, 0, 0, 0, 0, 0)
+        Dim table As New PWDBase(3, 2024, 1, 1)
+        table.AddDBFField("ZONE", FieldType.Charactor, 10, 0)
+        table.AddDBFField("RATE", FieldType.Numeric, 8, 1)
+        Dim zones As New List(Of Double(,)) From {New Double(,) {{-1.0, 52.0}, {-1.0, 52.001}, {-0.999, 52.001}, {-0.999, 52.0}}, New Double(,) {{-0.999, 52.0}, {-0.999, 52.001}, {-0.998, 52.001}, {-0.998, 52.0}}}
+        For i As Integer = 0 To 1
+            shape.AddPolygonObject(0, 0, 0, 0)
+            shape.AddPWShapeRecord(i + 1, ShapeLibarary.ShapeType.POLYGON)
+            For corner As Integer = 0 To 3
+                shape.AddPointToPolygonObject(i, zones(i)(corner, 0), zones(i)(corner, 1))
+            Next
+            Dim record As Integer = table.AddDBFRecord()
+            table.SetRecordValueForColumnForText(0, record, "Zone " & i, 10)
+            table.SetRecordValueForColumnForNumber(1, record, (120 - 40 * i).ToString(), 8)
+        Next
+        shape.WriteShapeFile(work & "zones.shp")
+        shape.WriteShxFile(work & "zones.shx")
+        table.DBFWriteFile(work & "zones.dbf")
+
+        ' As File > Import Shape Boundary reads the file before it shows the dialog.
+        ImportHelper.ShapeObject = New PWShape
+        ImportHelper.DBaseObject = New PWDBase
+        ImportHelper.ShapeObject.ReadShapeFile(work & "zones.shp")
+        ImportHelper.DBaseObject.DBFReadFile(work & "zones.dbf")
+        ImportHelper.SelectedFilename = work & "zones.shp"
+        Using form As New frmImportShapeBoundaryPolygons, closer As New Timer With {.Interval = 50}
+            form.Show()
+            Find(Of ComboBox)(form, "drpCustomers").SelectedIndex = CustomerData.GetCustomerIndexFromGuid(customer.Guid) + 1
+            Find(Of ComboBox)(form, "drpFarms").SelectedIndex = 1
+            Find(Of ComboBox)(form, "drpFields").SelectedIndex = 1
+            Find(Of ComboBox)(form, "drpDataTypes").SelectedIndex = 3
+            Find(Of ComboBox)(form, "drpColumn1").SelectedIndex = 1
+            ' Closes the "Import complete" message.
+            AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(open) open.Modal).ToList().ForEach(Sub(message) message.Close())
+            closer.Start()
+            Find(Of Button)(form, "btnConvertAndUpload").PerformClick()
+        End Using
+
+        Dim filename As String = JobsOfType(7).Single().XMLFilename
+        Assert.True(WebSync.CheckLocalFileAndDownload(filename, False))
+        Dim job As New PWXML
+        Assert.True(job.LoadXMLFile(FileHelper.LocalStorage & filename))
+        job.ReadVRTPolyJob()
+        Assert.Equal({120.0, 80.0}, job.PWXMLPolyVRTPolygons.Select(Function(zone) CDbl(zone.Rates(0))))
     End Sub
 
     <Fact>

@@ -141,4 +141,14 @@ Public Class RecordingServiceTests
         Assert.Throws(Of WebException)(Sub() WebService.checkResponse(stranger, True))
     End Sub
 
+    <Fact>
+    Public Sub ProductAddedKeepsItsSulphurApartFromItsLime()
+        Dim name = "Fert " & Guid.NewGuid().ToString("N")
+        ' As AddProductForm serializes its inputs.
+        ProductWS.AddProduct(New NewProductDTO With {.ProductName = name, .ProductType = ProductTypes.FERTILISER, .ProductUnit = ProductUnits.KGS, .LimePercent = 6, .SulphurPerecent = 1})
+        Dim product = ProductWS.GetProducts().Single(Function(listed) listed.name = name)
+        Assert.Equal(6.0, product.limePercent)
+        Assert.Equal(1.0, product.sulphurPercent)
+    End Sub
+
 End Class

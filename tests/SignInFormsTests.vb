@@ -87,4 +87,17 @@ Public Class SignInFormsTests
         Assert.False(BlackBoxCore.Settings.ReadSettings())
     End Sub
 
+    <Fact>
+    Public Sub AboutShowsEachFeatureFromItsOwnUnlock()
+        ' P,K,Mg + pH unlocked, NVZ management not.
+        BBCoreWSHelper.AccountExpired = False
+        License.CheckUnlockData("0,0,0,1,0,0,0,0,0,1,1,1,1")
+        Using form As New frmAbout
+            form.Show()
+            Dim rows = Find(Of DataGridView)(form, "grdLicense").Rows.Cast(Of DataGridViewRow)().ToDictionary(Function(row) CStr(row.Cells(0).Value), Function(row) CStr(row.Cells(1).Value))
+            Assert.Equal("Unlocked", rows("PKMgpH Mapping"))
+            Assert.Equal("Locked", rows("NVZ Management"))
+        End Using
+    End Sub
+
 End Class

@@ -1383,6 +1383,9 @@ Namespace RecordingWS
         Public LimePercent As Double
 
         '''<remarks/>
+        Public SulphurPerecent As Double
+
+        '''<remarks/>
         Public ProductStatus As ProductStatusTypes
 
         '''<remarks/>

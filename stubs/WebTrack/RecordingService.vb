@@ -446,8 +446,7 @@ Namespace WebTrack
         End Function
 
         ''' <summary>
-        ''' Adds an active product. There is no sulphur on a stored product, so SulphurPerecent is
-        ''' dropped.
+        ''' Adds an active product.
         ''' </summary>
         <OperationContract(Action:="http://tempuri.org/AddProduct"), XmlSerializerFormat>
         Public Function AddProduct(apiKey As String, userGuid As String, dto As NewProductDTO) As ProductRecordResponse
