@@ -217,6 +217,26 @@ Public Class ReportAndSamplingFormsTests
     End Sub
 
     <Fact>
+    Public Sub FarmBoundaryReportListsTheFieldsBoundaryArea()
+        Dim state As CustomerState = CustomerStore.GetState()
+        ' As NewBoundary saves a boundary drawn on the map, then the tree reloads the farm's fields.
+        BBCoreWSHelper.AddBoundaryJobToWT3DB(state.selectedCustomer.Guid, state.selectedFarm.Guid, field.Guid, field.Guid & ".bnd", 9.04)
+        BBCoreWSHelper.UpdateListOfFieldsFaster(state.selectedCustomer.Guid, state.selectedFarm.Guid)
+
+        Using form As New FarmBoundaryReportDialog
+            form.Init(New GMap.NET.PointLatLng(52.001, -0.998), 15)
+            form.Show()
+            Find(Of Button)(form, "SelectAllButton").PerformClick()
+            WhenShown(Of PDFViewer)(Sub(viewer) viewer.Close())
+            Find(Of Button)(form, "RunReportButton").PerformClick()
+        End Using
+
+        Dim text As String = PdfText(FileHelper.TempFolder & "FarmMapReport.pdf")
+        Assert.Contains("North Field", text)
+        Assert.Contains("Total Area (ha): 9.04", text)
+    End Sub
+
+    <Fact>
     Public Sub RecommendationRunBuildsTheVRTsOfTheYearsChosen()
         BuildPlan()
         Dim reportedVRT As String = Nothing
