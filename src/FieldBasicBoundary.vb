@@ -7,16 +7,4 @@ Public Class FieldBasicBoundary
     Public Size As Double
     Public Index As Integer
 
-    Public ReadOnly Property DisplayName As String
-        Get
-            Return Name
-        End Get
-    End Property
-
-    Public ReadOnly Property Value As Guid
-        Get
-            Return Guid
-        End Get
-    End Property
-
 End Class

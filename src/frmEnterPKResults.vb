@@ -1119,7 +1119,7 @@ Public Class frmEnterPKResults
                     MsgBox("One of the values are missing", MsgBoxStyle.OkOnly, "Problem")
                     Exit Sub
                 End If
-                If Convert.ToSingle(gridResults.Rows.Item(t).Cells(1).Value) = 0 Then
+                If Convert.ToSingle(gridResults.Rows.Item(t).Cells(4).Value) = 0 Then
                     MsgBox("One of the pH values is zero, please check", MsgBoxStyle.OkOnly, "Problem")
                     Exit Sub
                 End If
@@ -1201,7 +1201,7 @@ Public Class frmEnterPKResults
                     MsgBox("One of the values are missing", MsgBoxStyle.OkOnly, "Problem")
                     Exit Sub
                 End If
-                If Convert.ToSingle(gridResults.Rows.Item(t).Cells(1).Value) = 0 Then
+                If Convert.ToSingle(gridResults.Rows.Item(t).Cells(4).Value) = 0 Then
                     MsgBox("One of the pH values is zero, please check", MsgBoxStyle.OkOnly, "Problem")
                     Exit Sub
                 End If

@@ -237,6 +237,39 @@ Public Class ReportAndSamplingFormsTests
     End Sub
 
     <Fact>
+    Public Sub FarmReportFieldListShowsTheFieldsByName()
+        Using form As New FarmpHDetailReportDialog
+            form.Init(New GMap.NET.PointLatLng(52.001, -0.998), 15)
+            form.Show()
+            Dim list = Find(Of CheckedListBox)(form, "CheckedListBoxOfFields")
+            Assert.Equal("North Field", list.GetItemText(list.Items(0)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PKMgResultsWithAPOfZeroBuildTheMaps()
+        BuildPlan()
+        Using form As New frmEnterPKResults, closer As New Timer With {.Interval = 50}
+            form.Show()
+            Find(Of ComboBox)(form, "drpSamplePlan").SelectedIndex = 0
+            Dim grid As DataGridView = Find(Of DataGridView)(form, "gridResults")
+            For i = 0 To grid.Rows.Count - 1
+                grid.Rows(i).Cells(1).Value = (i * 2).ToString()
+                grid.Rows(i).Cells(2).Value = (90 + i * 10).ToString()
+                grid.Rows(i).Cells(3).Value = (40 + i * 5).ToString()
+                grid.Rows(i).Cells(4).Value = "6.0"
+            Next
+            ' Closes the report, or the message that refuses the results.
+            AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(open) open.Modal).ToList().ForEach(Sub(dialog) dialog.Close())
+            closer.Start()
+            Find(Of Button)(form, "btnBuildMapsOnly").PerformClick()
+        End Using
+
+        Dim pRecord As ReportPKMgHistoryRecord = BBCoreWSHelper.GetListOfPKMgSummaryRecordsForFarm(CustomerStore.GetState().selectedFarm.Guid).Single(Function(record) record.Nutrient = "P")
+        Assert.Equal(0, pRecord.MinNutrient)
+    End Sub
+
+    <Fact>
     Public Sub RecommendationRunBuildsTheVRTsOfTheYearsChosen()
         BuildPlan()
         Dim reportedVRT As String = Nothing

@@ -3,6 +3,9 @@
 ' their data under a data folder. Run: mono WebTrack.exe [--port 8090] [--data <folder>]
 Imports System.IO
 Imports System.ServiceModel
+Imports System.ServiceModel.Channels
+Imports System.ServiceModel.Description
+Imports System.ServiceModel.Dispatcher
 
 Namespace WebTrack
 
@@ -34,9 +37,40 @@ Namespace WebTrack
         ''' </summary>
         Private Sub Host(service As Object, address As Uri)
             Dim serviceHost As New ServiceHost(service, address)
-            serviceHost.AddServiceEndpoint(service.GetType(), New BasicHttpBinding(), "")
+            serviceHost.AddServiceEndpoint(service.GetType(), New BasicHttpBinding(), "").Behaviors.Add(New CloseConnections())
             serviceHost.Open()
         End Sub
+
+        ''' <summary>
+        ''' Closes each connection after its reply: Mono's listener drops a kept-alive connection
+        ''' after 15 idle seconds, where the program's client would reuse it for longer.
+        ''' </summary>
+        Private Class CloseConnections
+            Implements IEndpointBehavior, IDispatchMessageInspector
+
+            Public Sub ApplyDispatchBehavior(endpoint As ServiceEndpoint, dispatcher As EndpointDispatcher) Implements IEndpointBehavior.ApplyDispatchBehavior
+                dispatcher.DispatchRuntime.MessageInspectors.Add(Me)
+            End Sub
+
+            Public Sub BeforeSendReply(ByRef reply As Message, correlationState As Object) Implements IDispatchMessageInspector.BeforeSendReply
+                Dim http As New HttpResponseMessageProperty()
+                http.Headers("Connection") = "close"
+                reply.Properties(HttpResponseMessageProperty.Name) = http
+            End Sub
+
+            Public Function AfterReceiveRequest(ByRef request As Message, channel As IClientChannel, instanceContext As InstanceContext) As Object Implements IDispatchMessageInspector.AfterReceiveRequest
+                Return Nothing
+            End Function
+
+            Public Sub AddBindingParameters(endpoint As ServiceEndpoint, parameters As BindingParameterCollection) Implements IEndpointBehavior.AddBindingParameters
+            End Sub
+
+            Public Sub ApplyClientBehavior(endpoint As ServiceEndpoint, runtime As ClientRuntime) Implements IEndpointBehavior.ApplyClientBehavior
+            End Sub
+
+            Public Sub Validate(endpoint As ServiceEndpoint) Implements IEndpointBehavior.Validate
+            End Sub
+        End Class
 
     End Module
 
