@@ -188,6 +188,9 @@ Public Class CustomerTree
         BBCoreWSHelper.UpdateListOfCustomersFaster()
 
         'Fill Farm & Field list tree
+        ' With no selection, clearing selects no other node on the way (Mono raises AfterSelect
+        ' for the next node as it removes the selected one).
+        farmFieldListTree.SelectedNode = Nothing
         farmFieldListTree.Nodes.Clear()
         CustomerData.Customers.FindAll(Function(customer) customer.InCurrentView).ForEach(
                 Sub(customer As Customer)
@@ -213,7 +216,8 @@ Public Class CustomerTree
     Private Sub updateFarmAndFieldForCustomer(selectedCustomer As Customer, selectedCustomerNode As TreeNode)
         ' The children are rebuilt from scratch. A farm whose fields are expected but not yet
         ' loaded gets a placeholder, and loaded fields are added directly if they are
-        ' InCurrentView.
+        ' InCurrentView. The selection is dropped first, as in ResetFarmFieldTree.
+        farmFieldListTree.SelectedNode = Nothing
         selectedCustomerNode.Nodes.Clear()
         If selectedCustomer.farmCount > 0 Then
             Dim farms = selectedCustomer.Farms.FindAll(Function(farm) farm.InCurrentView)

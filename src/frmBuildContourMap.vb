@@ -17,10 +17,11 @@ Public Class frmBuildContourMap
     End Sub
 
     ''' <summary>
-    ''' SelectedJobGUID must name a job before the form is shown. The whole job runs here and the
-    ''' form then closes.
+    ''' SelectedJobGUID must name a job before the form is shown. The whole job runs here, each
+    ''' time the form is shown, and the form then closes.
     ''' </summary>
-    Private Sub frmBuildContourMap_Activated(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Activated
+    Private Sub frmBuildContourMap_VisibleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.VisibleChanged
+        If Not Visible Then Exit Sub
         Dim customerGuid = CustomerStore.GetState().selectedCustomer.Guid
         Dim farmGuid = CustomerStore.GetState().selectedFarm.Guid
         Dim fieldGuid = CustomerStore.GetState().selectedField.Guid

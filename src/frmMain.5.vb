@@ -76,7 +76,7 @@ Partial Public Class frmMain
             SelectedJobDate = New Date(1900, 1, 1)
         Else
             Try
-                SelectedJobDate = CType(toolJobDateList.SelectedItem, Date)
+                SelectedJobDate = Date.ParseExact(toolJobDateList.SelectedItem, "dd-MM-yyyy", Globalization.CultureInfo.InvariantCulture)
             Catch ex As Exception
                 SelectedJobDate = New Date(1900, 1, 1)
             End Try

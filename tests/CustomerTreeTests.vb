@@ -98,6 +98,30 @@ Public Class CustomerTreeTests
     End Sub
 
     <Fact>
+    Public Sub RenamingTheFirstFarmRebuildsTheTreeWhileTheNextFarmIsNotOpened()
+        AddFarmWithField("First Farm", "First Field")
+        AddFarmWithField("Second Farm", "Second Field")
+        BBCoreWSHelper.UpdateListOfCustomersFaster()
+        ' The main form's tree after Refresh Tree, the customer and its first farm opened.
+        Dim main As New frmMain
+        Dim tree = Find(Of TreeView)(main, "treFarmFieldList")
+        Dim customerTree As New CustomerTree(tree, main)
+        ' Made on screen, as the tree raises its select events only then.
+        Assert.NotEqual(IntPtr.Zero, tree.Handle)
+        customerTree.ResetFarmFieldTree()
+        Dim customerNode As TreeNode = tree.Nodes(customerGuid)
+        tree.SelectedNode = customerNode
+        tree.SelectedNode = customerNode.Nodes(0)
+
+        ' As the farm menu's Edit Farm does.
+        EnterAndClick(New frmEditFarm, "txtFarmName", "Renamed Farm", "btnEdit")
+        customerTree.UpdateTreeForCustomer(CustomerStore.GetState().selectedCustomer)
+        Assert.Equal({"Renamed Farm", "Second Farm"}, customerNode.Nodes.Cast(Of TreeNode)().Select(Function(node) node.Text))
+        Assert.Same(customerNode.Nodes(0), tree.SelectedNode)
+        main.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub DeletedFieldAndFarmAreGoneFromTheServer()
         Dim field As Field = AddFarmWithField("Gone Farm", "Gone Field")
         Dim state As CustomerState = CustomerStore.GetState()

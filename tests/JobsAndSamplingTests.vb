@@ -152,6 +152,32 @@ Public Class JobsAndSamplingTests
     End Sub
 
     <Fact>
+    Public Sub ADatePickedInTheJobToolbarsListIsTheDayItShows()
+        ' A job of 5 March 2025, a day that reads as another date month first.
+        Dim imported As New PWXML
+        imported.PWXMLHeader.CustomerName = CustomerData.GetCustomerNameFromGuid(customerGuid)
+        imported.PWXMLHeader.FarmName = "Top Farm"
+        imported.PWXMLHeader.FieldName = "North Field"
+        imported.PWXMLHeader.EndOfJob = imported.ConvertDateToISODateandTime(New Date(2025, 3, 5, 10, 0, 0))
+        Dim importedFile = FileHelper.TempFolder & imported.CreateXMLFileNameOnly()
+        imported.WriteXMLDataToDisk(importedFile, "converter program", True, "WT3")
+        BBCoreWSHelper.UploadFileToInbox(importedFile, Path.GetFileName(importedFile))
+        BBCoreWSHelper.ProcessInbox(True)
+        Dim customer = CustomerData.GetCustomerFromGuid(customerGuid)
+        Dim farm = CustomerData.GetFarmFromGuid(customerGuid, farmGuid)
+        CustomerStore.SetState(New CustomerAction(CustomerActionType.UPDATE_SELECTED_FIELD, New CustomerPayload(customer, farm, CustomerData.GetFieldFromGuid(customerGuid, farmGuid, fieldGuid))))
+
+        ' As selecting the field fills the list, then the user picks the date.
+        Dim main As New frmMain
+        main.UpdateDateListForField()
+        Dim dates = CType(Find(Of Windows.Forms.ToolStrip)(main, "toolJob").Items("toolJobDateList"), Windows.Forms.ToolStripComboBox)
+        dates.SelectedItem = "05-03-2025"
+        ' The date the job grid lists the jobs of.
+        Assert.Equal(New Date(2025, 3, 5), main.SelectedJobDate)
+        main.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub JobIsMovedToAnotherFieldThenDeletedWithItsFiles()
         DrawBoundary(customerGuid, farmGuid, fieldGuid)
         Dim otherFieldGuid = BBCoreWSHelper.AddField(farmGuid, "South Field")

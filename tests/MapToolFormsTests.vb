@@ -85,6 +85,47 @@ Public Class MapToolFormsTests
     End Sub
 
     <Fact>
+    Public Sub AContourMapIsBuiltWhenBuiltAgainAfterACancel()
+        AddSquareBoundaryJob()
+        ' Conductivity readings imported from CSV, as frmImportCSVConductivity's Convert and Upload does.
+        Dim csv As String = FileHelper.TempFolder & "scan.csv"
+        File.WriteAllLines(csv, {"Longitude,Latitude,Shallow,Deep,Altitude", "-1.2497,52.5002,10,20,100", "-1.2488,52.5002,20,30,101",
+                                 "-1.2497,52.5007,30,40,102", "-1.2488,52.5007,40,50,103", "-1.2492,52.5004,25,35,104"})
+        Assert.True(CSVData.ImportCSVData(csv))
+        Dim scan As PWXML = CSVData.ConvertCSVDataToPointDataConductivityPwxml(0, 1, 2, 3, 4)
+        scan.PWXMLHeader.CustomerName = customer.CompanyName
+        scan.PWXMLHeader.FarmName = farm.Name
+        scan.PWXMLHeader.FieldName = field.Name
+        Dim scanFile As String = FileHelper.TempFolder & scan.CreateXMLFileNameOnly()
+        scan.WriteXMLDataToDisk(scanFile, "converter program", True, "WT3")
+        BBCoreWSHelper.UploadFileToInbox(scanFile, Path.GetFileName(scanFile))
+        BBCoreWSHelper.ProcessInbox(True)
+        BBCoreWSHelper.GetListOfJobs(field.Guid)
+        Dim job As Job = CustomerData.Jobs.Single(Function(found) found.OperationTypeId = 8)
+        Assert.True(WebSync.CheckLocalFileAndDownload(job.XMLFilename, False))
+
+        ' The job toolbar's Build Contour Map twice on one form: Cancel on the min/max dialog, then
+        ' OK. A form that never starts its work is closed after half a minute.
+        messageCloser.Stop()
+        Dim answers As New Queue(Of String)({"btnCancel", "btnOK"})
+        Dim giveUp As Date = Now.AddSeconds(30)
+        Dim form As New frmBuildContourMap With {.SelectedJobGUID = job.Guid}
+        Using clicker As New Timer With {.Interval = 100}
+            AddHandler clicker.Tick, Sub()
+                                         Dim histogram = Application.OpenForms.OfType(Of frmMinMaxHistogram)().FirstOrDefault(Function(open) open.Visible)
+                                         If histogram IsNot Nothing AndAlso answers.Count > 0 Then Click(histogram, answers.Dequeue())
+                                         If Now > giveUp Then form.Close()
+                                     End Sub
+            clicker.Start()
+            form.ShowDialog()
+            form.ShowDialog()
+        End Using
+
+        BBCoreWSHelper.GetListOfJobs(field.Guid)
+        Assert.Equal({"Altitude", "Deep", "Shallow", "Shallow3"}, CustomerData.Jobs.Where(Function(found) found.OperationTypeId = 9).Select(Function(found) found.LayerName).OrderBy(Function(name) name))
+    End Sub
+
+    <Fact>
     Public Sub EditedColourRangesAreSavedToTheColoursFile()
         ColorRanges.ColorRangeList.Clear()
         ColorRanges.BuildPRange()
