@@ -14,7 +14,7 @@ Public Class ScoutHelper
         ' merged.
         InitMergedFolder(DevicesFolder)
         For i As Integer = 0 To Devices.Count - 1
-            DevicesSplit = Devices(i).Split("\")
+            DevicesSplit = Devices(i).Split(IO.Path.DirectorySeparatorChar)
             ' GetDirectories returns full paths, so the last segment is the device folder name.
             DeviceId = DevicesSplit(DevicesSplit.Count - 1)
             ' ScoutMerged sits beside the device folders and must not be read as a device.

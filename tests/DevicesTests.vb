@@ -162,4 +162,13 @@ Public Class DevicesTests
         BBCoreWSHelper.DeleteDevice(other)
     End Sub
 
+    <Fact>
+    Public Sub ScoutDataIsProcessedASecondTime()
+        ' The first run makes the ScoutMerged folder beside the device folders; the second must
+        ' not take it for a device.
+        FileHelper.DataFolder = IO.Path.Combine(IO.Path.GetTempPath(), "ScoutTest" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        ScoutHelper.ProcessScoutDataForAllDevices()
+        ScoutHelper.ProcessScoutDataForAllDevices()
+    End Sub
+
 End Class
