@@ -662,10 +662,13 @@ Partial Public Class frmMain
     End Sub
 
     Public Sub ResizeJobGrid()
-        grdJobs.Top = toolJob.Height
-        ' The grid fills the panel below the job toolbar.
-        grdJobs.Height = SplitContainer3.Panel2.Height - toolJob.Height
-        grdJobs.Width = SplitContainer3.Panel2.Width
+        ' Under Mono the panel has no size while the Mapping tab is hidden: the grid keeps its own.
+        If SplitContainer3.Panel2.Width > 0 Then
+            grdJobs.Top = toolJob.Height
+            ' The grid fills the panel below the job toolbar.
+            grdJobs.Height = SplitContainer3.Panel2.Height - toolJob.Height
+            grdJobs.Width = SplitContainer3.Panel2.Width
+        End If
         ' Skips column sizing until SetupJobGrid has created the columns.
         If grdJobs.Columns.Count > 0 Then
             grdJobs.Columns(0).Width = 60
