@@ -1,10 +1,11 @@
 #!/usr/bin/env bash
-# Builds the program and the server stand-in, starts the stand-in on 127.0.0.1:8090 (data in
-# $WEBTRACK_DATA, default ~/webtrack-data), then the program under Mono; stops the stand-in when
-# the program closes.
+# Installs what is missing (setup.sh), builds the program and the server stand-in, starts the
+# stand-in on 127.0.0.1:8090 (data in $WEBTRACK_DATA, default ~/webtrack-data), then the program
+# under Mono; stops the stand-in when the program closes.
 set -euo pipefail
 cd "$(dirname "$0")"
 DATA="${WEBTRACK_DATA:-$HOME/webtrack-data}"
+bash setup.sh
 dotnet build src/BlackBoxCore.vbproj -nologo -v:q
 dotnet build stubs/WebTrack/WebTrack.vbproj -nologo -v:q
 LOG="$(mktemp)"

@@ -110,12 +110,20 @@ Public Class ReportAndSamplingFormsTests
             ' Entry 0 is no lime: the pH map alone, on the report without lime.
             Find(Of ComboBox)(form, "drpLimeProduct").SelectedIndex = 0
             Dim reportedMap As String = Nothing
+            Dim previewPages As Integer = 0
             WhenShown(Of frmSingleReportNoLime)(Sub(report)
                                                     reportedMap = report.phFilename
+                                                    ' The preview draws the report's page as it paints; with no printer in CUPS,
+                                                    ' Mono's preview draws none and blocks in a "No printers are installed." box.
+                                                    Dim preview As PrintPreviewControl = Find(Of PrintPreviewControl)(report, "PrintPreviewControl1")
+                                                    AddHandler preview.Document.PrintPage, Sub() previewPages += 1
+                                                    preview.InvalidatePreview()
+                                                    If preview.Document.PrinterSettings.IsValid Then preview.Refresh()
                                                     report.Close()
                                                 End Sub)
             Find(Of Button)(form, "btnProcess").PerformClick()
             Assert.True(File.Exists(reportedMap))
+            Assert.Equal(1, previewPages)
         End Using
 
         BBCoreWSHelper.GetListOfPHSummaryRecordsForField(field.Guid)
