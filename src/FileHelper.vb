@@ -69,6 +69,18 @@ Public Class FileHelper
     End Sub
 
     ''' <summary>
+    ''' Opens a document or web page in the desktop's program for it. Mono 6's shell-execute fails
+    ''' for both (Win32Exception); then the desktop's opener, xdg-open, opens it.
+    ''' </summary>
+    Public Shared Sub OpenInDesktop(ByVal target As String)
+        Try
+            Process.Start(target)
+        Catch ex As System.ComponentModel.Win32Exception
+            Process.Start("xdg-open", """" & target & """")
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' The same name with another extension, given without its dot: "a.xml" and "leg" give "a.leg".
     ''' </summary>
     Public Shared Function ReplaceFileExtention(ByVal filename As String, ByVal extension As String) As String

@@ -61,12 +61,7 @@ Public Class PDFViewer
         pdfReader.Dispose()
         ' The PDF opens in the program registered for it. The reader is released first so that
         ' program can open the file.
-        Try
-            System.Diagnostics.Process.Start(pdfFilename)
-        Catch ex As System.ComponentModel.Win32Exception
-            ' Mono 6's shell-execute fails for a document; the desktop's opener opens it instead.
-            System.Diagnostics.Process.Start("xdg-open", """" & pdfFilename & """")
-        End Try
+        FileHelper.OpenInDesktop(pdfFilename)
         Me.Close()
     End Sub
 

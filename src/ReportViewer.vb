@@ -111,12 +111,7 @@ Public Class ReportViewer
 
             ' Opens the PDF with the shell's default handler for printing; this runs only once the
             ' lock is released.
-            Try
-                System.Diagnostics.Process.Start(pdfFilename)
-            Catch ex As System.ComponentModel.Win32Exception
-                ' Mono 6's shell-execute fails for a document; the desktop's opener opens it instead.
-                System.Diagnostics.Process.Start("xdg-open", """" & pdfFilename & """")
-            End Try
+            FileHelper.OpenInDesktop(pdfFilename)
 
         End If
 

@@ -39,12 +39,7 @@ Public Class frmExpiredAccount
     End Function
 
     Private Sub PurchaseButton_Click(sender As Object, e As EventArgs) Handles PurchaseButton.Click
-        Try
-            System.Diagnostics.Process.Start("https://www.fieldrecorder.example/farm-data-recording")
-        Catch ex As System.ComponentModel.Win32Exception
-            ' Mono 6's shell-execute fails for a URL; the desktop's opener shows the page instead.
-            System.Diagnostics.Process.Start("xdg-open", """https://www.fieldrecorder.example/farm-data-recording""")
-        End Try
+        FileHelper.OpenInDesktop("https://www.fieldrecorder.example/farm-data-recording")
     End Sub
 
     Private Sub ContinueButton_Click(sender As Object, e As EventArgs) Handles ContinueButton.Click

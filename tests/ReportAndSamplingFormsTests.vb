@@ -67,6 +67,16 @@ Public Class ReportAndSamplingFormsTests
         timer.Start()
     End Sub
 
+    ''' <summary>
+    ''' Ticks every field of a farm report dialog and runs the report, closing its PDF viewer.
+    ''' </summary>
+    Private Shared Sub RunForEveryField(form As Form)
+        form.Show()
+        Find(Of Button)(form, "SelectAllButton").PerformClick()
+        WhenShown(Of PDFViewer)(Sub(viewer) viewer.Close())
+        Find(Of Button)(form, "RunReportButton").PerformClick()
+    End Sub
+
     Private Shared Function PdfText(filename As String) As String
         Using pdftotext As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & filename & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
             Return pdftotext.StandardOutput.ReadToEnd()
@@ -211,10 +221,7 @@ Public Class ReportAndSamplingFormsTests
 
         Using form As New FarmpHDetailReportDialog
             form.Init(New GMap.NET.PointLatLng(52.001, -0.998), 15)
-            form.Show()
-            Find(Of Button)(form, "SelectAllButton").PerformClick()
-            WhenShown(Of PDFViewer)(Sub(viewer) viewer.Close())
-            Find(Of Button)(form, "RunReportButton").PerformClick()
+            RunForEveryField(form)
         End Using
 
         Dim text As String = PdfText(FileHelper.TempFolder & "FarmDetailReport.pdf")
@@ -233,10 +240,7 @@ Public Class ReportAndSamplingFormsTests
 
         Using form As New FarmBoundaryReportDialog
             form.Init(New GMap.NET.PointLatLng(52.001, -0.998), 15)
-            form.Show()
-            Find(Of Button)(form, "SelectAllButton").PerformClick()
-            WhenShown(Of PDFViewer)(Sub(viewer) viewer.Close())
-            Find(Of Button)(form, "RunReportButton").PerformClick()
+            RunForEveryField(form)
         End Using
 
         Dim text As String = PdfText(FileHelper.TempFolder & "FarmMapReport.pdf")
