@@ -45,7 +45,7 @@ Namespace WebTrack
                                                                 .OperationType = opTypeName, .LayerName = layerName, .OperatorName = store.UsernameOf(userGuid),
                                                                 .EndOfJob = Now, .JobSize = jobSize}
                                     account.MapJobs.Add(New MapJobRecord With {.FieldGuid = field.Field.FieldGuid, .Job = job})
-                                    If opTypeId = 0 Then field.Size.SizeCustomer = jobSize : field.Size.SizeCropArea = jobSize
+                                    If opTypeId = 0 Then field.SetBoundaryArea(jobSize)
                                     jobGuid = job.Guid
                                     Return Outcome.SUCCESS
                                 End Function, saves:=True)
@@ -123,8 +123,7 @@ Namespace WebTrack
                                            Next
                                            record.Job.XMLFilename = newFilename
                                            record.Job.JobSize = boundary.CalcAreaOfPolygon()
-                                           account.FindField(record.FieldGuid).Size.SizeCustomer = record.Job.JobSize
-                                           account.FindField(record.FieldGuid).Size.SizeCropArea = record.Job.JobSize
+                                           account.FindField(record.FieldGuid).SetBoundaryArea(record.Job.JobSize)
                                            Return Outcome.SUCCESS
                                        End Function, saves:=True) = Outcome.SUCCESS
         End Function
@@ -217,7 +216,7 @@ Namespace WebTrack
                                             .Id = store.NewId(), .Guid = Guid.NewGuid().ToString(), .XMLFilename = filename, .OperationTypeId = header.OptypeId,
                                             .OperationType = header.OpTypeName, .LayerName = If(header.OpSubtypename, ""), .OperatorName = If(header.OperatorName, ""),
                                             .EndOfJob = If(endOfJob = Date.MinValue, Now, endOfJob), .JobSize = header.JobSizeHa}})
-                                        If updateFieldArea AndAlso header.OptypeId = 0 Then field.Size.SizeCustomer = header.JobSizeHa : field.Size.SizeCropArea = header.JobSizeHa
+                                        If updateFieldArea AndAlso header.OptypeId = 0 Then field.SetBoundaryArea(header.JobSizeHa)
                                         count += 1
                                     Next
                                     Return Outcome.SUCCESS

@@ -242,6 +242,14 @@ Namespace WebTrack
         Public Field As ViewFieldDTO
         Public Size As New FieldSizeDTO
         Public Info As FieldInfo_RecordDef
+
+        ''' <summary>
+        ''' A boundary's area (ha) becomes the field's size and its cropped area.
+        ''' </summary>
+        Public Sub SetBoundaryArea(area As Double)
+            Size.SizeCustomer = area
+            Size.SizeCropArea = area
+        End Sub
     End Class
 
     Public Class CroppingFieldRecord
