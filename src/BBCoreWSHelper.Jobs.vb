@@ -68,6 +68,8 @@ Partial Public Class BBCoreWSHelper
     ''' </summary>
     Public Shared Sub AddBoundaryJobToWT3DB(ByVal customerGuid As String, ByVal farmGuid As String, ByVal fieldGuid As String, ByVal filename As String, ByVal area As Double)
         AddJobToWT3DBReturnJobGUID(customerGuid, farmGuid, fieldGuid, filename, area, 0, "Boundary", "")
+        ' The field's size comes from its new boundary, so the farm's field list is read back.
+        UpdateListOfFieldsFaster(customerGuid, farmGuid)
     End Sub
 
     Public Shared Sub DeleteJobs(ByVal jobGuids As List(Of String))

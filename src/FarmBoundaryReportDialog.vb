@@ -278,7 +278,7 @@ Public Class FarmBoundaryReportDialog
 
         If (selectedFieldGuids.Count > 0) Then
             ' The path is the same on every run, so each report replaces the previous file.
-            Dim reportFilename As String = FileHelper.TempFolder + "\FarmMapReport.pdf"
+            Dim reportFilename As String = FileHelper.TempFolder + "FarmMapReport.pdf"
 
             ' Capture the map as shown at click time into BoundaryMapBmp. BuildPDF reads that
             ' bitmap, so this has to happen before BuildPDF or the report gets a blank map.

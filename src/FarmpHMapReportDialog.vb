@@ -237,7 +237,7 @@ Public Class FarmpHMapReportDialog
 
         If mapReport.Count > 0 Then
             ' Each run writes the same temp file name.
-            Dim PDFReportFilename As String = FileHelper.TempFolder & "\FarmMapReport.pdf"
+            Dim PDFReportFilename As String = FileHelper.TempFolder & "FarmMapReport.pdf"
             ' Order matters here. BuildpHMap fills each record's Extents, which BuildLimeMap
             ' reuses to place field names. BuildBoundaryMaps then restores the on-screen boundary
             ' view after the lime overlays are cleared.

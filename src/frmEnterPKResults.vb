@@ -1119,11 +1119,11 @@ Public Class frmEnterPKResults
                     MsgBox("One of the values are missing", MsgBoxStyle.OkOnly, "Problem")
                     Exit Sub
                 End If
-                If Convert.ToSingle(gridResults.Rows.Item(t).Cells(4).Value) = 0 Then
-                    MsgBox("One of the pH values is zero, please check", MsgBoxStyle.OkOnly, "Problem")
-                    Exit Sub
-                End If
             Next b
+            If Convert.ToSingle(gridResults.Rows.Item(t).Cells(4).Value) = 0 Then
+                MsgBox("One of the pH values is zero, please check", MsgBoxStyle.OkOnly, "Problem")
+                Exit Sub
+            End If
         Next t
 
         If SelectedCustomerIndex = -1 Then
@@ -1201,11 +1201,11 @@ Public Class frmEnterPKResults
                     MsgBox("One of the values are missing", MsgBoxStyle.OkOnly, "Problem")
                     Exit Sub
                 End If
-                If Convert.ToSingle(gridResults.Rows.Item(t).Cells(4).Value) = 0 Then
-                    MsgBox("One of the pH values is zero, please check", MsgBoxStyle.OkOnly, "Problem")
-                    Exit Sub
-                End If
             Next b
+            If Convert.ToSingle(gridResults.Rows.Item(t).Cells(4).Value) = 0 Then
+                MsgBox("One of the pH values is zero, please check", MsgBoxStyle.OkOnly, "Problem")
+                Exit Sub
+            End If
         Next t
 
         If SelectedCustomerIndex = -1 Then

@@ -398,6 +398,8 @@ Partial Public Class frmMain
             Exit Sub
         End If
         If tabMain.SelectedTab.Equals(tabMap) Then
+            ' Under Mono the hidden tab's panels are not sized while the window is resized.
+            ResizeAllObjects()
 
 
             'On entry to the map tab we always want all objects on the map not just those currently in the currently viewport

@@ -148,6 +148,7 @@ Public Class frmPKReportOnly
     Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
         PrintDialog1.UseEXDialog = True
         If PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            PrintDocument1.PrintController = New Printing.StandardPrintController()
             PrintDocument1.Print()
         End If
         Me.Close()

@@ -296,6 +296,7 @@ Public Class frmSingleReport
         Handles btnPrint.Click
         PrintDialog1.UseEXDialog = True
         If PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            PrintDocument1.PrintController = New Printing.StandardPrintController()
             PrintDocument1.Print()
         End If
         ' The form closes whether printing was confirmed or cancelled.

@@ -80,4 +80,25 @@ Public Class MainFormStartTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub MapFillsItsPanelAfterTheWindowIsResizedOnAnotherTab()
+        Dim started = StartedMain()
+        Dim tabs = Find(Of TabControl)(started, "tabMain")
+        Try
+            started.Show()
+            started.WindowState = FormWindowState.Normal
+            tabs.SelectedTab = tabs.TabPages("tabConfig")
+            Application.DoEvents()
+            started.Size = New Drawing.Size(1300, 900)
+            Application.DoEvents()
+            tabs.SelectedTab = tabs.TabPages("tabMap")
+            Application.DoEvents()
+            Dim panel = Find(Of SplitContainer)(started, "SplitContainer3").Panel1
+            Assert.NotEqual(0, panel.Width)
+            Assert.Equal(panel.Size, MapHelper.MainMap.Size)
+        Finally
+            started.Hide()
+        End Try
+    End Sub
+
 End Class

@@ -53,13 +53,13 @@ Public Class ReportAndSamplingFormsTests
     End Sub
 
     ''' <summary>
-    ''' Runs answer on the next T shown, from a timer on this thread; it fires inside the modal loop
-    ''' of the ShowDialog that shows it.
+    ''' Runs answer on the next T shown (that isIt picks, when given), from a timer on this thread;
+    ''' it fires inside the modal loop of the ShowDialog that shows it.
     ''' </summary>
-    Private Shared Sub WhenShown(Of T As Form)(answer As Action(Of T))
+    Private Shared Sub WhenShown(Of T As Form)(answer As Action(Of T), Optional isIt As Func(Of T, Boolean) = Nothing)
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick, Sub()
-                                   Dim shown As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(form) form.Visible)
+                                   Dim shown As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(form) form.Visible AndAlso (isIt Is Nothing OrElse isIt(form)))
                                    If shown Is Nothing Then Return
                                    timer.Dispose()
                                    answer(shown)
@@ -68,19 +68,30 @@ Public Class ReportAndSamplingFormsTests
     End Sub
 
     ''' <summary>
-    ''' Ticks every field of a farm report dialog and runs the report, closing its PDF viewer.
+    ''' Ticks every field of a farm report dialog and runs the report; answer gets its PDF viewer.
     ''' </summary>
-    Private Shared Sub RunForEveryField(form As Form)
+    Private Shared Sub RunForEveryField(form As Form, answer As Action(Of PDFViewer))
         form.Show()
         Find(Of Button)(form, "SelectAllButton").PerformClick()
-        WhenShown(Of PDFViewer)(Sub(viewer) viewer.Close())
+        WhenShown(answer)
         Find(Of Button)(form, "RunReportButton").PerformClick()
     End Sub
 
-    Private Shared Function PdfText(filename As String) As String
-        Using pdftotext As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & filename & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            Return pdftotext.StandardOutput.ReadToEnd()
+    Private Shared Function Output(program As String, arguments As String) As String
+        Using run As Process = Process.Start(New ProcessStartInfo(program, arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Return run.StandardOutput.ReadToEnd()
         End Using
+    End Function
+
+    ''' <summary>
+    ''' The jobs CUPS holds, completed ones included.
+    ''' </summary>
+    Private Shared Function CupsJobs() As Integer
+        Return Output("lpstat", "-W all -o").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Length
+    End Function
+
+    Private Shared Function PdfText(filename As String) As String
+        Return Output("pdftotext", """" & filename & """ -")
     End Function
 
     ''' <summary>
@@ -121,19 +132,28 @@ Public Class ReportAndSamplingFormsTests
             Find(Of ComboBox)(form, "drpLimeProduct").SelectedIndex = 0
             Dim reportedMap As String = Nothing
             Dim previewPages As Integer = 0
+            Dim printedJobs As Integer = 0
             WhenShown(Of frmSingleReportNoLime)(Sub(report)
                                                     reportedMap = report.phFilename
                                                     ' The preview draws the report's page as it paints; with no printer in CUPS,
                                                     ' Mono's preview draws none and blocks in a "No printers are installed." box.
                                                     Dim preview As PrintPreviewControl = Find(Of PrintPreviewControl)(report, "PrintPreviewControl1")
-                                                    AddHandler preview.Document.PrintPage, Sub() previewPages += 1
+                                                    Dim pages As Integer = 0
+                                                    AddHandler preview.Document.PrintPage, Sub() pages += 1
                                                     preview.InvalidatePreview()
                                                     If preview.Document.PrinterSettings.IsValid Then preview.Refresh()
-                                                    report.Close()
+                                                    previewPages = pages
+
+                                                    ' Print, with OK in the print dialog, sends a job to the default printer.
+                                                    Dim jobs As Integer = CupsJobs()
+                                                    WhenShown(Of Form)(Sub(dialog) CType(dialog.AcceptButton, Button).PerformClick(), Function(open) open.Modal AndAlso open IsNot report)
+                                                    Find(Of Button)(report, "btnPrint").PerformClick()
+                                                    printedJobs = CupsJobs() - jobs
                                                 End Sub)
             Find(Of Button)(form, "btnProcess").PerformClick()
             Assert.True(File.Exists(reportedMap))
             Assert.Equal(1, previewPages)
+            Assert.Equal(1, printedJobs)
         End Using
 
         BBCoreWSHelper.GetListOfPHSummaryRecordsForField(field.Guid)
@@ -221,7 +241,7 @@ Public Class ReportAndSamplingFormsTests
 
         Using form As New FarmpHDetailReportDialog
             form.Init(New GMap.NET.PointLatLng(52.001, -0.998), 15)
-            RunForEveryField(form)
+            RunForEveryField(form, Sub(viewer) viewer.Close())
         End Using
 
         Dim text As String = PdfText(FileHelper.TempFolder & "FarmDetailReport.pdf")
@@ -234,16 +254,28 @@ Public Class ReportAndSamplingFormsTests
     <Fact>
     Public Sub FarmBoundaryReportListsTheFieldsBoundaryArea()
         Dim state As CustomerState = CustomerStore.GetState()
-        ' As NewBoundary saves a boundary drawn on the map, then the tree reloads the farm's fields.
+        ' As NewBoundary saves a boundary drawn on the map.
         BBCoreWSHelper.AddBoundaryJobToWT3DB(state.selectedCustomer.Guid, state.selectedFarm.Guid, field.Guid, field.Guid & ".bnd", 9.04)
-        BBCoreWSHelper.UpdateListOfFieldsFaster(state.selectedCustomer.Guid, state.selectedFarm.Guid)
 
-        Using form As New FarmBoundaryReportDialog
-            form.Init(New GMap.NET.PointLatLng(52.001, -0.998), 15)
-            RunForEveryField(form)
-        End Using
+        ' Print in the viewer hands the PDF to the desktop's opener, xdg-open: here a script that
+        ' copies the file it is given to xdg-open.pdf, found first on the PATH.
+        Dim opener As String = Path.Combine(FileHelper.DataFolder, "opener")
+        Directory.CreateDirectory(opener)
+        File.WriteAllText(Path.Combine(opener, "xdg-open"), "#!/bin/sh" & vbLf & "cp ""$1"" ""$0.part"" && mv ""$0.part"" ""$0.pdf""" & vbLf)
+        Output("chmod", "+x """ & Path.Combine(opener, "xdg-open") & """")
+        Dim searchPath As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", opener & ":" & searchPath)
+        Try
+            Using form As New FarmBoundaryReportDialog
+                form.Init(New GMap.NET.PointLatLng(52.001, -0.998), 15)
+                RunForEveryField(form, Sub(viewer) Find(Of Button)(viewer, "PrintButton").PerformClick())
+            End Using
+            Threading.SpinWait.SpinUntil(Function() File.Exists(Path.Combine(opener, "xdg-open.pdf")), 10000)
+        Finally
+            Environment.SetEnvironmentVariable("PATH", searchPath)
+        End Try
 
-        Dim text As String = PdfText(FileHelper.TempFolder & "FarmMapReport.pdf")
+        Dim text As String = PdfText(Path.Combine(opener, "xdg-open.pdf"))
         Assert.Contains("North Field", text)
         Assert.Contains("Total Area (ha): 9.04", text)
     End Sub
@@ -279,6 +311,33 @@ Public Class ReportAndSamplingFormsTests
 
         Dim pRecord As ReportPKMgHistoryRecord = BBCoreWSHelper.GetListOfPKMgSummaryRecordsForFarm(CustomerStore.GetState().selectedFarm.Guid).Single(Function(record) record.Nutrient = "P")
         Assert.Equal(0, pRecord.MinNutrient)
+    End Sub
+
+    <Fact>
+    Public Sub PKMgResultsWithAnEmptypHAreRefusedAsMissing()
+        BuildPlan()
+        Dim refusal As String = Nothing
+        Using form As New frmEnterPKResults
+            form.Show()
+            Find(Of ComboBox)(form, "drpSamplePlan").SelectedIndex = 0
+            Dim grid As DataGridView = Find(Of DataGridView)(form, "gridResults")
+            For i = 0 To grid.Rows.Count - 1
+                For b = 1 To 3
+                    grid.Rows(i).Cells(b).Value = "20"
+                Next
+                grid.Rows(i).Cells(4).Value = "6.0"
+            Next
+            ' The grid empties a pH of 0 typed in, after its range message.
+            grid.Rows(0).Cells(4).Value = ""
+            WhenShown(Of Form)(Sub(message)
+                                   refusal = message.Text
+                                   message.Close()
+                               End Sub, Function(open) open.Modal)
+            Find(Of Button)(form, "btnBuildMapsOnly").PerformClick()
+        End Using
+
+        Assert.Equal("Problem", refusal)
+        Assert.Empty(BBCoreWSHelper.GetListOfPKMgSummaryRecordsForFarm(CustomerStore.GetState().selectedFarm.Guid))
     End Sub
 
     <Fact>
