@@ -290,19 +290,28 @@ Public Class ReportAndSamplingFormsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' frmEnterPKResults shown on a new 100 m plan of the field, each row filled with P from p(row),
+    ''' K, Mg and a pH of 6.0.
+    ''' </summary>
+    Private Function ShowPKMgResults(p As Func(Of Integer, Integer)) As frmEnterPKResults
+        BuildPlan()
+        Dim form As New frmEnterPKResults
+        form.Show()
+        Find(Of ComboBox)(form, "drpSamplePlan").SelectedIndex = 0
+        Dim grid As DataGridView = Find(Of DataGridView)(form, "gridResults")
+        For i = 0 To grid.Rows.Count - 1
+            grid.Rows(i).Cells(1).Value = p(i).ToString()
+            grid.Rows(i).Cells(2).Value = (90 + i * 10).ToString()
+            grid.Rows(i).Cells(3).Value = (40 + i * 5).ToString()
+            grid.Rows(i).Cells(4).Value = "6.0"
+        Next
+        Return form
+    End Function
+
     <Fact>
     Public Sub PKMgResultsWithAPOfZeroBuildTheMaps()
-        BuildPlan()
-        Using form As New frmEnterPKResults, closer As New Timer With {.Interval = 50}
-            form.Show()
-            Find(Of ComboBox)(form, "drpSamplePlan").SelectedIndex = 0
-            Dim grid As DataGridView = Find(Of DataGridView)(form, "gridResults")
-            For i = 0 To grid.Rows.Count - 1
-                grid.Rows(i).Cells(1).Value = (i * 2).ToString()
-                grid.Rows(i).Cells(2).Value = (90 + i * 10).ToString()
-                grid.Rows(i).Cells(3).Value = (40 + i * 5).ToString()
-                grid.Rows(i).Cells(4).Value = "6.0"
-            Next
+        Using form As frmEnterPKResults = ShowPKMgResults(Function(i) i * 2), closer As New Timer With {.Interval = 50}
             ' Closes the report, or the message that refuses the results.
             AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(open) open.Modal).ToList().ForEach(Sub(dialog) dialog.Close())
             closer.Start()
@@ -315,20 +324,10 @@ Public Class ReportAndSamplingFormsTests
 
     <Fact>
     Public Sub PKMgResultsWithAnEmptypHAreRefusedAsMissing()
-        BuildPlan()
         Dim refusal As String = Nothing
-        Using form As New frmEnterPKResults
-            form.Show()
-            Find(Of ComboBox)(form, "drpSamplePlan").SelectedIndex = 0
-            Dim grid As DataGridView = Find(Of DataGridView)(form, "gridResults")
-            For i = 0 To grid.Rows.Count - 1
-                For b = 1 To 3
-                    grid.Rows(i).Cells(b).Value = "20"
-                Next
-                grid.Rows(i).Cells(4).Value = "6.0"
-            Next
+        Using form As frmEnterPKResults = ShowPKMgResults(Function(i) 20)
             ' The grid empties a pH of 0 typed in, after its range message.
-            grid.Rows(0).Cells(4).Value = ""
+            Find(Of DataGridView)(form, "gridResults").Rows(0).Cells(4).Value = ""
             WhenShown(Of Form)(Sub(message)
                                    refusal = message.Text
                                    message.Close()
@@ -342,18 +341,8 @@ Public Class ReportAndSamplingFormsTests
 
     <Fact>
     Public Sub RecommendationRunBuildsTheVRTsOfTheYearsChosen()
-        BuildPlan()
         Dim reportedVRT As String = Nothing
-        Using form As New frmEnterPKResults
-            form.Show()
-            Find(Of ComboBox)(form, "drpSamplePlan").SelectedIndex = 0
-            Dim grid As DataGridView = Find(Of DataGridView)(form, "gridResults")
-            For i = 0 To grid.Rows.Count - 1
-                grid.Rows(i).Cells(1).Value = (8 + i).ToString()
-                grid.Rows(i).Cells(2).Value = (90 + i * 10).ToString()
-                grid.Rows(i).Cells(3).Value = (40 + i * 5).ToString()
-                grid.Rows(i).Cells(4).Value = "6.0"
-            Next
+        Using form As frmEnterPKResults = ShowPKMgResults(Function(i) 8 + i)
             ' Years 1 and 2 of the first crop, with no manure; TSP, MOP and CalMag.
             WhenShown(Of frmBuildRecommendation)(Sub(dialog)
                                                      Find(Of CheckBox)(dialog, "chkYear2").Checked = True
