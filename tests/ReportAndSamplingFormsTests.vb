@@ -311,10 +311,9 @@ Public Class ReportAndSamplingFormsTests
 
     <Fact>
     Public Sub PKMgResultsWithAPOfZeroBuildTheMaps()
-        Using form As frmEnterPKResults = ShowPKMgResults(Function(i) i * 2), closer As New Timer With {.Interval = 50}
+        Using form As frmEnterPKResults = ShowPKMgResults(Function(i) i * 2)
             ' Closes the report, or the message that refuses the results.
-            AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(open) open.Modal).ToList().ForEach(Sub(dialog) dialog.Close())
-            closer.Start()
+            WhenShown(Of Form)(Sub(dialog) dialog.Close(), Function(open) open.Modal)
             Find(Of Button)(form, "btnBuildMapsOnly").PerformClick()
         End Using
 
