@@ -29,7 +29,12 @@ Public Class CSVExportTemplateHelper
         Try
             ' The in-memory list is replaced only when the whole file parses; on any read or parse
             ' error it stays unchanged.
-            CSVExportTemplates = JsonConvert.DeserializeObject(Of List(Of CSVExportTemplate))(infile.ReadToEnd())
+            Dim loaded As List(Of CSVExportTemplate) = JsonConvert.DeserializeObject(Of List(Of CSVExportTemplate))(infile.ReadToEnd())
+            If loaded Is Nothing Then
+                infile.Close()
+                Return False
+            End If
+            CSVExportTemplates = loaded
         Catch ex As Exception
             infile.Close()
             Return False
