@@ -63,9 +63,12 @@ Public Class CSVImportHelper
         FileName = lPWXML.CreateXMLFileNameOnly
         JobID = FileHelper.TempFolder + FileName
         lPWXML.WriteXMLDataToDisk(JobID, "BBCore", True, "WT3")
-        BBCoreWSHelper.UploadFileToInbox(JobID, FileName)
-        BBCoreWSHelper.ProcessInbox(True)
-        FileHelper.DeleteFile(JobID)
+        Try
+            BBCoreWSHelper.UploadFileToInbox(JobID, FileName)
+            BBCoreWSHelper.ProcessInbox(True)
+        Finally
+            FileHelper.DeleteFile(JobID)
+        End Try
     End Sub
 
     ''' <summary>
@@ -113,10 +116,12 @@ Public Class CSVImportHelper
         lPWXML.AddPointValueColumn("Deep")
         lPWXML.AddPointValueColumn("Altitude")
 
-        ' Only the coordinate indices are compared with the row length before the value columns
-        ' are read.
+        ' The coordinate and value indices are compared with the row length before the value
+        ' columns are read.
         For Each Row In CSVData.CSVDataString
-            If template.LatitudeColumn < Row.Values.Count And template.LongitudeColumn < Row.Values.Count Then
+            If template.LatitudeColumn < Row.Values.Count And template.LongitudeColumn < Row.Values.Count _
+                    And template.ShallowColumn < Row.Values.Count And template.DeepColumn < Row.Values.Count _
+                    And template.AltitudeColumn < Row.Values.Count Then
                 Dim ID As Long
                 ID = lPWXML.AddPointValuePoint(Convert.ToDouble(Row.Values(template.LongitudeColumn)), Convert.ToDouble(Row.Values(template.LatitudeColumn)))
                 lPWXML.SetPointValueValue(ID, 0, Convert.ToDouble(Row.Values(template.ShallowColumn)))
@@ -128,9 +133,12 @@ Public Class CSVImportHelper
         FileName = lPWXML.CreateXMLFileNameOnly
         JobID = FileHelper.TempFolder + FileName
         lPWXML.WriteXMLDataToDisk(JobID, "BBCore", True, "WT3")
-        BBCoreWSHelper.UploadFileToInbox(JobID, FileName)
-        BBCoreWSHelper.ProcessInbox(True)
-        FileHelper.DeleteFile(JobID)
+        Try
+            BBCoreWSHelper.UploadFileToInbox(JobID, FileName)
+            BBCoreWSHelper.ProcessInbox(True)
+        Finally
+            FileHelper.DeleteFile(JobID)
+        End Try
     End Sub
 
     ''' <summary>
@@ -217,9 +225,12 @@ Public Class CSVImportHelper
         FileName = lPWXML.CreateXMLFileNameOnly
         JobID = FileHelper.TempFolder + FileName
         lPWXML.WriteXMLDataToDisk(JobID, "BBCore", True, "WT3")
-        BBCoreWSHelper.UploadFileToInbox(JobID, FileName)
-        BBCoreWSHelper.ProcessInbox(True)
-        FileHelper.DeleteFile(JobID)
+        Try
+            BBCoreWSHelper.UploadFileToInbox(JobID, FileName)
+            BBCoreWSHelper.ProcessInbox(True)
+        Finally
+            FileHelper.DeleteFile(JobID)
+        End Try
     End Sub
 
     ''' <summary>
@@ -296,9 +307,12 @@ Public Class CSVImportHelper
         FileName = lPWXML.CreateXMLFileNameOnly
         JobID = FileHelper.TempFolder + FileName
         lPWXML.WriteXMLDataToDisk(JobID, "BBCore", True, "WT3")
-        BBCoreWSHelper.UploadFileToInbox(JobID, FileName)
-        BBCoreWSHelper.ProcessInbox(True)
-        FileHelper.DeleteFile(JobID)
+        Try
+            BBCoreWSHelper.UploadFileToInbox(JobID, FileName)
+            BBCoreWSHelper.ProcessInbox(True)
+        Finally
+            FileHelper.DeleteFile(JobID)
+        End Try
     End Sub
 
     ''' <summary>
@@ -388,9 +402,12 @@ Public Class CSVImportHelper
         FileName = lPWXML.CreateXMLFileNameOnly
         JobID = FileHelper.TempFolder + FileName
         lPWXML.WriteXMLDataToDisk(JobID, "BBCore", True, "WT3")
-        BBCoreWSHelper.UploadFileToInbox(JobID, FileName)
-        BBCoreWSHelper.ProcessInbox(True)
-        FileHelper.DeleteFile(JobID)
+        Try
+            BBCoreWSHelper.UploadFileToInbox(JobID, FileName)
+            BBCoreWSHelper.ProcessInbox(True)
+        Finally
+            FileHelper.DeleteFile(JobID)
+        End Try
     End Sub
 
     ''' <summary>
@@ -446,9 +463,12 @@ Public Class CSVImportHelper
         FileName = lPWXML.CreateXMLFileNameOnly
         JobID = FileHelper.TempFolder + FileName
         lPWXML.WriteXMLDataToDisk(JobID, "BBCore", True, "WT3")
-        BBCoreWSHelper.UploadFileToInbox(JobID, FileName)
-        BBCoreWSHelper.ProcessInbox(True)
-        FileHelper.DeleteFile(JobID)
+        Try
+            BBCoreWSHelper.UploadFileToInbox(JobID, FileName)
+            BBCoreWSHelper.ProcessInbox(True)
+        Finally
+            FileHelper.DeleteFile(JobID)
+        End Try
     End Sub
 
 End Class
