@@ -30,7 +30,9 @@ Public Class CSVImportTemplateHelper
 		End Try
 
 		Try
-			CSVImportTemplates = JsonConvert.DeserializeObject(Of List(Of CSVImportTemplate))(stream.ReadToEnd())
+			Dim loaded As List(Of CSVImportTemplate) = JsonConvert.DeserializeObject(Of List(Of CSVImportTemplate))(stream.ReadToEnd())
+			If loaded Is Nothing Then Throw New InvalidDataException("Template file contains no template list.")
+			CSVImportTemplates = loaded
 		Catch ex As Exception
 			stream.Close()
 			Return False
