@@ -194,17 +194,17 @@ Public Class CarbonMapBuilder
         numRange.UseTextColumn = False
         numRange.TextColumnName = ""
 
-        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#000000"), 0, 0.99, "0"))
-        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#FF0000"), 2, 2.99, "1"))
-        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#870015"), 4, 4.99, "2"))
-        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#FF7E26"), 6, 6.99, "3"))
-        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#B87956"), 8, 8.99, "4"))
-        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#FFF200"), 10, 10.99, "5"))
-        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#808000"), 12, 12.99, "6"))
-        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#00FF00"), 14, 14.99, "7"))
-        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#008000"), 16, 16.99, "8"))
-        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#003F00"), 18, 18.99, "9"))
-        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#00FFFF"), 20, 9999, "10"))
+        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#000000"), 0, 1.99, "0"))
+        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#FF0000"), 2, 3.99, "2"))
+        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#870015"), 4, 5.99, "4"))
+        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#FF7E26"), 6, 7.99, "6"))
+        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#B87956"), 8, 9.99, "8"))
+        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#FFF200"), 10, 11.99, "10"))
+        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#808000"), 12, 13.99, "12"))
+        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#00FF00"), 14, 15.99, "14"))
+        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#008000"), 16, 17.99, "16"))
+        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#003F00"), 18, 19.99, "18"))
+        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#00FFFF"), 20, 9999, "20"))
         numRange.NumColors = numRange.IndicyValues.Count
 
         ColorRanges.ColorRangeList.Add(numRange)
@@ -227,17 +227,17 @@ Public Class CarbonMapBuilder
         numRange.UseTextColumn = False
         numRange.TextColumnName = ""
 
-        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#000000"), 0, 0.99, "0"))
-        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#FF0000"), 2, 2.99, "1"))
-        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#870015"), 4, 4.99, "2"))
-        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#FF7E26"), 6, 6.99, "3"))
-        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#B87956"), 8, 8.99, "4"))
-        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#FFF200"), 10, 10.99, "5"))
-        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#808000"), 12, 12.99, "6"))
-        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#00FF00"), 14, 14.99, "7"))
-        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#008000"), 16, 16.99, "8"))
-        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#003F00"), 18, 18.99, "9"))
-        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#00FFFF"), 20, 9999, "10"))
+        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#000000"), 0, 1.99, "0"))
+        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#FF0000"), 2, 3.99, "2"))
+        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#870015"), 4, 5.99, "4"))
+        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#FF7E26"), 6, 7.99, "6"))
+        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#B87956"), 8, 9.99, "8"))
+        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#FFF200"), 10, 11.99, "10"))
+        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#808000"), 12, 13.99, "12"))
+        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#00FF00"), 14, 15.99, "14"))
+        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#008000"), 16, 17.99, "16"))
+        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#003F00"), 18, 19.99, "18"))
+        numRange.IndicyValues.Add(New IndicyType(Drawing.ColorTranslator.FromHtml("#00FFFF"), 20, 9999, "20"))
         numRange.NumColors = numRange.IndicyValues.Count
 
         ColorRanges.ColorRangeList.Add(numRange)
@@ -507,11 +507,14 @@ Public Class CarbonMapBuilder
         ' same Width and Height, so the rectangle covers it exactly.
         mapDisplay.Map.DrawToBitmap(bitmapToSaveNutrient, New Rectangle(0, 0, mapDisplay.Map.Width, mapDisplay.Map.Height))
         Dim fflayers As Graphics = Graphics.FromImage(bitmapToSaveNutrient)
+        DrawFieldNames(fflayers, mapDisplay, fieldnames, True)
+        fflayers.Dispose()
         ' The file name is TempFolder joined directly to the measure name, so TempFolder must end
         ' with a path separator. Each run overwrites the previous image for that measure. Save
         ' without an explicit format falls back to the PNG encoder for an in-memory bitmap, which
         ' matches the ".png" extension.
         bitmapToSaveNutrient.Save(FileHelper.TempFolder & carbonColumnName & ".png")
+        bitmapToSaveNutrient.Dispose()
     End Sub
 
 
