@@ -38,31 +38,35 @@ Public Class CarbonReportBuilder
 
         ' This must run before the first page, because every farm and field page reads its farm
         ' Min/Max from cabonMinMax.
-        cabonMinMax.CalculateMinMax(carbonRecords)
-
-        ' The ten farm pages come first, then ten pages per record. For example, 3 records give 10
-        ' + 30 = 40 pages. The last argument is the decimal places used for that measure's
-        ' figures.
-        AddFarmCarbonMap(carbonRecords, selectedCustomer, selectedFarm, "BulkDensityKgPerL", "Bulk Density kg/l", 2)
-        AddFarmCarbonMap(carbonRecords, selectedCustomer, selectedFarm, "SICPercent", "Soil Inorganic Carbon (SIC) %", 2)
-        AddFarmCarbonMap(carbonRecords, selectedCustomer, selectedFarm, "TotalCarbonPercent", "Total Carbon %", 1)
-        AddFarmCarbonMap(carbonRecords, selectedCustomer, selectedFarm, "TotalNitrogenPercent", "Total Nitrogen %", 2)
-        AddFarmCarbonMap(carbonRecords, selectedCustomer, selectedFarm, "CNRatio", "C:N Ratio", 1)
-        AddFarmCarbonMap(carbonRecords, selectedCustomer, selectedFarm, "OrganicMatterPercent", "Organic Matter %", 1)
-        AddFarmCarbonMap(carbonRecords, selectedCustomer, selectedFarm, "SOCPercent", "Soil Organic Carbon (SOC) %", 1)
-        AddFarmCarbonMap(carbonRecords, selectedCustomer, selectedFarm, "ActiveCarbonMgPerKg", "Active Carbon mg/kg", 1)
-        AddFarmCarbonMap(carbonRecords, selectedCustomer, selectedFarm, "ActiveCarbonPercent", "Active Carbon % of  SOC", 1)
-        AddFarmCarbonMap(carbonRecords, selectedCustomer, selectedFarm, "OCSTPerHa", "Organic Carbon Stock t/ha", 1)
-        AddFieldCarbonMap(carbonRecords, selectedCustomer, selectedFarm)
-
         Try
-            ' Only saving and releasing are inside the Try. An exception while drawing pages goes
-            ' to the caller without the message box.
-            doc.Save(filename)
-            doc.Dispose()
+            cabonMinMax.CalculateMinMax(carbonRecords)
+
+            ' The ten farm pages come first, then ten pages per record. For example, 3 records give 10
+            ' + 30 = 40 pages. The last argument is the decimal places used for that measure's
+            ' figures.
+            AddFarmCarbonMap(carbonRecords, selectedCustomer, selectedFarm, "BulkDensityKgPerL", "Bulk Density kg/l", 2)
+            AddFarmCarbonMap(carbonRecords, selectedCustomer, selectedFarm, "SICPercent", "Soil Inorganic Carbon (SIC) %", 2)
+            AddFarmCarbonMap(carbonRecords, selectedCustomer, selectedFarm, "TotalCarbonPercent", "Total Carbon %", 1)
+            AddFarmCarbonMap(carbonRecords, selectedCustomer, selectedFarm, "TotalNitrogenPercent", "Total Nitrogen %", 2)
+            AddFarmCarbonMap(carbonRecords, selectedCustomer, selectedFarm, "CNRatio", "C:N Ratio", 1)
+            AddFarmCarbonMap(carbonRecords, selectedCustomer, selectedFarm, "OrganicMatterPercent", "Organic Matter %", 1)
+            AddFarmCarbonMap(carbonRecords, selectedCustomer, selectedFarm, "SOCPercent", "Soil Organic Carbon (SOC) %", 1)
+            AddFarmCarbonMap(carbonRecords, selectedCustomer, selectedFarm, "ActiveCarbonMgPerKg", "Active Carbon mg/kg", 1)
+            AddFarmCarbonMap(carbonRecords, selectedCustomer, selectedFarm, "ActiveCarbonPercent", "Active Carbon % of  SOC", 1)
+            AddFarmCarbonMap(carbonRecords, selectedCustomer, selectedFarm, "OCSTPerHa", "Organic Carbon Stock t/ha", 1)
+            AddFieldCarbonMap(carbonRecords, selectedCustomer, selectedFarm)
+
+            Try
+                ' Only saving and releasing are inside the Try. An exception while drawing pages goes
+                ' to the caller without the message box.
+                doc.Save(filename)
+                doc.Dispose()
+                ReleaseDocument()
+            Catch ex As Exception
+                MsgBox("Unable to create the PDF file. The file maybe open in another application.")
+            End Try
+        Finally
             ReleaseDocument()
-        Catch ex As Exception
-            MsgBox("Unable to create the PDF file. The file maybe open in another application.")
         End Try
     End Sub
 
@@ -99,6 +103,9 @@ Public Class CarbonReportBuilder
         ' Resetting the flag lets the first page draw on the page the new document already has;
         ' later pages call NewPage first.
         firstPage = True
+        For Each image As Bitmap In images
+            image.Dispose()
+        Next
         images.Clear()
     End Sub
 
@@ -155,30 +162,30 @@ Public Class CarbonReportBuilder
 
         ' The map ends at margin*2 + map size, and this text starts at margin + 60 + map size.
         ' With margin 30 it sits 30 below the map, and the next lines follow 20 apart.
-        doc.DrawString(legendString, New Font("Arial", 10), New SolidBrush(Color.Black), New Point(pageWidth / 2, margin + 60 + (pageWidth - (margin * 2))))
-        doc.DrawString("Min: " & fmin, New Font("Arial", 10), New SolidBrush(Color.Black), New Point(pageWidth / 2, margin + 80 + (pageWidth - (margin * 2))))
-        doc.DrawString("Max: " & fmax, New Font("Arial", 10), New SolidBrush(Color.Black), New Point(pageWidth / 2, margin + 100 + (pageWidth - (margin * 2))))
+        doc.DrawString(legendString, smallArialFont, blackBrush, New Point(pageWidth / 2, margin + 60 + (pageWidth - (margin * 2))))
+        doc.DrawString("Min: " & fmin, smallArialFont, blackBrush, New Point(pageWidth / 2, margin + 80 + (pageWidth - (margin * 2))))
+        doc.DrawString("Max: " & fmax, smallArialFont, blackBrush, New Point(pageWidth / 2, margin + 100 + (pageWidth - (margin * 2))))
 
         ' The range legend shares the legend's top edge but sits 5 margins in from the right edge.
         PDFHelper.DrawNutrientRange(doc, pageWidth - (margin * 5), margin + 60 + (pageWidth - (margin * 2)), carbonColumnName)
 
         'Customers Info
-        doc.DrawString("Customer:", New Font("Arial", 10, FontStyle.Bold), New SolidBrush(Color.Black), New Point(margin * 2, margin + 10 + 50 + (pageWidth - (margin * 2))))
+        doc.DrawString("Customer:", smallBoldArialFont, blackBrush, New Point(margin * 2, margin + 10 + 50 + (pageWidth - (margin * 2))))
         ' Labels start at margin*2 and values at margin*5. Rows are dls apart, starting 60 +
         ' margin below the map's top offset.
-        doc.DrawString(selectedCustomer.CompanyName, New Font("Arial", 10, FontStyle.Regular), New SolidBrush(Color.Black), New Point(margin * 5, margin + 10 + 50 + (pageWidth - (margin * 2))))
+        doc.DrawString(selectedCustomer.CompanyName, smallArialFont, blackBrush, New Point(margin * 5, margin + 10 + 50 + (pageWidth - (margin * 2))))
 
         'Site Info aka Farm
-        doc.DrawString("Farm:", New Font("Arial", 10, FontStyle.Bold), New SolidBrush(Color.Black), New Point(margin * 2, margin + 10 + 50 + (pageWidth - (margin * 2)) + dls))
-        doc.DrawString(selectedFarm.Name, New Font("Arial", 10, FontStyle.Regular), New SolidBrush(Color.Black), New Point(margin * 5, margin + 10 + 50 + (pageWidth - (margin * 2)) + dls))
+        doc.DrawString("Farm:", smallBoldArialFont, blackBrush, New Point(margin * 2, margin + 10 + 50 + (pageWidth - (margin * 2)) + dls))
+        doc.DrawString(selectedFarm.Name, smallArialFont, blackBrush, New Point(margin * 5, margin + 10 + 50 + (pageWidth - (margin * 2)) + dls))
 
-        doc.DrawString("Total Size:", New Font("Arial", 10, FontStyle.Bold), New SolidBrush(Color.Black), New Point(margin * 2, margin + 10 + 50 + (pageWidth - (margin * 2)) + (dls * 2)))
-        doc.DrawString(Math.Round(Total_Size, 3).ToString + "Ha", New Font("Arial", 10, FontStyle.Regular), New SolidBrush(Color.Black), New Point(margin * 5, margin + 10 + 50 + (pageWidth - (margin * 2)) + (dls * 2)))
+        doc.DrawString("Total Size:", smallBoldArialFont, blackBrush, New Point(margin * 2, margin + 10 + 50 + (pageWidth - (margin * 2)) + (dls * 2)))
+        doc.DrawString(Math.Round(Total_Size, 3).ToString + "Ha", smallArialFont, blackBrush, New Point(margin * 5, margin + 10 + 50 + (pageWidth - (margin * 2)) + (dls * 2)))
 
         'Report ID/Date
-        doc.DrawString("Report Date:", New Font("Arial", 10, FontStyle.Bold), New SolidBrush(Color.Black), New Point(margin * 2, margin + 10 + 50 + (pageWidth - (margin * 2)) + (dls * 3)))
+        doc.DrawString("Report Date:", smallBoldArialFont, blackBrush, New Point(margin * 2, margin + 10 + 50 + (pageWidth - (margin * 2)) + (dls * 3)))
         ' Now is read on every page, so a report built across midnight can show two dates.
-        doc.DrawString(Now.ToShortDateString(), New Font("Arial", 10, FontStyle.Regular), New SolidBrush(Color.Black), New Point(margin * 5, margin + 10 + 50 + (pageWidth - (margin * 2)) + (dls * 3)))
+        doc.DrawString(Now.ToShortDateString(), smallArialFont, blackBrush, New Point(margin * 5, margin + 10 + 50 + (pageWidth - (margin * 2)) + (dls * 3)))
 
         firstPage = False
     End Sub
@@ -240,32 +247,32 @@ Public Class CarbonReportBuilder
         Dim fmax As String = Math.Round(cmm.max, numberOfDecimals).ToString()
         Dim fres As String = Math.Round(carbonValue, numberOfDecimals).ToString()
 
-        doc.DrawString(legendString, New Font("Arial", 10), New SolidBrush(Color.Black), New Point(pageWidth / 2, margin + 60 + (pageWidth - (margin * 2))))
-        doc.DrawString("Farm Min: " & fmin, New Font("Arial", 10), New SolidBrush(Color.Black), New Point(pageWidth / 2, margin + 80 + (pageWidth - (margin * 2))))
-        doc.DrawString("Farm Max: " & fmax, New Font("Arial", 10), New SolidBrush(Color.Black), New Point(pageWidth / 2, margin + 100 + (pageWidth - (margin * 2))))
-        doc.DrawString("This Field: " & fres, New Font("Arial", 10), New SolidBrush(Color.Black), New Point(pageWidth / 2, margin + 120 + (pageWidth - (margin * 2))))
+        doc.DrawString(legendString, smallArialFont, blackBrush, New Point(pageWidth / 2, margin + 60 + (pageWidth - (margin * 2))))
+        doc.DrawString("Farm Min: " & fmin, smallArialFont, blackBrush, New Point(pageWidth / 2, margin + 80 + (pageWidth - (margin * 2))))
+        doc.DrawString("Farm Max: " & fmax, smallArialFont, blackBrush, New Point(pageWidth / 2, margin + 100 + (pageWidth - (margin * 2))))
+        doc.DrawString("This Field: " & fres, smallArialFont, blackBrush, New Point(pageWidth / 2, margin + 120 + (pageWidth - (margin * 2))))
 
         PDFHelper.DrawNutrientRange(doc, pageWidth - (margin * 5), margin + 60 + (pageWidth - (margin * 2)), carbonColumnName)
 
         'Customers Info
-        doc.DrawString("Customer:", New Font("Arial", 10, FontStyle.Bold), New SolidBrush(Color.Black), New Point(margin * 2, margin + 10 + 50 + (pageWidth - (margin * 2))))
-        doc.DrawString(selectedCustomer.CompanyName, New Font("Arial", 10, FontStyle.Regular), New SolidBrush(Color.Black), New Point(margin * 5, margin + 10 + 50 + (pageWidth - (margin * 2))))
+        doc.DrawString("Customer:", smallBoldArialFont, blackBrush, New Point(margin * 2, margin + 10 + 50 + (pageWidth - (margin * 2))))
+        doc.DrawString(selectedCustomer.CompanyName, smallArialFont, blackBrush, New Point(margin * 5, margin + 10 + 50 + (pageWidth - (margin * 2))))
 
         'Site Info aka Farm
-        doc.DrawString("Farm:", New Font("Arial", 10, FontStyle.Bold), New SolidBrush(Color.Black), New Point(margin * 2, margin + 10 + 50 + (pageWidth - (margin * 2)) + dls))
-        doc.DrawString(selectedfarm.Name, New Font("Arial", 10, FontStyle.Regular), New SolidBrush(Color.Black), New Point(margin * 5, margin + 10 + 50 + (pageWidth - (margin * 2)) + dls))
+        doc.DrawString("Farm:", smallBoldArialFont, blackBrush, New Point(margin * 2, margin + 10 + 50 + (pageWidth - (margin * 2)) + dls))
+        doc.DrawString(selectedfarm.Name, smallArialFont, blackBrush, New Point(margin * 5, margin + 10 + 50 + (pageWidth - (margin * 2)) + dls))
 
         'Field
-        doc.DrawString("Field:", New Font("Arial", 10, FontStyle.Bold), New SolidBrush(Color.Black), New Point(margin * 2, margin + 10 + 50 + (pageWidth - (margin * 2)) + (dls * 2)))
-        doc.DrawString(result.FieldName, New Font("Arial", 10, FontStyle.Regular), New SolidBrush(Color.Black), New Point(margin * 5, margin + 10 + 50 + (pageWidth - (margin * 2)) + (dls * 2)))
+        doc.DrawString("Field:", smallBoldArialFont, blackBrush, New Point(margin * 2, margin + 10 + 50 + (pageWidth - (margin * 2)) + (dls * 2)))
+        doc.DrawString(result.FieldName, smallArialFont, blackBrush, New Point(margin * 5, margin + 10 + 50 + (pageWidth - (margin * 2)) + (dls * 2)))
 
         'Field Size
-        doc.DrawString("Field Size:", New Font("Arial", 10, FontStyle.Bold), New SolidBrush(Color.Black), New Point(margin * 2, margin + 10 + 50 + (pageWidth - (margin * 2)) + (dls * 3)))
-        doc.DrawString(Math.Round(result.FieldSize, 3).ToString + "Ha", New Font("Arial", 10, FontStyle.Regular), New SolidBrush(Color.Black), New Point(margin * 5, margin + 10 + 50 + (pageWidth - (margin * 2)) + (dls * 3)))
+        doc.DrawString("Field Size:", smallBoldArialFont, blackBrush, New Point(margin * 2, margin + 10 + 50 + (pageWidth - (margin * 2)) + (dls * 3)))
+        doc.DrawString(Math.Round(result.FieldSize, 3).ToString + "Ha", smallArialFont, blackBrush, New Point(margin * 5, margin + 10 + 50 + (pageWidth - (margin * 2)) + (dls * 3)))
 
         'Report ID/Date
-        doc.DrawString("Report Date:", New Font("Arial", 10, FontStyle.Bold), New SolidBrush(Color.Black), New Point(margin * 2, margin + 10 + 50 + (pageWidth - (margin * 2)) + (dls * 4)))
-        doc.DrawString(Now.ToShortDateString(), New Font("Arial", 10, FontStyle.Regular), New SolidBrush(Color.Black), New Point(margin * 5, margin + 10 + 50 + (pageWidth - (margin * 2)) + (dls * 4)))
+        doc.DrawString("Report Date:", smallBoldArialFont, blackBrush, New Point(margin * 2, margin + 10 + 50 + (pageWidth - (margin * 2)) + (dls * 4)))
+        doc.DrawString(Now.ToShortDateString(), smallArialFont, blackBrush, New Point(margin * 5, margin + 10 + 50 + (pageWidth - (margin * 2)) + (dls * 4)))
 
         firstPage = False
     End Sub
