@@ -68,6 +68,10 @@ Public Class CarbonReportSelectFields
         AddHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
     End Sub
 
+    Private Sub CarbonReportSelectFields_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        RemoveHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
+    End Sub
+
     Private Sub InitForm()
         UpdateButtons()
 
@@ -214,6 +218,8 @@ Public Class CarbonReportSelectFields
             ' items casts them back.
             Me.CheckedListBoxOfFields.Items.Add(field, False)
         Next
+
+        CheckBoxUpdated()
     End Sub
 
     Public Sub UpdateNextButton(ByRef nextButton As Button) Implements IsWizardForm.UpdateNextButton
@@ -232,6 +238,11 @@ Public Class CarbonReportSelectFields
 
     Private Sub CheckedListBoxOfFields_SelectedValueChanged(sender As Object, e As EventArgs) Handles CheckedListBoxOfFields.SelectedValueChanged
         CheckBoxUpdated()
+    End Sub
+
+    Private Sub CheckedListBoxOfFields_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles CheckedListBoxOfFields.ItemCheck
+        ' ItemCheck is raised before the check state changes, so the refresh runs afterwards.
+        BeginInvoke(New MethodInvoker(AddressOf CheckBoxUpdated))
     End Sub
 
     Private Sub BuildBoundaryMaps()
@@ -335,34 +346,41 @@ Public Class CarbonReportSelectFields
         End If
 
         Me.Cursor = Cursors.WaitCursor
-        ' The temp folder is emptied before the PDF is written into it.
-        FileHelper.EmptyTempFolder()
+        Try
+            ' The temp folder is emptied before the PDF is written into it.
+            FileHelper.EmptyTempFolder()
 
-        If selectedFieldGuids.Count = 0 Then
-            MsgBox("No records were found for this selection of fields")
-            Return False
-        End If
+            If selectedFieldGuids.Count = 0 Then
+                MsgBox("No records were found for this selection of fields")
+                Return False
+            End If
 
-        UtilHelper.ShowPleaseWait("Retrieving data for report")
-        BuildSelectedResults()
-        UtilHelper.HidePleaseWait()
+            UtilHelper.ShowPleaseWait("Retrieving data for report")
+            BuildSelectedResults()
+            UtilHelper.HidePleaseWait()
 
-        UtilHelper.ShowPleaseWait("Building report")
+            UtilHelper.ShowPleaseWait("Building report")
 
-        'Build the cartographic data for the map
-        CarbonMapBuilder.BuildCarbonMaps(mapDisplay, selectedFields)
+            'Build the cartographic data for the map
+            CarbonMapBuilder.BuildCarbonMaps(mapDisplay, selectedFields)
 
-        'Assemble the report
-        Dim filename As String = FileHelper.TempFolder & "CarbonReport.pdf"
-        CarbonReportBuilder.Build(selectedFields, filename, CustomerStore.GetState().selectedCustomer, CustomerStore.GetState().selectedFarm)
+            'Assemble the report
+            Dim filename As String = FileHelper.TempFolder & "CarbonReport.pdf"
+            CarbonReportBuilder.Build(selectedFields, filename, CustomerStore.GetState().selectedCustomer, CustomerStore.GetState().selectedFarm)
 
-        UtilHelper.HidePleaseWait()
+            UtilHelper.HidePleaseWait()
 
-        'Display the report
-        wizardForm.wizardData.Clear()
-        wizardForm.wizardData.Add(filename)
-        Me.Cursor = Cursors.Default
-        Return True
+            'Display the report
+            wizardForm.wizardData.Clear()
+            wizardForm.wizardData.Add(filename)
+            Me.Cursor = Cursors.Default
+            Return True
+        Catch
+            UtilHelper.HidePleaseWait()
+            Throw
+        Finally
+            Me.Cursor = Cursors.Default
+        End Try
     End Function
 
 End Class
