@@ -21,14 +21,16 @@ Public Class ComboBoxRenderer
     End Function
 
     Public Function RenderSubItem(e As DrawListViewSubItemEventArgs, g As Graphics, cellBounds As Rectangle, rowObject As Object) As Boolean Implements IRenderer.RenderSubItem
-        Dim p As New Pen(Color.Black)
+        Dim p As Pen = Pens.Black
 
-        g.FillRectangle(New SolidBrush(Color.White), cellBounds)
+        g.FillRectangle(Brushes.White, cellBounds)
         ' Width and height less one keep the right and bottom border lines inside cellBounds.
         g.DrawRectangle(p, cellBounds.X, cellBounds.Y, cellBounds.Width - 1, cellBounds.Height - 1)
 
         'Draw the value of the subitem
-        g.DrawString(e.SubItem.Text, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), cellBounds.X + 2, cellBounds.Y + 4)
+        Using f As New Font("Microsoft Sans Serif", 8)
+            g.DrawString(e.SubItem.Text, f, Brushes.Black, cellBounds.X + 2, cellBounds.Y + 4)
+        End Using
 
         'Draw the combobox drop down arrow
         g.DrawLine(p, New Point(cellBounds.X + (cellBounds.Width - 14), cellBounds.Y + 8), New Point(cellBounds.X + (cellBounds.Width - 10), cellBounds.Y + 12))
