@@ -68,7 +68,7 @@ Public Class CommandLineStore
         Dim selectedFarmExternalId As String = ""
 
         'Read the parameter name / value pairs
-        For i = 1 To args.Count - 1 Step 2
+        For i = 1 To args.Count - 2 Step 2
             If args(i) = "/defsfile" Then selectedDefsFilename = args(i + 1)
             If args(i) = "/selectedfield" Then selectedFieldExternalId = args(i + 1)
             If args(i) = "/selectedfarm" Then selectedFarmExternalId = args(i + 1)
