@@ -71,7 +71,7 @@ Public Class ConnectionErrorUtil
         Try
             Return (functionToRun(), False)
         Catch e As Exception When TypeOf e Is Net.WebException OrElse TypeOf e Is Reflection.TargetInvocationException
-            If handleWebException(e.InnerException.Message) Then
+            If handleWebException(If(e.InnerException?.Message, e.Message)) Then
                 functionToReRun()
             End If
         End Try
