@@ -90,13 +90,13 @@ Public Class CustomerTree
         If (node.FirstNode IsNot Nothing AndAlso node.FirstNode.Name = "NOGUID") Then
             BBCoreWSHelper.UpdateListOfFieldsFaster(state.selectedCustomer.Guid, state.selectedFarm.Guid)
             node.FirstNode.Remove()
-            ' Fields are added under the tree node at the customer and farm positions found in
-            ' CustomerData, so the tree order must match those lists.
+            ' Fields are added under the opened farm node, in the order of the farm's field list
+            ' in CustomerData.
             For fldLp As Integer = 0 To CustomerData.Customers(customerIndex).Farms(farmIndex).Fields.Count - 1
-                If (CustomerData.Customers(customerIndex).Farms(farmIndex).InCurrentView) Then
+                If (CustomerData.Customers(customerIndex).Farms(farmIndex).Fields(fldLp).InCurrentView) Then
                     Dim field = CustomerData.Customers(customerIndex).Farms(farmIndex).Fields(fldLp)
                     Dim fieldNode As TreeNode = buildFieldNode(field)
-                    farmFieldListTree.Nodes(customerIndex).Nodes(farmIndex).Nodes.Add(fieldNode)
+                    node.Nodes.Add(fieldNode)
                 End If
             Next
         End If
@@ -209,7 +209,7 @@ Public Class CustomerTree
         Dim imageIndex = getImageIndex(selectedCustomer)
         selectedCustomerNode.ImageIndex = imageIndex
         selectedCustomerNode.SelectedImageIndex = imageIndex
-        selectedCustomerNode.Text = selectedCustomer.CompanyName
+        selectedCustomerNode.Text = If(selectedCustomer.ExternalGUID = "", selectedCustomer.CompanyName, selectedCustomer.ExternalGUID + "-" + selectedCustomer.CompanyName)
         updateFarmAndFieldForCustomer(selectedCustomer, selectedCustomerNode)
     End Sub
 
