@@ -39,6 +39,7 @@ Public Class ExportView
         Dim gr As Graphics
         gr = RhizaButton.CreateGraphics
         DrawButtonBorder(RhizaButton, gr, Color.LightSlateGray, 3)
+        gr.Dispose()
     End Sub
 
     ''' <summary>
@@ -49,6 +50,7 @@ Public Class ExportView
         Dim gr As Graphics
         gr = RhizaButton.CreateGraphics
         DrawButtonBorder(RhizaButton, gr, Color.DarkSlateGray, 3)
+        gr.Dispose()
     End Sub
 
     Private Sub RhizaButton_Click(sender As Object, e As EventArgs) Handles RhizaButton.Click
@@ -74,12 +76,14 @@ Public Class ExportView
         Dim gr As Graphics
         gr = ShapeFileButton.CreateGraphics
         DrawButtonBorder(ShapeFileButton, gr, Color.LightSlateGray, 3)
+        gr.Dispose()
     End Sub
 
     Private Sub ShapeFileButton_MouseEnter(sender As Object, e As EventArgs) Handles ShapeFileButton.MouseEnter
         Dim gr As Graphics
         gr = ShapeFileButton.CreateGraphics
         DrawButtonBorder(ShapeFileButton, gr, Color.DarkSlateGray, 3)
+        gr.Dispose()
     End Sub
 
     Private Sub ShapeFileButton_Click(sender As Object, e As EventArgs) Handles ShapeFileButton.Click
@@ -98,12 +102,14 @@ Public Class ExportView
         Dim gr As Graphics
         gr = ISOXMLButton.CreateGraphics
         DrawButtonBorder(ISOXMLButton, gr, Color.DarkSlateGray, 3)
+        gr.Dispose()
     End Sub
 
     Private Sub ISOXMLButton_MouseLeave(sender As Object, e As EventArgs) Handles ISOXMLButton.MouseLeave
         Dim gr As Graphics
         gr = ISOXMLButton.CreateGraphics
         DrawButtonBorder(ISOXMLButton, gr, Color.LightSlateGray, 3)
+        gr.Dispose()
     End Sub
 
     Private Sub ISOXMLButton_Paint(sender As Object, e As PaintEventArgs) Handles ISOXMLButton.Paint
@@ -141,12 +147,14 @@ Public Class ExportView
         Dim gr As Graphics
         gr = CSVFileButton.CreateGraphics
         DrawButtonBorder(CSVFileButton, gr, Color.DarkSlateGray, 3)
+        gr.Dispose()
     End Sub
 
     Private Sub CSVFileButton_MouseLeave(sender As Object, e As EventArgs) Handles CSVFileButton.MouseLeave
         Dim gr As Graphics
         gr = CSVFileButton.CreateGraphics
         DrawButtonBorder(CSVFileButton, gr, Color.LightSlateGray, 3)
+        gr.Dispose()
 
     End Sub
 
