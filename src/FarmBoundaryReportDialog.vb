@@ -16,6 +16,7 @@ Public Class FarmBoundaryReportDialog
     Dim mapReport As List(Of FarmpHMapReport) = New List(Of FarmpHMapReport)
     Private WithEvents mapDisplay As MapFarmReport = New MapFarmReport()
     Private BoundaryMapBmp As Bitmap
+    Private reportSaved As Boolean
 
     Private startPoint As PointLatLng = New PointLatLng()
     Private startZoom As Double
@@ -118,6 +119,11 @@ Public Class FarmBoundaryReportDialog
 
     Private Sub CheckedListBoxOfFields_SelectedValueChanged(sender As Object, e As EventArgs) Handles CheckedListBoxOfFields.SelectedValueChanged
         CheckBoxUpdated()
+    End Sub
+
+    Private Sub CheckedListBoxOfFields_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles CheckedListBoxOfFields.ItemCheck
+        ' ItemCheck is raised before the check state changes, so the refresh runs afterwards.
+        BeginInvoke(New MethodInvoker(AddressOf CheckBoxUpdated))
     End Sub
 
 
@@ -255,8 +261,10 @@ Public Class FarmBoundaryReportDialog
         ' each row.
         PDFHelper.DrawCenterText(BoundaryReport, 12, Color.Black, "Total Area (ha): " + Math.Round(totalArea, 3).ToString, TextBlock, "Arial", pdfWidth)
 
+        reportSaved = False
         Try
             BoundaryReport.Save(reportFilename)
+            reportSaved = True
         Catch ex As Exception
             MsgBox("Unable to write the PDF file. The file could be open in another program.")
         End Try
@@ -286,8 +294,8 @@ Public Class FarmBoundaryReportDialog
 
             BuildPDF(reportFilename)
             Me.Cursor = Cursors.Default
-            ' The viewer opens only when a file is at the path after saving.
-            If System.IO.File.Exists(reportFilename) Then
+            ' The viewer opens only when saving succeeded and a file is at the path.
+            If reportSaved AndAlso System.IO.File.Exists(reportFilename) Then
                 ' This is the name shown for the report, built from the farm name, not the temp
                 ' file name.
                 Dim reportName As String = CustomerStore.GetState().selectedFarm.Name + "-FarmMap.pdf"
