@@ -61,6 +61,7 @@ Public Class FarmMapBuilder
       ' TempFolder is concatenated without a separator, so it must end with one. The file is named
       ' e.g. "farmnutrient_Mg.png" and overwrites any earlier file of that name.
       NutrientMapBmp.Save(FileHelper.TempFolder & "farmnutrient_" & nutrient & ".png")
+      gr.Dispose()
 
    End Sub
 
@@ -97,6 +98,7 @@ Public Class FarmMapBuilder
 
       ' This uses the same file name as the full report's pH map, so whichever runs last wins.
       NutrientMapBmp.Save(FileHelper.TempFolder & "farmnutrient_" & nutrient & ".png")
+      gr.Dispose()
 
    End Sub
 
@@ -175,6 +177,8 @@ Public Class FarmMapBuilder
       DrawFieldNames(gr, mapDisplay, fieldNames, True)
       ' The pH-only boundary builder writes this same name, so each overwrites the other.
       bmp.Save(FileHelper.TempFolder & "boundary.png")
+      gr.Dispose()
+      bmp.Dispose()
 
    End Sub
 
@@ -194,6 +198,8 @@ Public Class FarmMapBuilder
       Dim gr As Graphics = Graphics.FromImage(bmp)
       DrawFieldNames(gr, mapDisplay, fieldNames, True)
       bmp.Save(FileHelper.TempFolder & "boundary.png")
+      gr.Dispose()
+      bmp.Dispose()
    End Sub
 
    Public Shared Sub BuildCombinedApplicationFarmMaps(ByVal mapDisplay As MapFarmReport, ByVal summaryRecords() As BlackBoxCore.ReportingWS.FarmPKReportDTO, ByVal template As FarmReportTemplate)
@@ -286,6 +292,7 @@ Public Class FarmMapBuilder
       ' This gives e.g. "combinedvrt_K_2.png". Lime maps are keyed by "pH", so they are saved as
       ' "combinedvrt_pH_N.png".
       NutrientMapBmp.Save(FileHelper.TempFolder & "combinedvrt_" & nutrient & "_" & Year.ToString & ".png")
+      gr.Dispose()
 
    End Sub
 
