@@ -35,6 +35,15 @@ Public Class FarmRecordingView
 
     End Sub
 
+    Private Sub FarmRecordingView_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+
+        RemoveHandler CropSeasonDialog.cropSeasonUpdated, AddressOf FetchCropSeasons
+
+        RemoveHandler CropSeasonWS.recordingWS.GetCropSeasonByUserGUIDCompleted, AddressOf cropSeasonGet
+        RemoveHandler FieldInfoWS.recordingWS.GetCroppingFieldsForFarmMapCompleted, AddressOf croppingFieldsForMapGet
+
+    End Sub
+
     Private Sub FetchCropSeasons()
 
         getCropSeasonTransaction = System.Guid.NewGuid()
