@@ -86,10 +86,13 @@ Partial Public Class FarmReportBuilder
         ' Records start at 23% of page height, below the header block. Each section returns the y
         ' position for the next one.
         yPos = pageHeight * 0.23
+        Dim recordsDrawn As Integer
+        recordsDrawn = 0
         For Each record In summaryRecords
             yPos = AddSampleResultsSectionLayout(record, template, maxFieldsPerColumn, yPos, Year)
             fieldCount = fieldCount + 1
-            If fieldCount >= maxFieldsPerPage Then
+            recordsDrawn = recordsDrawn + 1
+            If fieldCount >= maxFieldsPerPage AndAlso recordsDrawn < summaryRecords.Length Then
                 doc.NewPage()
                 AddSampleResultsPageHeader(summaryRecords, template, selectedCustomer, selectedFarm, Year)
                 fieldCount = 0
