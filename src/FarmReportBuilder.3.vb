@@ -89,7 +89,10 @@ Partial Public Class FarmReportBuilder
 
         doc.DrawString("Fertiliser Tonnages", smallArialFont, blackBrush, New Point(xStart + 3, yStart + 3))
 
+        Dim row As Integer = 0
+
         If template.NutrientP Then
+            row += 1
             ' Dividing by 1000 gives the tonnage shown, so a total of 2500 prints as "2.50".
             doc.DrawString((pTotal / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xStart + 3, yStart + 3 + rowHeight))
             ' The product name comes from the first record only. An empty summaryRecords array
@@ -100,21 +103,24 @@ Partial Public Class FarmReportBuilder
 
 
         If template.NutrientK Then
-            doc.DrawString((kTotal / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xStart + 3, yStart + 3 + (rowHeight * 2)))
-            doc.DrawString(summaryRecords.First().K.VRTProductName, smallArialFont, blackBrush, New Point(xStart + 3 + (tableWidth / 2), yStart + 3 + (rowHeight * 2)))
+            row += 1
+            doc.DrawString((kTotal / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xStart + 3, yStart + 3 + (rowHeight * row)))
+            doc.DrawString(summaryRecords.First().K.VRTProductName, smallArialFont, blackBrush, New Point(xStart + 3 + (tableWidth / 2), yStart + 3 + (rowHeight * row)))
 
         End If
 
 
         If template.NutrientMg Then
-            doc.DrawString((mgTotal / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xStart + 3, yStart + 3 + (rowHeight * 3)))
-            doc.DrawString(summaryRecords.First().Mg.VRTProductName, smallArialFont, blackBrush, New Point(xStart + 3 + (tableWidth / 2), yStart + 3 + (rowHeight * 3)))
+            row += 1
+            doc.DrawString((mgTotal / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xStart + 3, yStart + 3 + (rowHeight * row)))
+            doc.DrawString(summaryRecords.First().Mg.VRTProductName, smallArialFont, blackBrush, New Point(xStart + 3 + (tableWidth / 2), yStart + 3 + (rowHeight * row)))
         End If
 
 
         If template.NutrientpH Then
-            doc.DrawString((pHTotal / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xStart + 3, yStart + 3 + (rowHeight * 4)))
-            doc.DrawString(summaryRecords.First().pH.VRTProductName, smallArialFont, blackBrush, New Point(xStart + 3 + (tableWidth / 2), yStart + 3 + (rowHeight * 4)))
+            row += 1
+            doc.DrawString((pHTotal / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xStart + 3, yStart + 3 + (rowHeight * row)))
+            doc.DrawString(summaryRecords.First().pH.VRTProductName, smallArialFont, blackBrush, New Point(xStart + 3 + (tableWidth / 2), yStart + 3 + (rowHeight * row)))
         End If
 
         Return numberOfColumns
