@@ -126,174 +126,178 @@ Partial Public Class FarmReportBuilder
 
         'REM::::::NUTRIENT VALUES
         Dim strFormat = New StringFormat
-        ' With centred alignment and a point origin, each point below is the text's centre, not
+        ' With centred alignment and a point origin, each point below is the text's top centre, not
         ' its top-left corner. That is why value x positions add half a column.
         strFormat.Alignment = StringAlignment.Center
-        strFormat.LineAlignment = StringAlignment.Center
-        ' Each nutrient has its own fixed body row whether or not the ones above it are shown: P
-        ' is row 3, K row 4, Mg row 5 and pH row 6. The grid height comes only from
-        ' numberOfNutrients.
+        strFormat.LineAlignment = StringAlignment.Near
+        ' Each nutrient shown takes the next body row, from row 3 down, so the rows match the
+        ' table's height, which comes from numberOfNutrients.
+        Dim row As Integer = 2
         If template.NutrientP Then
+            row += 1
             'REM:::::WRITE VALUES
-            doc.DrawString("Phosphorous", smallArialFont, blackBrush, New Point(xPos + 3, yPos + 3 + rowHeight * 3))
+            doc.DrawString("Phosphorous", smallArialFont, blackBrush, New Point(xPos + 3, yPos + 3 + rowHeight * row))
             ' PPM values print to one decimal. Index values go through CalculateIndexString into
             ' units 6 to 8.
-            doc.DrawString(field.P.Nutrient.MaximumValue.ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + indexColumnWidth, yPos + 3 + rowHeight * 3), strFormat)
-            doc.DrawString(field.P.Nutrient.AverageValue.ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth + indexColumnWidth, yPos + 3 + rowHeight * 3), strFormat)
-            doc.DrawString(field.P.Nutrient.MinimumValue.ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 2 + indexColumnWidth, yPos + 3 + rowHeight * 3), strFormat)
-            doc.DrawString(CalculateIndexString(field.P.Nutrient.MaximumIndex), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 3 + indexColumnWidth, yPos + 3 + rowHeight * 3), strFormat)
-            doc.DrawString(CalculateIndexString(field.P.Nutrient.AverageIndex), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 4 + indexColumnWidth, yPos + 3 + rowHeight * 3), strFormat)
-            doc.DrawString(CalculateIndexString(field.P.Nutrient.MinimumIndex), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 5 + indexColumnWidth, yPos + 3 + rowHeight * 3), strFormat)
+            doc.DrawString(field.P.Nutrient.MaximumValue.ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+            doc.DrawString(field.P.Nutrient.AverageValue.ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+            doc.DrawString(field.P.Nutrient.MinimumValue.ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 2 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+            doc.DrawString(CalculateIndexString(field.P.Nutrient.MaximumIndex), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 3 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+            doc.DrawString(CalculateIndexString(field.P.Nutrient.AverageIndex), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 4 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+            doc.DrawString(CalculateIndexString(field.P.Nutrient.MinimumIndex), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 5 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
             ' The target column for P holds a fixed text, not a value read from the field.
-            doc.DrawString("2", smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 9 + indexColumnWidth, yPos + 3 + rowHeight * 3), strFormat)
+            doc.DrawString("2", smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 9 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
 
             ' Only Year values 1 to 4 fill the rate and tonne cells. Any other value leaves those
             ' cells blank while the rest of the row is still drawn.
             If Year = 1 Then
                 ' Rates print as whole numbers in units 9 to 11.
-                doc.DrawString(field.P.VRTYear1.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * 3), strFormat)
-                doc.DrawString(field.P.VRTYear1.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * 3), strFormat)
-                doc.DrawString(field.P.VRTYear1.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * 3), strFormat)
+                doc.DrawString(field.P.VRTYear1.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.P.VRTYear1.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.P.VRTYear1.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
                 ' TotalProduct is divided by 1000 for the "Tonne" column and shown to two places.
                 ' For example, 2500 prints as "2.50".
-                doc.DrawString((field.P.VRTYear1.TotalProduct / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * 3), strFormat)
+                doc.DrawString((field.P.VRTYear1.TotalProduct / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
             End If
             If Year = 2 Then
-                doc.DrawString(field.P.VRTYear2.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * 3), strFormat)
-                doc.DrawString(field.P.VRTYear2.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * 3), strFormat)
-                doc.DrawString(field.P.VRTYear2.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * 3), strFormat)
-                doc.DrawString((field.P.VRTYear2.TotalProduct / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * 3), strFormat)
+                doc.DrawString(field.P.VRTYear2.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.P.VRTYear2.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.P.VRTYear2.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString((field.P.VRTYear2.TotalProduct / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
             End If
             If Year = 3 Then
-                doc.DrawString(field.P.VRTYear3.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * 3), strFormat)
-                doc.DrawString(field.P.VRTYear3.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * 3), strFormat)
-                doc.DrawString(field.P.VRTYear3.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * 3), strFormat)
-                doc.DrawString((field.P.VRTYear3.TotalProduct / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * 3), strFormat)
+                doc.DrawString(field.P.VRTYear3.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.P.VRTYear3.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.P.VRTYear3.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString((field.P.VRTYear3.TotalProduct / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
             End If
             If Year = 4 Then
-                doc.DrawString(field.P.VRTYear4.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * 3), strFormat)
-                doc.DrawString(field.P.VRTYear4.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * 3), strFormat)
-                doc.DrawString(field.P.VRTYear4.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * 3), strFormat)
-                doc.DrawString((field.P.VRTYear4.TotalProduct / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * 3), strFormat)
+                doc.DrawString(field.P.VRTYear4.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.P.VRTYear4.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.P.VRTYear4.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString((field.P.VRTYear4.TotalProduct / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
             End If
         End If
 
         ' Potassium is fixed to body row 4 and uses the same column layout as Phosphorous.
         If template.NutrientK Then
+            row += 1
             'REM:::::WRITE VALUES
-            doc.DrawString("Potassium", smallArialFont, blackBrush, New Point(xPos + 3, yPos + 3 + rowHeight * 4))
-            doc.DrawString(field.K.Nutrient.MaximumValue.ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + indexColumnWidth, yPos + 3 + rowHeight * 4), strFormat)
-            doc.DrawString(field.K.Nutrient.AverageValue.ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth + indexColumnWidth, yPos + 3 + rowHeight * 4), strFormat)
-            doc.DrawString(field.K.Nutrient.MinimumValue.ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 2 + indexColumnWidth, yPos + 3 + rowHeight * 4), strFormat)
-            doc.DrawString(CalculateIndexString(field.K.Nutrient.MaximumIndex), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 3 + indexColumnWidth, yPos + 3 + rowHeight * 4), strFormat)
-            doc.DrawString(CalculateIndexString(field.K.Nutrient.AverageIndex), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 4 + indexColumnWidth, yPos + 3 + rowHeight * 4), strFormat)
-            doc.DrawString(CalculateIndexString(field.K.Nutrient.MinimumIndex), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 5 + indexColumnWidth, yPos + 3 + rowHeight * 4), strFormat)
+            doc.DrawString("Potassium", smallArialFont, blackBrush, New Point(xPos + 3, yPos + 3 + rowHeight * row))
+            doc.DrawString(field.K.Nutrient.MaximumValue.ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+            doc.DrawString(field.K.Nutrient.AverageValue.ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+            doc.DrawString(field.K.Nutrient.MinimumValue.ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 2 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+            doc.DrawString(CalculateIndexString(field.K.Nutrient.MaximumIndex), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 3 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+            doc.DrawString(CalculateIndexString(field.K.Nutrient.AverageIndex), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 4 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+            doc.DrawString(CalculateIndexString(field.K.Nutrient.MinimumIndex), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 5 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
             ' K shares the same fixed target text as P.
-            doc.DrawString("2", smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 9 + indexColumnWidth, yPos + 3 + rowHeight * 4), strFormat)
+            doc.DrawString("2", smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 9 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
 
             If Year = 1 Then
-                doc.DrawString(field.K.VRTYear1.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * 4), strFormat)
-                doc.DrawString(field.K.VRTYear1.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * 4), strFormat)
-                doc.DrawString(field.K.VRTYear1.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * 4), strFormat)
-                doc.DrawString((field.K.VRTYear1.TotalProduct / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * 4), strFormat)
+                doc.DrawString(field.K.VRTYear1.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.K.VRTYear1.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.K.VRTYear1.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString((field.K.VRTYear1.TotalProduct / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
             End If
             If Year = 2 Then
-                doc.DrawString(field.K.VRTYear2.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * 4), strFormat)
-                doc.DrawString(field.K.VRTYear2.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * 4), strFormat)
-                doc.DrawString(field.K.VRTYear2.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * 4), strFormat)
-                doc.DrawString((field.K.VRTYear2.TotalProduct / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * 4), strFormat)
+                doc.DrawString(field.K.VRTYear2.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.K.VRTYear2.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.K.VRTYear2.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString((field.K.VRTYear2.TotalProduct / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
             End If
             If Year = 3 Then
-                doc.DrawString(field.K.VRTYear3.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * 4), strFormat)
-                doc.DrawString(field.K.VRTYear3.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * 4), strFormat)
-                doc.DrawString(field.K.VRTYear3.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * 4), strFormat)
-                doc.DrawString((field.K.VRTYear3.TotalProduct / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * 4), strFormat)
+                doc.DrawString(field.K.VRTYear3.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.K.VRTYear3.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.K.VRTYear3.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString((field.K.VRTYear3.TotalProduct / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
             End If
             If Year = 4 Then
-                doc.DrawString(field.K.VRTYear4.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * 4), strFormat)
-                doc.DrawString(field.K.VRTYear4.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * 4), strFormat)
-                doc.DrawString(field.K.VRTYear4.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * 4), strFormat)
-                doc.DrawString((field.K.VRTYear4.TotalProduct / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * 4), strFormat)
+                doc.DrawString(field.K.VRTYear4.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.K.VRTYear4.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.K.VRTYear4.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString((field.K.VRTYear4.TotalProduct / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
             End If
         End If
 
         ' Magnesium is fixed to body row 5.
         If template.NutrientMg Then
+            row += 1
             'REM:::::WRITE VALUES
-            doc.DrawString("Magnesium", smallArialFont, blackBrush, New Point(xPos + 3, yPos + 3 + rowHeight * 5))
-            doc.DrawString(field.Mg.Nutrient.MaximumValue.ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + indexColumnWidth, yPos + 3 + rowHeight * 5), strFormat)
-            doc.DrawString(field.Mg.Nutrient.AverageValue.ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth + indexColumnWidth, yPos + 3 + rowHeight * 5), strFormat)
-            doc.DrawString(field.Mg.Nutrient.MinimumValue.ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 2 + indexColumnWidth, yPos + 3 + rowHeight * 5), strFormat)
-            doc.DrawString(CalculateIndexString(field.Mg.Nutrient.MaximumIndex), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 3 + indexColumnWidth, yPos + 3 + rowHeight * 5), strFormat)
-            doc.DrawString(CalculateIndexString(field.Mg.Nutrient.AverageIndex), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 4 + indexColumnWidth, yPos + 3 + rowHeight * 5), strFormat)
-            doc.DrawString(CalculateIndexString(field.Mg.Nutrient.MinimumIndex), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 5 + indexColumnWidth, yPos + 3 + rowHeight * 5), strFormat)
+            doc.DrawString("Magnesium", smallArialFont, blackBrush, New Point(xPos + 3, yPos + 3 + rowHeight * row))
+            doc.DrawString(field.Mg.Nutrient.MaximumValue.ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+            doc.DrawString(field.Mg.Nutrient.AverageValue.ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+            doc.DrawString(field.Mg.Nutrient.MinimumValue.ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 2 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+            doc.DrawString(CalculateIndexString(field.Mg.Nutrient.MaximumIndex), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 3 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+            doc.DrawString(CalculateIndexString(field.Mg.Nutrient.AverageIndex), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 4 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+            doc.DrawString(CalculateIndexString(field.Mg.Nutrient.MinimumIndex), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 5 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
             ' Mg's target is also a fixed text, different from P and K.
-            doc.DrawString("1-", smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 9 + indexColumnWidth, yPos + 3 + rowHeight * 5), strFormat)
+            doc.DrawString("1-", smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 9 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
 
             If Year = 1 Then
-                doc.DrawString(field.Mg.VRTYear1.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * 5), strFormat)
-                doc.DrawString(field.Mg.VRTYear1.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * 5), strFormat)
-                doc.DrawString(field.Mg.VRTYear1.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * 5), strFormat)
-                doc.DrawString((field.Mg.VRTYear1.TotalProduct / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * 5), strFormat)
+                doc.DrawString(field.Mg.VRTYear1.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.Mg.VRTYear1.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.Mg.VRTYear1.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString((field.Mg.VRTYear1.TotalProduct / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
             End If
             If Year = 2 Then
-                doc.DrawString(field.Mg.VRTYear2.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * 5), strFormat)
-                doc.DrawString(field.Mg.VRTYear2.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * 5), strFormat)
-                doc.DrawString(field.Mg.VRTYear2.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * 5), strFormat)
-                doc.DrawString((field.Mg.VRTYear2.TotalProduct / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * 5), strFormat)
+                doc.DrawString(field.Mg.VRTYear2.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.Mg.VRTYear2.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.Mg.VRTYear2.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString((field.Mg.VRTYear2.TotalProduct / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
             End If
             If Year = 3 Then
-                doc.DrawString(field.Mg.VRTYear3.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * 5), strFormat)
-                doc.DrawString(field.Mg.VRTYear3.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * 5), strFormat)
-                doc.DrawString(field.Mg.VRTYear3.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * 5), strFormat)
-                doc.DrawString((field.Mg.VRTYear3.TotalProduct / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * 5), strFormat)
+                doc.DrawString(field.Mg.VRTYear3.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.Mg.VRTYear3.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.Mg.VRTYear3.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString((field.Mg.VRTYear3.TotalProduct / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
             End If
             If Year = 4 Then
-                doc.DrawString(field.Mg.VRTYear4.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * 5), strFormat)
-                doc.DrawString(field.Mg.VRTYear4.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * 5), strFormat)
-                doc.DrawString(field.Mg.VRTYear4.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * 5), strFormat)
-                doc.DrawString((field.Mg.VRTYear4.TotalProduct / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * 5), strFormat)
+                doc.DrawString(field.Mg.VRTYear4.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.Mg.VRTYear4.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.Mg.VRTYear4.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString((field.Mg.VRTYear4.TotalProduct / 1000).ToString("0.00"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
             End If
         End If
 
         ' pH is fixed to body row 6.
         If template.NutrientpH Then
+            row += 1
             'REM:::::WRITE VALUES
-            doc.DrawString("pH", smallArialFont, blackBrush, New Point(xPos + 3, yPos + 3 + rowHeight * 6))
-            doc.DrawString(field.pH.Nutrient.MaximumValue.ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + indexColumnWidth, yPos + 3 + rowHeight * 6), strFormat)
-            doc.DrawString(field.pH.Nutrient.AverageValue.ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth + indexColumnWidth, yPos + 3 + rowHeight * 6), strFormat)
-            doc.DrawString(field.pH.Nutrient.MinimumValue.ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 2 + indexColumnWidth, yPos + 3 + rowHeight * 6), strFormat)
-            doc.DrawString(CalculateIndexString(field.pH.Nutrient.MaximumIndex), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 3 + indexColumnWidth, yPos + 3 + rowHeight * 6), strFormat)
-            doc.DrawString(CalculateIndexString(field.pH.Nutrient.AverageIndex), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 4 + indexColumnWidth, yPos + 3 + rowHeight * 6), strFormat)
-            doc.DrawString(CalculateIndexString(field.pH.Nutrient.MinimumIndex), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 5 + indexColumnWidth, yPos + 3 + rowHeight * 6), strFormat)
+            doc.DrawString("pH", smallArialFont, blackBrush, New Point(xPos + 3, yPos + 3 + rowHeight * row))
+            doc.DrawString(field.pH.Nutrient.MaximumValue.ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+            doc.DrawString(field.pH.Nutrient.AverageValue.ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+            doc.DrawString(field.pH.Nutrient.MinimumValue.ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 2 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+            doc.DrawString(CalculateIndexString(field.pH.Nutrient.MaximumIndex), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 3 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+            doc.DrawString(CalculateIndexString(field.pH.Nutrient.AverageIndex), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 4 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+            doc.DrawString(CalculateIndexString(field.pH.Nutrient.MinimumIndex), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 5 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
             ' pH is the only nutrient whose target column is derived, taken from the VRT product
             ' name instead of a fixed text.
-            doc.DrawString(GetTargetpHFromProduct(field.pH.VRTProductName), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 9 + indexColumnWidth, yPos + 3 + rowHeight * 6), strFormat)
+            doc.DrawString(GetTargetpHFromProduct(field.pH.VRTProductName), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 9 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
 
             If Year = 1 Then
-                doc.DrawString(field.pH.VRTYear1.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * 6), strFormat)
-                doc.DrawString(field.pH.VRTYear1.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * 6), strFormat)
-                doc.DrawString(field.pH.VRTYear1.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * 6), strFormat)
+                doc.DrawString(field.pH.VRTYear1.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.pH.VRTYear1.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.pH.VRTYear1.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
                 ' pH tonnes show one decimal place, not two, so 2500 prints as "2.5".
-                doc.DrawString((field.pH.VRTYear1.TotalProduct / 1000).ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * 6), strFormat)
+                doc.DrawString((field.pH.VRTYear1.TotalProduct / 1000).ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
             End If
             If Year = 2 Then
-                doc.DrawString(field.pH.VRTYear2.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * 6), strFormat)
-                doc.DrawString(field.pH.VRTYear2.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * 6), strFormat)
-                doc.DrawString(field.pH.VRTYear2.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * 6), strFormat)
-                doc.DrawString((field.pH.VRTYear2.TotalProduct / 1000).ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * 6), strFormat)
+                doc.DrawString(field.pH.VRTYear2.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.pH.VRTYear2.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.pH.VRTYear2.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString((field.pH.VRTYear2.TotalProduct / 1000).ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
             End If
             If Year = 3 Then
-                doc.DrawString(field.pH.VRTYear3.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * 6), strFormat)
-                doc.DrawString(field.pH.VRTYear3.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * 6), strFormat)
-                doc.DrawString(field.pH.VRTYear3.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * 6), strFormat)
-                doc.DrawString((field.pH.VRTYear3.TotalProduct / 1000).ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * 6), strFormat)
+                doc.DrawString(field.pH.VRTYear3.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.pH.VRTYear3.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.pH.VRTYear3.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString((field.pH.VRTYear3.TotalProduct / 1000).ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
             End If
             If Year = 4 Then
-                doc.DrawString(field.pH.VRTYear4.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * 6), strFormat)
-                doc.DrawString(field.pH.VRTYear4.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * 6), strFormat)
-                doc.DrawString(field.pH.VRTYear4.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * 6), strFormat)
-                doc.DrawString((field.pH.VRTYear4.TotalProduct / 1000).ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * 6), strFormat)
+                doc.DrawString(field.pH.VRTYear4.MaximumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 6 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.pH.VRTYear4.AverageValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 7 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString(field.pH.VRTYear4.MinimumValue.ToString("0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 8 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
+                doc.DrawString((field.pH.VRTYear4.TotalProduct / 1000).ToString("0.0"), smallArialFont, blackBrush, New Point(xPos + 3 + nameColumnWidth + columnWidth * 10 + indexColumnWidth, yPos + 3 + rowHeight * row), strFormat)
             End If
         End If
 
