@@ -315,25 +315,27 @@ Partial Public Class FarmReportBuilder
     ''' given, or one-decimal ppm values such as "12.3 ppm".
     ''' </summary>
     Private Shared Sub AddDetailedNutrientMapMinMax(template As FarmReportTemplate, map As FarmPKReportMapDTO, startPosition As Point, nutrient As String)
-        doc.DrawString("Min:", New Font("Arial", 6, FontStyle.Bold), New SolidBrush(Color.Black), New Point(startPosition.X, startPosition.Y))
-        doc.DrawString("Max:", New Font("Arial", 6, FontStyle.Bold), New SolidBrush(Color.Black), New Point(startPosition.X, startPosition.Y + 7))
-        doc.DrawString("Avg:", New Font("Arial", 6, FontStyle.Bold), New SolidBrush(Color.Black), New Point(startPosition.X, startPosition.Y + 14))
+        Using labelFont As New Font("Arial", 6, FontStyle.Bold), valueFont As New Font("Arial", 6), textBrush As New SolidBrush(Color.Black)
+            doc.DrawString("Min:", labelFont, textBrush, New Point(startPosition.X, startPosition.Y))
+            doc.DrawString("Max:", labelFont, textBrush, New Point(startPosition.X, startPosition.Y + 7))
+            doc.DrawString("Avg:", labelFont, textBrush, New Point(startPosition.X, startPosition.Y + 14))
 
-        If nutrient = "pH" Then 'Draw the values in pH
-            doc.DrawString(map.Nutrient.MinimumValue.ToString("0.0"), New Font("Arial", 6), New SolidBrush(Color.Black), New Point(startPosition.X + 20, startPosition.Y))
-            doc.DrawString(map.Nutrient.MaximumValue.ToString("0.0"), New Font("Arial", 6), New SolidBrush(Color.Black), New Point(startPosition.X + 20, startPosition.Y + 7))
-            doc.DrawString(map.Nutrient.AverageValue.ToString("0.0"), New Font("Arial", 6), New SolidBrush(Color.Black), New Point(startPosition.X + 20, startPosition.Y + 14))
-        Else
-            If template.DisplayIndexOnMaps Then 'Draw the values in index
-                doc.DrawString(map.Nutrient.MinimumIndex, New Font("Arial", 6), New SolidBrush(Color.Black), New Point(startPosition.X + 20, startPosition.Y))
-                doc.DrawString(map.Nutrient.MaximumIndex, New Font("Arial", 6), New SolidBrush(Color.Black), New Point(startPosition.X + 20, startPosition.Y + 7))
-                doc.DrawString(map.Nutrient.AverageIndex, New Font("Arial", 6), New SolidBrush(Color.Black), New Point(startPosition.X + 20, startPosition.Y + 14))
-            Else 'Draw the values in ppm
-                doc.DrawString(map.Nutrient.MinimumValue.ToString("0.0") & " ppm", New Font("Arial", 6), New SolidBrush(Color.Black), New Point(startPosition.X + 20, startPosition.Y))
-                doc.DrawString(map.Nutrient.MaximumValue.ToString("0.0") & " ppm", New Font("Arial", 6), New SolidBrush(Color.Black), New Point(startPosition.X + 20, startPosition.Y + 7))
-                doc.DrawString(map.Nutrient.AverageValue.ToString("0.0") & " ppm", New Font("Arial", 6), New SolidBrush(Color.Black), New Point(startPosition.X + 20, startPosition.Y + 14))
+            If nutrient = "pH" Then 'Draw the values in pH
+                doc.DrawString(map.Nutrient.MinimumValue.ToString("0.0"), valueFont, textBrush, New Point(startPosition.X + 20, startPosition.Y))
+                doc.DrawString(map.Nutrient.MaximumValue.ToString("0.0"), valueFont, textBrush, New Point(startPosition.X + 20, startPosition.Y + 7))
+                doc.DrawString(map.Nutrient.AverageValue.ToString("0.0"), valueFont, textBrush, New Point(startPosition.X + 20, startPosition.Y + 14))
+            Else
+                If template.DisplayIndexOnMaps Then 'Draw the values in index
+                    doc.DrawString(map.Nutrient.MinimumIndex, valueFont, textBrush, New Point(startPosition.X + 20, startPosition.Y))
+                    doc.DrawString(map.Nutrient.MaximumIndex, valueFont, textBrush, New Point(startPosition.X + 20, startPosition.Y + 7))
+                    doc.DrawString(map.Nutrient.AverageIndex, valueFont, textBrush, New Point(startPosition.X + 20, startPosition.Y + 14))
+                Else 'Draw the values in ppm
+                    doc.DrawString(map.Nutrient.MinimumValue.ToString("0.0") & " ppm", valueFont, textBrush, New Point(startPosition.X + 20, startPosition.Y))
+                    doc.DrawString(map.Nutrient.MaximumValue.ToString("0.0") & " ppm", valueFont, textBrush, New Point(startPosition.X + 20, startPosition.Y + 7))
+                    doc.DrawString(map.Nutrient.AverageValue.ToString("0.0") & " ppm", valueFont, textBrush, New Point(startPosition.X + 20, startPosition.Y + 14))
+                End If
             End If
-        End If
+        End Using
 
     End Sub
 
