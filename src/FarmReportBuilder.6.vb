@@ -84,33 +84,35 @@ Partial Public Class FarmReportBuilder
         ' rows at 72, 89, 106, 123 and 140. Point takes integers, so fractional positions are
         ' rounded.
         Dim d As Int32 = 17
-        'Field Information
-        doc.DrawString("Customer:", New Font("Arial", 10, FontStyle.Regular), New SolidBrush(Color.Black), New Point(margin * 2, margin * 2.4))
-        doc.DrawString(selectedCustomer.CompanyName, New Font("Arial", 10, FontStyle.Bold), New SolidBrush(Color.Black), New Point(margin * 5, margin * 2.4))
-        doc.DrawString("Farm:", New Font("Arial", 10, FontStyle.Regular), New SolidBrush(Color.Black), New Point(margin * 2, margin * 2.4 + d))
-        doc.DrawString(selectedFarm.Name, New Font("Arial", 10, FontStyle.Bold), New SolidBrush(Color.Black), New Point(margin * 5, margin * 2.4 + d))
-        doc.DrawString("Field:", New Font("Arial", 10, FontStyle.Regular), New SolidBrush(Color.Black), New Point(margin * 2, margin * 2.4 + (d * 2)))
-        doc.DrawString(field.FieldName, New Font("Arial", 10, FontStyle.Bold), New SolidBrush(Color.Black), New Point(margin * 5, margin * 2.4 + (d * 2)))
-        doc.DrawString("Field Size:", New Font("Arial", 10, FontStyle.Regular), New SolidBrush(Color.Black), New Point(margin * 2, margin * 2.4 + (d * 3)))
-        ' Rounded to three decimals, with no space before the unit.
-        doc.DrawString(Math.Round(field.FieldSize, 3).ToString & "Ha", New Font("Arial", 10, FontStyle.Bold), New SolidBrush(Color.Black), New Point(margin * 5, margin * 2.4 + (d * 3)))
-        doc.DrawString("Report Date:", New Font("Arial", 10, FontStyle.Regular), New SolidBrush(Color.Black), New Point(margin * 2, margin * 2.4 + (d * 4)))
-        ' This is the date the PDF is built, in the current culture's short format.
-        doc.DrawString(Now.ToShortDateString, New Font("Arial", 10, FontStyle.Bold), New SolidBrush(Color.Black), New Point(margin * 5, margin * 2.4 + (d * 4)))
-        ' The right column uses labels at pageWidth - margin*8 and values at pageWidth - margin*5.
-        ' The left column uses margin*2 and margin*5.
-        doc.DrawString("Total:", New Font("Arial", 10, FontStyle.Regular), New SolidBrush(Color.Black), New Point(pageWidth - (margin * 8), margin * 2.4))
-        ' The total is divided by 1000 to match the rates shown in kg/Ha, so 2456 prints as 2.46T.
-        doc.DrawString(Math.Round((map.TotalProduct / 1000), 2).ToString & "T", New Font("Arial", 10, FontStyle.Bold), New SolidBrush(Color.Black), New Point(pageWidth - (margin * 5), margin * 2.4))
-        doc.DrawString("Product:", New Font("Arial", 10, FontStyle.Regular), New SolidBrush(Color.Black), New Point(pageWidth - (margin * 8), margin * 2.4 + (d * 1)))
-        doc.DrawString(nutrient.VRTProductName, New Font("Arial", 10, FontStyle.Bold), New SolidBrush(Color.Black), New Point(pageWidth - (margin * 5), margin * 2.4 + (d * 1)))
-        doc.DrawString("Min App Rate:", New Font("Arial", 10, FontStyle.Regular), New SolidBrush(Color.Black), New Point(pageWidth - (margin * 8), margin * 2.4 + (d * 2)))
-        ' "0.0" keeps one decimal place and uses the current culture's separator.
-        doc.DrawString(map.MinimumValue.ToString("0.0") & " kg/Ha", New Font("Arial", 10, FontStyle.Bold), New SolidBrush(Color.Black), New Point(pageWidth - (margin * 5), margin * 2.4 + (d * 2)))
-        doc.DrawString("Max App Rate:", New Font("Arial", 10, FontStyle.Regular), New SolidBrush(Color.Black), New Point(pageWidth - (margin * 8), margin * 2.4 + (d * 3)))
-        doc.DrawString(map.MaximumValue.ToString("0.0") & " kg/Ha", New Font("Arial", 10, FontStyle.Bold), New SolidBrush(Color.Black), New Point(pageWidth - (margin * 5), margin * 2.4 + (d * 3)))
-        doc.DrawString("Avg App Rate:", New Font("Arial", 10, FontStyle.Regular), New SolidBrush(Color.Black), New Point(pageWidth - (margin * 8), margin * 2.4 + (d * 4)))
-        doc.DrawString(map.AverageValue.ToString("0.0") & " kg/Ha", New Font("Arial", 10, FontStyle.Bold), New SolidBrush(Color.Black), New Point(pageWidth - (margin * 5), margin * 2.4 + (d * 4)))
+        Using regularFont As New Font("Arial", 10, FontStyle.Regular), boldFont As New Font("Arial", 10, FontStyle.Bold), blackBrush As New SolidBrush(Color.Black)
+            'Field Information
+            doc.DrawString("Customer:", regularFont, blackBrush, New Point(margin * 2, margin * 2.4))
+            doc.DrawString(selectedCustomer.CompanyName, boldFont, blackBrush, New Point(margin * 5, margin * 2.4))
+            doc.DrawString("Farm:", regularFont, blackBrush, New Point(margin * 2, margin * 2.4 + d))
+            doc.DrawString(selectedFarm.Name, boldFont, blackBrush, New Point(margin * 5, margin * 2.4 + d))
+            doc.DrawString("Field:", regularFont, blackBrush, New Point(margin * 2, margin * 2.4 + (d * 2)))
+            doc.DrawString(field.FieldName, boldFont, blackBrush, New Point(margin * 5, margin * 2.4 + (d * 2)))
+            doc.DrawString("Field Size:", regularFont, blackBrush, New Point(margin * 2, margin * 2.4 + (d * 3)))
+            ' Rounded to three decimals, with no space before the unit.
+            doc.DrawString(Math.Round(field.FieldSize, 3).ToString & "Ha", boldFont, blackBrush, New Point(margin * 5, margin * 2.4 + (d * 3)))
+            doc.DrawString("Report Date:", regularFont, blackBrush, New Point(margin * 2, margin * 2.4 + (d * 4)))
+            ' This is the date the PDF is built, in the current culture's short format.
+            doc.DrawString(Now.ToShortDateString, boldFont, blackBrush, New Point(margin * 5, margin * 2.4 + (d * 4)))
+            ' The right column uses labels at pageWidth - margin*8 and values at pageWidth - margin*5.
+            ' The left column uses margin*2 and margin*5.
+            doc.DrawString("Total:", regularFont, blackBrush, New Point(pageWidth - (margin * 8), margin * 2.4))
+            ' The total is divided by 1000 to match the rates shown in kg/Ha, so 2456 prints as 2.46T.
+            doc.DrawString(Math.Round((map.TotalProduct / 1000), 2).ToString & "T", boldFont, blackBrush, New Point(pageWidth - (margin * 5), margin * 2.4))
+            doc.DrawString("Product:", regularFont, blackBrush, New Point(pageWidth - (margin * 8), margin * 2.4 + (d * 1)))
+            doc.DrawString(nutrient.VRTProductName, boldFont, blackBrush, New Point(pageWidth - (margin * 5), margin * 2.4 + (d * 1)))
+            doc.DrawString("Min App Rate:", regularFont, blackBrush, New Point(pageWidth - (margin * 8), margin * 2.4 + (d * 2)))
+            ' "0.0" keeps one decimal place and uses the current culture's separator.
+            doc.DrawString(map.MinimumValue.ToString("0.0") & " kg/Ha", boldFont, blackBrush, New Point(pageWidth - (margin * 5), margin * 2.4 + (d * 2)))
+            doc.DrawString("Max App Rate:", regularFont, blackBrush, New Point(pageWidth - (margin * 8), margin * 2.4 + (d * 3)))
+            doc.DrawString(map.MaximumValue.ToString("0.0") & " kg/Ha", boldFont, blackBrush, New Point(pageWidth - (margin * 5), margin * 2.4 + (d * 3)))
+            doc.DrawString("Avg App Rate:", regularFont, blackBrush, New Point(pageWidth - (margin * 8), margin * 2.4 + (d * 4)))
+            doc.DrawString(map.AverageValue.ToString("0.0") & " kg/Ha", boldFont, blackBrush, New Point(pageWidth - (margin * 5), margin * 2.4 + (d * 4)))
+        End Using
     End Sub
 
     ''' <summary>
