@@ -96,15 +96,17 @@ Partial Public Class FarmReportBuilder
         Dim y As Single = margin + 40 + (pageWidth - (margin * 2))
         Dim indent As Integer = 80
 
-        doc.DrawString("Customer:", New System.Drawing.Font("Arial", 10, FontStyle.Regular), New SolidBrush(Color.Black), New Point(x, y))
-        doc.DrawString(selectedCustomer.CompanyName, New System.Drawing.Font("Arial", 10, FontStyle.Bold), New SolidBrush(Color.Black), New Point(x + indent, y))
-        doc.DrawString("Farm:", New System.Drawing.Font("Arial", 10, FontStyle.Regular), New SolidBrush(Color.Black), New Point(x, y + offset))
-        doc.DrawString(selectedFarm.Name, New System.Drawing.Font("Arial", 10, FontStyle.Bold), New SolidBrush(Color.Black), New Point(x + indent, y + offset))
-        doc.DrawString("Report Date:", New System.Drawing.Font("Arial", 10, FontStyle.Regular), New SolidBrush(Color.Black), New Point(x, y + (offset * 2)))
-        doc.DrawString((Now.ToShortDateString), New System.Drawing.Font("Arial", 10, FontStyle.Bold), New SolidBrush(Color.Black), New Point(x + indent, y + (offset * 2)))
-        doc.DrawString("Total:", New System.Drawing.Font("Arial", 10, FontStyle.Regular), New SolidBrush(Color.Black), New Point(x, y + (offset * 3)))
-        ' Divides by 1000 before the T suffix, so 12345.6 prints as 12.35T.
-        doc.DrawString(Math.Round((totalProduct / 1000), 2).ToString & "T", New System.Drawing.Font("Arial", 10, FontStyle.Bold), New SolidBrush(Color.Black), New Point(x + indent, y + (offset * 3)))
+        Using regularFont As New System.Drawing.Font("Arial", 10, FontStyle.Regular), boldFont As New System.Drawing.Font("Arial", 10, FontStyle.Bold), blackBrush As New SolidBrush(Color.Black)
+            doc.DrawString("Customer:", regularFont, blackBrush, New Point(x, y))
+            doc.DrawString(selectedCustomer.CompanyName, boldFont, blackBrush, New Point(x + indent, y))
+            doc.DrawString("Farm:", regularFont, blackBrush, New Point(x, y + offset))
+            doc.DrawString(selectedFarm.Name, boldFont, blackBrush, New Point(x + indent, y + offset))
+            doc.DrawString("Report Date:", regularFont, blackBrush, New Point(x, y + (offset * 2)))
+            doc.DrawString((Now.ToShortDateString), boldFont, blackBrush, New Point(x + indent, y + (offset * 2)))
+            doc.DrawString("Total:", regularFont, blackBrush, New Point(x, y + (offset * 3)))
+            ' Divides by 1000 before the T suffix, so 12345.6 prints as 12.35T.
+            doc.DrawString(Math.Round((totalProduct / 1000), 2).ToString & "T", boldFont, blackBrush, New Point(x + indent, y + (offset * 3)))
+        End Using
 
     End Sub
 
