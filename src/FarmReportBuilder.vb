@@ -29,6 +29,7 @@ Partial Public Class FarmReportBuilder
     Private Shared blackBrush As New SolidBrush(Color.Black)
     Private Shared backgroundBrush As New SolidBrush(Color.DarkGray)
     Private Shared smallArialFont As New Font("Arial", 10)
+    Private Shared mediumArialFont As New Font("Arial", 12)
 
     ''' <summary>
     ''' Sections are always emitted in this fixed order, and the year-based sections go year 1 to 4.
@@ -120,6 +121,9 @@ Partial Public Class FarmReportBuilder
         BuildIndexValuesForK()
         BuildIndexValuesForMg()
 
+        For Each bmp In images
+            bmp.Dispose()
+        Next
         images.Clear()
 
     End Sub
@@ -186,8 +190,8 @@ Partial Public Class FarmReportBuilder
     End Sub
 
     Private Shared Sub AddFrontPages(filename As String)
-        ' The check is case-sensitive, so a ".PDF" name goes down the Bitmap branch.
-        If filename.EndsWith("pdf") Then
+        ' The check ignores case, so a ".PDF" name also goes down the PDF branch.
+        If filename.EndsWith("pdf", StringComparison.OrdinalIgnoreCase) Then
             Dim converter = New PDFConvert
             converter.ConvertPDFToPNGs(filename, "front")
 
@@ -210,7 +214,7 @@ Partial Public Class FarmReportBuilder
     End Sub
 
     Private Shared Sub AddBackPages(filename As String)
-        If filename.EndsWith("pdf") Then
+        If filename.EndsWith("pdf", StringComparison.OrdinalIgnoreCase) Then
             Dim converter = New PDFConvert
             converter.ConvertPDFToPNGs(filename, "back")
 
@@ -223,6 +227,7 @@ Partial Public Class FarmReportBuilder
                 firstPage = False
             Next
         Else
+            If Not firstPage Then doc.NewPage()
             Dim img As New Bitmap(filename)
             images.Add(img)
             doc.DrawImage(images.Last, doc.PageRectangle)
@@ -250,9 +255,9 @@ Partial Public Class FarmReportBuilder
             If page = 0 Then
                 ' Field sizes are rounded to 2 places here, and the farm total on the map page is
                 ' rounded to 3.
-                doc.DrawString("• " & item.FieldName & " (" & Math.Round(item.FieldSize, 2).ToString & "Ha)", New Font("Arial", 12, FontStyle.Regular), New SolidBrush(Color.Black), New Point(margin * 2.6, margin * 4.2 + offset))
+                doc.DrawString("• " & item.FieldName & " (" & Math.Round(item.FieldSize, 2).ToString & "Ha)", mediumArialFont, blackBrush, New Point(margin * 2.6, margin * 4.2 + offset))
             Else
-                doc.DrawString("• " & item.FieldName & " (" & Math.Round(item.FieldSize, 2).ToString & "Ha)", New Font("Arial", 12, FontStyle.Regular), New SolidBrush(Color.Black), New Point(margin * 10, margin * 4.2 + offset))
+                doc.DrawString("• " & item.FieldName & " (" & Math.Round(item.FieldSize, 2).ToString & "Ha)", mediumArialFont, blackBrush, New Point(margin * 10, margin * 4.2 + offset))
             End If
             offset += 18
             lines += 1
