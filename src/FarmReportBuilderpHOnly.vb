@@ -43,15 +43,16 @@ Public Class FarmReportBuilderpHOnly
         If template.SectionSummaryPage = True Then AddSummaryPage(summaryRecords, selectedCustomer, selectedFarm)
         If template.BackPageFilename <> "" Then AddBackPages(template.BackPageFilename)
         ' Save must happen before ReleaseDocument, because the bitmaps drawn into the document
-        ' stay in the images list until this point. ReleaseDocument runs only when Save succeeds.
+        ' stay in the images list until this point. ReleaseDocument runs whether or not Save succeeds.
         Try
             doc.Save(filename)
             doc.Dispose()
-            ReleaseDocument()
         Catch ex As Exception
-            ' Any exception from Save, Dispose or ReleaseDocument ends up here with the same
+            ' Any exception from Save or Dispose ends up here with the same
             ' message.
             MsgBox("Unable to create the PDF file. The file maybe open in another application.")
+        Finally
+            ReleaseDocument()
         End Try
     End Sub
     Private Shared Sub SetupDocument()
@@ -73,6 +74,9 @@ Public Class FarmReportBuilderpHOnly
         firstPage = True
         ' The list holds every bitmap drawn into the current document until ReleaseDocument
         ' disposes them.
+        For Each img As Bitmap In images
+            img.Dispose()
+        Next
         images.Clear()
     End Sub
     Public Shared Sub ReleaseDocument()
@@ -83,9 +87,9 @@ Public Class FarmReportBuilderpHOnly
         images.Clear()
     End Sub
     Private Shared Sub AddFrontPages(filename As String)
-        ' The check is case-sensitive and has no dot, so a name ending "PDF" is loaded as a bitmap
-        ' instead.
-        If filename.EndsWith("pdf") Then
+        ' The check ignores case and has no dot, so a name ending "PDF" is also converted as a
+        ' PDF.
+        If filename.EndsWith("pdf", StringComparison.OrdinalIgnoreCase) Then
             Dim pdf As New PDFConvert
             ' Each PDF page is rasterised into a PNG in the temp folder with the "front" prefix.
             ' Every file matching front*.png is then added, in the order Directory.GetFiles
@@ -111,7 +115,7 @@ Public Class FarmReportBuilderpHOnly
         End If
     End Sub
     Private Shared Sub AddBackPages(filename As String)
-        If filename.EndsWith("pdf") Then
+        If filename.EndsWith("pdf", StringComparison.OrdinalIgnoreCase) Then
             Dim pdf As New PDFConvert
             ' Same as AddFrontPages, but with the "back" prefix so back images are not mixed with
             ' front ones.
@@ -127,6 +131,9 @@ Public Class FarmReportBuilderpHOnly
                 firstPage = False
             Next
         Else
+            If firstPage = False Then
+                doc.NewPage()
+            End If
             Dim bitmap = New Bitmap(filename)
             images.Add(bitmap)
             doc.DrawImage(images.Last, doc.PageRectangle)
