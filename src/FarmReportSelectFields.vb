@@ -46,14 +46,19 @@ Public Class FarmReportSelectFields
     End Sub
 
     ''' <summary>
-    ''' Every paint re-runs render, which refetches the fields and rebuilds the list.
+    ''' Paint keeps the main farm tree disabled on every repaint; the list is built by Load and by
+    ''' a change of farm, so the user's checks stay.
     ''' </summary>
     Private Sub FarmReportSelectFields_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
-        render()
+        frmMain.treFarmFieldList.Enabled = False
     End Sub
 
     Private Sub EventInit()
         AddHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
+    End Sub
+
+    Private Sub FarmReportSelectFields_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        RemoveHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
     End Sub
 
     Private Sub InitForm()
@@ -171,6 +176,11 @@ Public Class FarmReportSelectFields
         CheckBoxUpdated()
     End Sub
 
+    Private Sub CheckedListBoxOfFields_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles CheckedListBoxOfFields.ItemCheck
+        ' ItemCheck fires before the check state changes, so the refresh runs once it has applied.
+        Me.BeginInvoke(New MethodInvoker(AddressOf CheckBoxUpdated))
+    End Sub
+
     Private Sub BuildBoundaryMaps()
         ' Clears first so that unchecked fields disappear. Zoom to extents runs only after every
         ' boundary has been added.
@@ -194,10 +204,9 @@ Public Class FarmReportSelectFields
     Private Sub DownloadAllFiles(summaryRecords As ReportingWS.FarmPKReportDTO())
         'Show the progress bar
         frmStatus.UpdateProgressText("Downloading files")
-        ' Each record needs 19 files: the boundary, five for each of P, K and Mg (nutrient plus
-        ' four years), and three for pH (nutrient plus two years). Three fields give 57. Keep this
-        ' in step with the calls below.
-        Dim totalCount As Integer = summaryRecords.Count * 19
+        ' Each record needs 21 files: the boundary, and five for each of P, K, Mg and pH (nutrient
+        ' plus four years). Three fields give 63. Keep this in step with the calls below.
+        Dim totalCount As Integer = summaryRecords.Count * 21
         frmStatus.SetProgressBarCount(totalCount - 1)
         frmStatus.TopMost = True
         frmStatus.Show()
@@ -251,6 +260,10 @@ Public Class FarmReportSelectFields
             WebSync.CheckLocalFileAndDownload(summaryRecord.pH.VRTYear1.Filename, False)
             currentCount = frmStatus.SetProgressValue(currentCount)
             WebSync.CheckLocalFileAndDownload(summaryRecord.pH.VRTYear2.Filename, False)
+            currentCount = frmStatus.SetProgressValue(currentCount)
+            WebSync.CheckLocalFileAndDownload(summaryRecord.pH.VRTYear3.Filename, False)
+            currentCount = frmStatus.SetProgressValue(currentCount)
+            WebSync.CheckLocalFileAndDownload(summaryRecord.pH.VRTYear4.Filename, False)
             currentCount = frmStatus.SetProgressValue(currentCount)
         Next
 
