@@ -48,6 +48,10 @@ Public Class FarmReportSelectSections
         AddHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
     End Sub
 
+    Private Sub FarmReportSelectSections_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        RemoveHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
+    End Sub
+
     Private Sub HandleCustomerStateChange(ByVal customerState As CustomerState)
         RenderLayout(customerState)
     End Sub
@@ -302,15 +306,15 @@ Public Class FarmReportSelectSections
     ''' Any change in these lists marks the template unsaved, which blocks Next until Save or Save
     ''' As.
     ''' </summary>
-    Private Sub FarmReportNutrientCheckBoxes_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles FarmReportNutrientCheckBoxes.SelectedValueChanged
+    Private Sub FarmReportNutrientCheckBoxes_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles FarmReportNutrientCheckBoxes.SelectedValueChanged, FarmReportNutrientCheckBoxes.ItemCheck
         isDirty = True
     End Sub
 
-    Private Sub FarmReportProductsCheckBoxes_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles FarmReportProductsCheckBoxes.SelectedValueChanged
+    Private Sub FarmReportProductsCheckBoxes_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles FarmReportProductsCheckBoxes.SelectedValueChanged, FarmReportProductsCheckBoxes.ItemCheck
         isDirty = True
     End Sub
 
-    Private Sub FarmReportOptionsCheckBoxes_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles FarmReportOptionsCheckBoxes.SelectedValueChanged
+    Private Sub FarmReportOptionsCheckBoxes_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles FarmReportOptionsCheckBoxes.SelectedValueChanged, FarmReportOptionsCheckBoxes.ItemCheck
         isDirty = True
     End Sub
 
@@ -326,11 +330,11 @@ Public Class FarmReportSelectSections
         isDirty = True
     End Sub
 
-    Private Sub FarmReportSectionCheckBoxes_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FarmReportSectionCheckBoxes.SelectedValueChanged
+    Private Sub FarmReportSectionCheckBoxes_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FarmReportSectionCheckBoxes.SelectedValueChanged, FarmReportSectionCheckBoxes.ItemCheck
         isDirty = True
     End Sub
 
-    Private Sub FarmReportYearCheckBoxes_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FarmReportYearCheckBoxes.SelectedValueChanged
+    Private Sub FarmReportYearCheckBoxes_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FarmReportYearCheckBoxes.SelectedValueChanged, FarmReportYearCheckBoxes.ItemCheck
         isDirty = True
     End Sub
 End Class
