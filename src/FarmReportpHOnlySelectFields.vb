@@ -44,16 +44,20 @@ Public Class FarmReportpHOnlySelectFields
     End Sub
 
     ''' <summary>
-    ''' Runs on every paint, and each render re-fetches the farm's fields and rebuilds the list,
-    ''' which clears its check states.
+    ''' Paint keeps the main farm tree disabled on every repaint; the list is built by Load and by
+    ''' a change of farm, so the user's checks stay.
     ''' </summary>
     Private Sub FarmReportSelectFields_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
-        render()
+        frmMain.treFarmFieldList.Enabled = False
     End Sub
 
     Private Sub EventInit()
         ' Any change in customer state re-renders the list for the newly selected farm.
         AddHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
+    End Sub
+
+    Private Sub FarmReportSelectFields_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        RemoveHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
     End Sub
 
     Private Sub InitForm()
@@ -168,8 +172,8 @@ Public Class FarmReportpHOnlySelectFields
         End If
     End Sub
 
-    Private Sub CheckedListBoxOfFields_SelectedValueChanged(sender As Object, e As EventArgs) Handles CheckedListBoxOfFields.SelectedValueChanged
-        CheckBoxUpdated()
+    Private Sub CheckedListBoxOfFields_SelectedValueChanged(sender As Object, e As EventArgs) Handles CheckedListBoxOfFields.ItemCheck
+        BeginInvoke(New MethodInvoker(AddressOf CheckBoxUpdated))
     End Sub
 
     Private Sub BuildBoundaryMaps()
@@ -198,7 +202,7 @@ Public Class FarmReportpHOnlySelectFields
     Private Sub DownloadAllFiles(summaryRecords As BlackBoxCore.ReportingWS.FarmpHReportDTO())
 
         frmStatus.UpdateProgressText("Downloading files")
-        frmStatus.SetProgressBarCount((summaryRecords.Count * 19) - 1)
+        frmStatus.SetProgressBarCount((summaryRecords.Count * 4) - 1)
         frmStatus.TopMost = True
         frmStatus.Show()
         ' Lets the status form paint before the downloads block the UI thread.
