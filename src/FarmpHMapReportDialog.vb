@@ -101,6 +101,11 @@ Public Class FarmpHMapReportDialog
         CheckBoxUpdated()
     End Sub
 
+    Private Sub CheckedListBoxOfFields_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles CheckedListBoxOfFields.ItemCheck
+        ' ItemCheck is raised before the check state changes, so the refresh runs afterwards.
+        BeginInvoke(New MethodInvoker(AddressOf CheckBoxUpdated))
+    End Sub
+
     Private Sub BuildBoundaryMaps()
         'build list of loaded GUIDS to clear old ones
         mapDisplay.ClearOverlays("Boundary")
@@ -134,6 +139,7 @@ Public Class FarmpHMapReportDialog
             drawLocation = mapDisplay.Map.FromLatLngToLocal(New PointLatLng(record.Extents.CenterY(), record.Extents.CenterX()))
             ReportHelper.DrawCenterText(MyGraphics, record.FieldName, 9, drawLocation.X, drawLocation.Y, False, Color.Black)
         Next
+        MyGraphics.Dispose()
 
     End Sub
 
@@ -159,6 +165,7 @@ Public Class FarmpHMapReportDialog
             drawLocation = mapDisplay.Map.FromLatLngToLocal(New PointLatLng(record.Extents.CenterY(), record.Extents.CenterX()))
             ReportHelper.DrawCenterText(MyGraphics, record.FieldName, 9, drawLocation.X, drawLocation.Y, False, Color.Black)
         Next
+        MyGraphics.Dispose()
 
         mapDisplay.ClearOverlays("VRTMaps")
 
