@@ -255,7 +255,7 @@ Public Class FieldRecordingView
                     AddJobRecordButton.Hide()
                 Else
                     AddCroppingFieldButton.Show()
-                    AddJobRecordButton.Show()
+                    If CropFieldObjectListView.SelectedObject IsNot Nothing Then AddJobRecordButton.Show()
                 End If
             End If
         End If
@@ -325,10 +325,15 @@ Public Class FieldRecordingView
 
         BuildMoreInfo()
         ' A visible message means InitialiseMap left early without adding the map, so it is
-        ' retried with the new field info. The single-line If with ":" runs both statements only
-        ' when the label was visible.
-        If MapMessageLabel.Visible Then MapMessageLabel.Visible = False : InitialiseMap()
-        UpdateMap(CustomerStore.GetState().selectedField)
+        ' retried with the new field info. Otherwise the existing markers and boundary are cleared
+        ' before they are added again.
+        If MapMessageLabel.Visible Then
+            MapMessageLabel.Visible = False : InitialiseMap()
+        Else
+            MapDisplay.ClearAllMarkers()
+            MapDisplay.ClearOverlays("Boundary")
+            UpdateMap(CustomerStore.GetState().selectedField)
+        End If
 
     End Sub
 
