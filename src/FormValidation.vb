@@ -125,7 +125,12 @@ Public Class FormValidation
     End Sub
 
     Public Sub clearValidationErrors()
-        validationErrorList.ForEach(Sub(validationLabel As Label) Me.exceptionDisplayTable.Controls.Remove(validationLabel))
+        validationErrorList.ForEach(Sub(validationLabel As Label)
+                                        Dim labelFont As Font = validationLabel.Font
+                                        Me.exceptionDisplayTable.Controls.Remove(validationLabel)
+                                        validationLabel.Dispose()
+                                        labelFont.Dispose()
+                                    End Sub)
         validationErrorList.Clear()
     End Sub
 
