@@ -22,8 +22,8 @@ Public Class GeoUKHelper
         Dim numL2 = Asc(l2) - Asc("A")
         If numL1 > 7 Then numL1 = numL1 - 1
         If numL2 > 7 Then numL2 = numL2 - 1
-        ' The first letter's index must be 8 to 18 after the shift.
-        If numL1 < 8 Or numL1 > 18 Then
+        ' The first letter's index must be 7 to 18 after the shift.
+        If numL1 < 7 Or numL1 > 18 Then
             Throw New InvalidExpressionException("invalid grid reference: " & mapReference)
         End If
         ' For "SU", S = 17 and U = 19, so easting100km = ((17 - 2) Mod 5) * 5 + (19 Mod 5) = 4 and
@@ -69,9 +69,9 @@ Public Class GeoUKHelper
         Dim cartesianPoint As Cartesian = GeoUK.Transform.Etrs89ToOsgb36(GeoUK.Convert.ToCartesian(New Wgs84(), point))
         Dim eastingNorthingPoint As EastingNorthing = GeoUK.Convert.ToEastingNorthing(New Airy1830(), New BritishNationalGrid(), cartesianPoint)
         Dim mapRef As String = New Osgb36(eastingNorthingPoint).MapReference
-        ' Substring(1, n) skips the first digit, which for a six-digit value is the 100 km square
-        ' that the letters already give. For example, 412345 with 3 digits gives "123".
-        Return (mapRef.Substring(0, 2) & " " & eastingNorthingPoint.Easting.ToString.Substring(1, numberOfDigits) & " " & eastingNorthingPoint.Northing.ToString.Substring(1, numberOfDigits))
+        ' Mod 100000 drops the 100 km square that the letters already give, and the remaining
+        ' offset is padded to five digits. For example, 412345 with 3 digits gives "123".
+        Return (mapRef.Substring(0, 2) & " " & CInt(Math.Floor(eastingNorthingPoint.Easting) Mod 100000).ToString("00000").Substring(0, numberOfDigits) & " " & CInt(Math.Floor(eastingNorthingPoint.Northing) Mod 100000).ToString("00000").Substring(0, numberOfDigits))
 
     End Function
 
@@ -86,7 +86,7 @@ Public Class GeoUKHelper
             Throw New ConstraintException("invalid number of digits")
         End If
         Dim mapRef As String = New Osgb36(point).MapReference
-        Return (mapRef.Substring(0, 2) & " " & point.Easting.ToString.Substring(1, numberOfDigits) & " " & point.Northing.ToString.Substring(1, numberOfDigits))
+        Return (mapRef.Substring(0, 2) & " " & CInt(Math.Floor(point.Easting) Mod 100000).ToString("00000").Substring(0, numberOfDigits) & " " & CInt(Math.Floor(point.Northing) Mod 100000).ToString("00000").Substring(0, numberOfDigits))
     End Function
 
     ''' <summary>
