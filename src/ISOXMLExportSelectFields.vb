@@ -63,15 +63,18 @@ Public Class ISOXMLExportSelectFields
     End Sub
 
     ''' <summary>
-    ''' Paint calls render, which can rebuild the list and disables the main farm tree on every
-    ''' repaint.
+    ''' Paint keeps the main farm tree disabled on every repaint.
     ''' </summary>
     Private Sub ShapeExportSelectFields_Paint(sender As Object, e As PaintEventArgs) Handles MyBase.Paint
-        render()
+        frmMain.treFarmFieldList.Enabled = False
     End Sub
 
     Private Sub EventInit()
         AddHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
+    End Sub
+
+    Private Sub ShapeExportSelectFields_Disposed(sender As Object, e As EventArgs) Handles MyBase.Disposed
+        RemoveHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
     End Sub
 
 
@@ -528,6 +531,11 @@ Public Class ISOXMLExportSelectFields
 
     Private Sub CheckedListBoxOfFields_SelectedValueChanged(sender As Object, e As EventArgs) Handles CheckedListBoxOfFields.SelectedValueChanged
         CheckBoxUpdated()
+    End Sub
+
+    Private Sub CheckedListBoxOfFields_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles CheckedListBoxOfFields.ItemCheck
+        ' ItemCheck fires before the check state changes, so the map refresh runs afterwards.
+        BeginInvoke(New MethodInvoker(AddressOf CheckBoxUpdated))
     End Sub
 
     Private Sub TableLayoutPanel1_Paint(sender As Object, e As PaintEventArgs) Handles TableLayoutPanel1.Paint
