@@ -47,7 +47,13 @@ Public Class ISOXMLExportSelectOptions
 
     Private Sub EventInit()
         ' The layout is rebuilt whenever the customer selection changes.
+        RemoveHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
         AddHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
+    End Sub
+
+    Private Sub ISOXMLExport_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        ' The shared store holds no reference to this control once it is disposed.
+        RemoveHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
     End Sub
 
     Private Sub HandleCustomerStateChange(customerState As CustomerState)
