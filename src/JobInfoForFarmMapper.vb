@@ -79,7 +79,7 @@ Public Class JobInfoForFarmMapper
                 If source.Products.Count = 0 Then
                     Return "-"
                 End If
-                Return Math.Round(source.Products.First.Rate * source.Products.First.Total, 2)
+                Return Math.Round(source.Products.First.Rate * source.AreaCovered, 2)
             Case Else
                 Return "-"
         End Select
