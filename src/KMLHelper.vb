@@ -22,7 +22,7 @@ Public Class KMLHelper
                 onWrite.WriteLine("<?xml version=""1.0"" encoding=""UTF-8""?>")
                 onWrite.WriteLine("<kml xmlns = ""http://www.opengis.net/kml/2.2"">")
                 onWrite.WriteLine("<Placemark>")
-                onWrite.WriteLine("<name>" & fieldname & "</name>")
+                onWrite.WriteLine("<name>" & System.Security.SecurityElement.Escape(fieldname) & "</name>")
                 onWrite.WriteLine("<StyleMap id = ""default"">")
                 onWrite.WriteLine("<Pair>")
                 onWrite.WriteLine("<key>normal</key>")
@@ -61,7 +61,7 @@ Public Class KMLHelper
                 ' KML coordinates go longitude, latitude, altitude; swapping the first two would
                 ' put the boundary in the wrong place. Altitude is always 0.
                 For loop1 As Long = 0 To pwXML.PWXMLPointCount - 1
-                    Dim textTBS As String = pwXML.PWXMLPoints(loop1).Longitude.ToString & "," & pwXML.PWXMLPoints(loop1).Latitude.ToString & ",0"
+                    Dim textTBS As String = pwXML.PWXMLPoints(loop1).Longitude.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & pwXML.PWXMLPoints(loop1).Latitude.ToString(System.Globalization.CultureInfo.InvariantCulture) & ",0"
                     onWrite.WriteLine(textTBS)
                 Next
                 ' These closing tags must match the opening order above, or the file is not valid
@@ -103,14 +103,14 @@ Public Class KMLHelper
                 onWrite.WriteLine("<kml xmlns = ""http://www.opengis.net/kml/2.2"">")
                 onWrite.WriteLine("<Document>")
                 onWrite.WriteLine("<Folder>")
-                onWrite.WriteLine("<name>" & fieldname & "</name>")
+                onWrite.WriteLine("<name>" & System.Security.SecurityElement.Escape(fieldname) & "</name>")
                 ' A value of 1 shows the folder expanded when the file is opened.
                 onWrite.WriteLine("<open>1</open>")
                 For loop1 As Long = 0 To pwXML.PWXMLPointCount - 1
                     onWrite.WriteLine("<Placemark>")
-                    onWrite.WriteLine("<name>" & pwXML.PWXMLPoints(loop1).Text & "</name>")
+                    onWrite.WriteLine("<name>" & System.Security.SecurityElement.Escape(pwXML.PWXMLPoints(loop1).Text) & "</name>")
                     onWrite.WriteLine("<Point>")
-                    Dim textTBS As String = "<coordinates>" & pwXML.PWXMLPoints(loop1).Longitude.ToString & "," & pwXML.PWXMLPoints(loop1).Latitude.ToString & ",0</coordinates>"
+                    Dim textTBS As String = "<coordinates>" & pwXML.PWXMLPoints(loop1).Longitude.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & pwXML.PWXMLPoints(loop1).Latitude.ToString(System.Globalization.CultureInfo.InvariantCulture) & ",0</coordinates>"
                     onWrite.WriteLine(textTBS)
                     onWrite.WriteLine("</Point></Placemark>")
                 Next
