@@ -58,7 +58,7 @@ Public MustInherit Class MapBase
         Map.Position = StartPos
         Map.MinZoom = 3
         Map.MaxZoom = 20
-        Map.Zoom = 14
+        Map.Zoom = StartZoom
         Map.ShowCenter = False
         Map.CanDragMap = True
         Map.DragButton = MouseButtons.Right
@@ -148,13 +148,15 @@ Public MustInherit Class MapBase
     Public Function FindExtentsOfPolygon(ByVal polygon As GMapPolygon) As MapExtents
         Dim points As List(Of PointLatLng) = polygon.Points
         Dim extents As MapExtents = New MapExtents
+        Dim first As Boolean = True
 
         For Each pnt As PointLatLng In points
-            If pnt = points.First Then
+            If first Then
                 extents.MinX = pnt.Lng
                 extents.MinY = pnt.Lat
                 extents.MaxX = pnt.Lng
                 extents.MaxY = pnt.Lat
+                first = False
             Else
                 extents.MinX = Min(pnt.Lng, extents.MinX)
                 extents.MinY = Min(pnt.Lat, extents.MinY)
@@ -644,12 +646,12 @@ Public MustInherit Class MapBase
                             partPolygon.Stroke = New Pen(Color.Black, 1)
                             partPolygon.IsHitTestVisible = False
                             overlay.Polygons.Add(partPolygon)
-                            boundarypoints.Clear()
+                            boundarypoints = New List(Of PointLatLng)
                             breakFromAll = True
                         End If
                     Next
                     If breakFromAll Then
-                        Exit For
+                        Continue For
                     End If
                 End If
             Next
