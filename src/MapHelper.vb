@@ -167,6 +167,7 @@ Public Class MapHelper
         Catch ex As Exception
 
         End Try
+        bm.Dispose()
 
     End Sub
 
@@ -1044,7 +1045,7 @@ Public Class MapHelper
                         ' The separator goes before every point except the first, so the string
                         ' has no trailing ';'.
                         If index2 <> 0 Then cloudpoints = cloudpoints + ";"
-                        cloudpoints += ChangedBoundary.PWXMLPoints(CInt(index2)).Longitude.ToString() + "," + ChangedBoundary.PWXMLPoints(CInt(index2)).Latitude.ToString()
+                        cloudpoints += ChangedBoundary.PWXMLPoints(CInt(index2)).Longitude.ToString(System.Globalization.CultureInfo.InvariantCulture) + "," + ChangedBoundary.PWXMLPoints(CInt(index2)).Latitude.ToString(System.Globalization.CultureInfo.InvariantCulture)
 
                     Next
 
@@ -1802,7 +1803,7 @@ Public Class MapHelper
                                     Dim SecondIsoDateTime As Date
                                     FirstIsoDateTime = mypwxml.ConvertISODateTimeToDateTime(mypwxml.PWXMLPoints(CInt(loop_point)).TimeStamp)
                                     SecondIsoDateTime = mypwxml.ConvertISODateTimeToDateTime(mypwxml.PWXMLPoints(CInt(loop_point + 1)).TimeStamp)
-                                    If SecondIsoDateTime.Subtract(FirstIsoDateTime).Seconds > 300 Then PassesCurrentFilter = False
+                                    If SecondIsoDateTime.Subtract(FirstIsoDateTime).TotalSeconds > 300 Then PassesCurrentFilter = False
                                 End If
                             End If
 
@@ -2088,7 +2089,7 @@ Public Class MapHelper
                                 If Not mypwxml.PWXMLPoints(CInt(loop_point)).TimeStamp.Length <= 6 Then
                                     Dim FirstIsoDateTime As Date = mypwxml.ConvertISODateTimeToDateTime(mypwxml.PWXMLPoints(CInt(loop_point)).TimeStamp)
                                     Dim SecondIsoDateTime As Date = mypwxml.ConvertISODateTimeToDateTime(mypwxml.PWXMLPoints(CInt(loop_point + 1)).TimeStamp)
-                                    If SecondIsoDateTime.Subtract(FirstIsoDateTime).Seconds > 300 Then PassesCurrentFilter = False
+                                    If SecondIsoDateTime.Subtract(FirstIsoDateTime).TotalSeconds > 300 Then PassesCurrentFilter = False
                                 End If
                             End If
 
@@ -2396,9 +2397,9 @@ Public Class MapHelper
                                         Dim ratecolor As Color
                                         ratecolor = Color.FromArgb(transparencyLevel, 128, 128, 128)
                                         If prevspeed < 0.5 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 0, 0)
-                                        If prevspeed >= 0.5 And Speed < 1.0 Then ratecolor = Color.FromArgb(transparencyLevel, 255, 0, 0)
-                                        If prevspeed >= 1.0 And Speed < 2.5 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 255, 0)
-                                        If prevspeed >= 2.5 And Speed < 5.0 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 255, 255)
+                                        If prevspeed >= 0.5 And prevspeed < 1.0 Then ratecolor = Color.FromArgb(transparencyLevel, 255, 0, 0)
+                                        If prevspeed >= 1.0 And prevspeed < 2.5 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 255, 0)
+                                        If prevspeed >= 2.5 And prevspeed < 5.0 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 255, 255)
                                         If prevspeed >= 5.0 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 0, 255)
                                         Dim polyline As New GMapPolygon(BuildTrailLine(prevxpos, prevypos, easting, northing, ewidth), "")
                                         polyline.Fill = New SolidBrush(ratecolor)
@@ -2410,10 +2411,10 @@ Public Class MapHelper
                                         Dim ratecolor As Color
                                         ratecolor = Color.FromArgb(transparencyLevel, 128, 128, 128)
                                         If prevspeed < 0.5 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 0, 0)
-                                        If prevspeed >= 0.5 And Speed < 5.5 Then ratecolor = Color.FromArgb(transparencyLevel, 255, 0, 0)
-                                        If prevspeed >= 5.5 And Speed < 6.5 Then ratecolor = Color.FromArgb(transparencyLevel, 255, 128, 0)
-                                        If prevspeed >= 6.5 And Speed < 7.5 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 255, 0)
-                                        If prevspeed >= 7.5 And Speed < 8.5 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 255, 255)
+                                        If prevspeed >= 0.5 And prevspeed < 5.5 Then ratecolor = Color.FromArgb(transparencyLevel, 255, 0, 0)
+                                        If prevspeed >= 5.5 And prevspeed < 6.5 Then ratecolor = Color.FromArgb(transparencyLevel, 255, 128, 0)
+                                        If prevspeed >= 6.5 And prevspeed < 7.5 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 255, 0)
+                                        If prevspeed >= 7.5 And prevspeed < 8.5 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 255, 255)
                                         If prevspeed >= 8.5 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 0, 255)
                                         Dim polyline As New GMapPolygon(BuildTrailLine(prevxpos, prevypos, easting, northing, ewidth), "")
                                         polyline.Fill = New SolidBrush(ratecolor)
@@ -2425,10 +2426,10 @@ Public Class MapHelper
                                         Dim ratecolor As Color
                                         ratecolor = Color.FromArgb(transparencyLevel, 128, 128, 128)
                                         If prevspeed < 0.5 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 0, 0)
-                                        If prevspeed >= 0.5 And Speed < 5.0 Then ratecolor = Color.FromArgb(transparencyLevel, 255, 0, 0)
-                                        If prevspeed >= 5.0 And Speed < 10.0 Then ratecolor = Color.FromArgb(transparencyLevel, 255, 128, 0)
-                                        If prevspeed >= 10.0 And Speed < 15.0 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 255, 0)
-                                        If prevspeed >= 15.0 And Speed < 20.0 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 255, 255)
+                                        If prevspeed >= 0.5 And prevspeed < 5.0 Then ratecolor = Color.FromArgb(transparencyLevel, 255, 0, 0)
+                                        If prevspeed >= 5.0 And prevspeed < 10.0 Then ratecolor = Color.FromArgb(transparencyLevel, 255, 128, 0)
+                                        If prevspeed >= 10.0 And prevspeed < 15.0 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 255, 0)
+                                        If prevspeed >= 15.0 And prevspeed < 20.0 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 255, 255)
                                         If prevspeed >= 20.0 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 0, 255)
                                         Dim polyline As New GMapPolygon(BuildTrailLine(prevxpos, prevypos, easting, northing, ewidth), "")
                                         polyline.Fill = New SolidBrush(ratecolor)
@@ -2668,9 +2669,9 @@ Public Class MapHelper
                                     Dim ratecolor As Color
                                     ratecolor = Color.FromArgb(transparencyLevel, 128, 128, 128)
                                     If prevspeed < 0.5 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 0, 0)
-                                    If prevspeed >= 0.5 And Speed < 1.0 Then ratecolor = Color.FromArgb(transparencyLevel, 255, 0, 0)
-                                    If prevspeed >= 1.0 And Speed < 2.5 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 255, 0)
-                                    If prevspeed >= 2.5 And Speed < 5.0 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 255, 255)
+                                    If prevspeed >= 0.5 And prevspeed < 1.0 Then ratecolor = Color.FromArgb(transparencyLevel, 255, 0, 0)
+                                    If prevspeed >= 1.0 And prevspeed < 2.5 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 255, 0)
+                                    If prevspeed >= 2.5 And prevspeed < 5.0 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 255, 255)
                                     If prevspeed >= 5.0 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 0, 255)
                                     Dim polyline As New GMapPolygon(BuildTrailLine(prevxpos, prevypos, easting, northing, ewidth), "")
                                     polyline.Fill = New SolidBrush(ratecolor)
@@ -2682,10 +2683,10 @@ Public Class MapHelper
                                     Dim ratecolor As Color
                                     ratecolor = Color.FromArgb(transparencyLevel, 128, 128, 128)
                                     If prevspeed < 0.5 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 0, 0)
-                                    If prevspeed >= 0.5 And Speed < 5.5 Then ratecolor = Color.FromArgb(transparencyLevel, 255, 0, 0)
-                                    If prevspeed >= 5.5 And Speed < 6.5 Then ratecolor = Color.FromArgb(transparencyLevel, 255, 128, 0)
-                                    If prevspeed >= 6.5 And Speed < 7.5 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 255, 0)
-                                    If prevspeed >= 7.5 And Speed < 8.5 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 255, 255)
+                                    If prevspeed >= 0.5 And prevspeed < 5.5 Then ratecolor = Color.FromArgb(transparencyLevel, 255, 0, 0)
+                                    If prevspeed >= 5.5 And prevspeed < 6.5 Then ratecolor = Color.FromArgb(transparencyLevel, 255, 128, 0)
+                                    If prevspeed >= 6.5 And prevspeed < 7.5 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 255, 0)
+                                    If prevspeed >= 7.5 And prevspeed < 8.5 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 255, 255)
                                     If prevspeed >= 8.5 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 0, 255)
                                     Dim polyline As New GMapPolygon(BuildTrailLine(prevxpos, prevypos, easting, northing, ewidth), "")
                                     polyline.Fill = New SolidBrush(ratecolor)
@@ -2697,10 +2698,10 @@ Public Class MapHelper
                                     Dim ratecolor As Color
                                     ratecolor = Color.FromArgb(transparencyLevel, 128, 128, 128)
                                     If prevspeed < 0.5 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 0, 0)
-                                    If prevspeed >= 0.5 And Speed < 5.0 Then ratecolor = Color.FromArgb(transparencyLevel, 255, 0, 0)
-                                    If prevspeed >= 5.0 And Speed < 10.0 Then ratecolor = Color.FromArgb(transparencyLevel, 255, 128, 0)
-                                    If prevspeed >= 10.0 And Speed < 15.0 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 255, 0)
-                                    If prevspeed >= 15.0 And Speed < 20.0 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 255, 255)
+                                    If prevspeed >= 0.5 And prevspeed < 5.0 Then ratecolor = Color.FromArgb(transparencyLevel, 255, 0, 0)
+                                    If prevspeed >= 5.0 And prevspeed < 10.0 Then ratecolor = Color.FromArgb(transparencyLevel, 255, 128, 0)
+                                    If prevspeed >= 10.0 And prevspeed < 15.0 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 255, 0)
+                                    If prevspeed >= 15.0 And prevspeed < 20.0 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 255, 255)
                                     If prevspeed >= 20.0 Then ratecolor = Color.FromArgb(transparencyLevel, 0, 0, 255)
                                     Dim polyline As New GMapPolygon(BuildTrailLine(prevxpos, prevypos, easting, northing, ewidth), "")
                                     polyline.Fill = New SolidBrush(ratecolor)
