@@ -20,6 +20,10 @@ Public Class MapRPA
     ''' </summary>
     Private Const MarkerID As String = "MapRPA"
 
+    ' Shared strokes for search highlighting, reused by every polygon and every search.
+    Private Shared ReadOnly NormalStroke As New Pen(Color.Blue, 2)
+    Private Shared ReadOnly SelectedStroke As New Pen(Color.Red, 4)
+
     Public Sub AddMarker(point As PointLatLng)
         ' Add a single marker
         AddSingleMarker(point, MarkerID)
@@ -68,7 +72,7 @@ Public Class MapRPA
             ' Get the polygon for the field and add it
             Dim polygon As New GMapPolygon(rpaRec.boundary, rpaRec.mapReference)
             polygon.Fill = New SolidBrush(Color.FromArgb((CInt((80))), 80, 80, 80))
-            polygon.Stroke = New Pen(Color.Blue, 2)
+            polygon.Stroke = NormalStroke
             ' Needed for the polygon to respond to clicks on the map.
             polygon.IsHitTestVisible = True
             polys.Polygons.Add(polygon)
@@ -111,11 +115,11 @@ Public Class MapRPA
         For Each polyOverlay As GMapOverlay In Map.Overlays
             For Each polygon As GMapPolygon In polyOverlay.Polygons
                 ' Reset stroke
-                polygon.Stroke = (New Pen(New SolidBrush(Color.Blue), 2))
+                polygon.Stroke = NormalStroke
 
                 If polygon.IsInside(point) Then
                     ' Great, we found our match
-                    polygon.Stroke = (New Pen(New SolidBrush(Color.Red), 4))
+                    polygon.Stroke = SelectedStroke
                     Refresh()
                     result = polygon.Name
                 End If
@@ -125,22 +129,24 @@ Public Class MapRPA
     End Function
 
     Public Function SearchByMapReference(ByVal mapReference As String) As Boolean
+        Dim found As Boolean = False
 
         ' Search for RPA area
         For Each polyOverlay As GMapOverlay In Map.Overlays
             For Each polygon As GMapPolygon In polyOverlay.Polygons
                 ' Reset stroke
-                polygon.Stroke = (New Pen(New SolidBrush(Color.Blue), 2))
+                polygon.Stroke = NormalStroke
 
                 ' Exact name comparison against the map reference set in AddBoundary.
                 If polygon.Name = mapReference Then
                     ' Great, we found our match
-                    polygon.Stroke = (New Pen(New SolidBrush(Color.Red), 4))
+                    polygon.Stroke = SelectedStroke
                     Refresh()
+                    found = True
                 End If
             Next
         Next
-        Return (False)
+        Return (found)
 
     End Function
 
