@@ -19,7 +19,7 @@ Public Class PDFConvert
         Dim viewer As New Apitron.PDF.Controls.PDFViewer()
         Try
             'open and load the document using file stream
-            stream = New BinaryReader(File.Open(pdfFilename, FileMode.Open))
+            stream = New BinaryReader(File.Open(pdfFilename, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
             'set document to viewer
             viewer.Document = New Document(stream.BaseStream, Nothing)
 
@@ -38,10 +38,13 @@ Public Class PDFConvert
                 i = i + 1
             Next p
 
-            stream.Close()
-            stream.Dispose()
-            viewer.Dispose()
         Catch ex As Exception
+        Finally
+            If stream IsNot Nothing Then
+                stream.Close()
+                stream.Dispose()
+            End If
+            viewer.Dispose()
         End Try
     End Sub
 
