@@ -14,10 +14,12 @@ Public Class PDFHelper
         center.LineAlignment = StringAlignment.Center
         ' Measuring with a 500 point width lets long text wrap at 500, and the box gets 10 extra
         ' points of height.
-        Dim MysizeF As SizeF = mypdf.MeasureString(Text, New Font(FontName, TextHeight, FontStyle.Regular, GraphicsUnit.Point), 500.0F)
-        ' The box's left edge is half the text width left of the page centre, so a 612 wide page
-        ' and 200 wide text give x 206.
-        mypdf.DrawString(Text, New Font(FontName, TextHeight, FontStyle.Regular, GraphicsUnit.Point), New SolidBrush(TextColor), New RectangleF(PageWidth / 2 - (MysizeF.Width / 2), YPos, MysizeF.Width, MysizeF.Height + 10), 0, center)
+        Using textFont As New Font(FontName, TextHeight, FontStyle.Regular, GraphicsUnit.Point), textBrush As New SolidBrush(TextColor)
+            Dim MysizeF As SizeF = mypdf.MeasureString(Text, textFont, 500.0F)
+            ' The box's left edge is half the text width left of the page centre, so a 612 wide page
+            ' and 200 wide text give x 206.
+            mypdf.DrawString(Text, textFont, textBrush, New RectangleF(PageWidth / 2 - (MysizeF.Width / 2), YPos, MysizeF.Width, MysizeF.Height + 10), 0, center)
+        End Using
     End Sub
 
     Public Shared Sub DrawCenteredText(mypdf As C1.C1Pdf.C1PdfDocument, font As Font, textBrush As SolidBrush, Text As String, position As Point)
