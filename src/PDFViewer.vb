@@ -19,8 +19,8 @@ Public Class PDFViewer
     Private Sub PDFViewer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             ' The reader stays open while the form is shown because the Document reads from its
-            ' stream. It is disposed before the file is copied or handed to another program.
-            pdfReader = New BinaryReader(File.Open(pdfFilename, FileMode.Open))
+            ' stream. It is disposed before the file is handed to another program.
+            pdfReader = New BinaryReader(File.Open(pdfFilename, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
             PdfViewer1.Document = New Document(pdfReader.BaseStream)
 
             Dim renderSettings = New RenderingSettings()
@@ -31,6 +31,7 @@ Public Class PDFViewer
                 Dim bmp = pdfPage.Render(CInt(pdfPage.Width), CInt(pdfPage.Height), renderSettings)
                 ' Images are named 1.png, 2.png and so on in page order.
                 bmp.Save(FileHelper.TempFolder & counter.ToString & ".png")
+                bmp.Dispose()
                 counter += 1
             Next
 
@@ -45,7 +46,6 @@ Public Class PDFViewer
     Private Sub SaveButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButton.Click
         saveFileDialog.FileName = pdfSaveFilename
         If saveFileDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            pdfReader.Dispose()
             Try
                 ' File.Copy will not overwrite, so an existing file the user chose to replace is
                 ' deleted first.
