@@ -294,7 +294,7 @@ Public Class RPAMapForm
 
         For thisCount = 0 To rpaBoundaryRecords.Count - 1
             For duplicateCount = 0 To rpaBoundaryRecords.Count - 1
-                If rpaBoundaryRecords.Item(thisCount).bbFieldName <> "Select a field" And rpaBoundaryRecords.Item(duplicateCount).bbFieldName = "Select a field" Then
+                If rpaBoundaryRecords.Item(thisCount).bbFieldName <> "Select a field" And rpaBoundaryRecords.Item(duplicateCount).bbFieldName <> "Select a field" And rpaBoundaryRecords.Item(thisCount).import And rpaBoundaryRecords.Item(duplicateCount).import Then
                     If rpaBoundaryRecords.Item(thisCount).bbFieldName = rpaBoundaryRecords.Item(duplicateCount).bbFieldName And Not (thisCount = duplicateCount) Then
 
                         MsgBox("You have matched multiple incoming RPA boundaries with the same field in BlackBox Core.  Please remove any duplicates then try the import again.", MsgBoxStyle.OkOnly, "Duplicate field name")
