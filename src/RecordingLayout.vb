@@ -22,6 +22,7 @@ Public Class RecordingLayout
     ''' </summary>
     Public Sub New()
         MyBase.New()
+        InitializeComponent()
         Me.Controls.Add(noRecordingView)
         Me.Controls.Add(customerRecordingView)
         Me.Controls.Add(farmRecordingView)
