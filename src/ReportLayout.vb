@@ -6,6 +6,9 @@ Public Class ReportLayout
     Dim inAWizard As Boolean = False
 
     Public Sub New()
+        ' This call is required by the designer.
+        InitializeComponent()
+
         'Add all the views to the controls array
 
         Controls.Add(reportView)
