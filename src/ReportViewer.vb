@@ -24,10 +24,10 @@ Public Class ReportViewer
         Try
             ' File.Open with only a mode opens read/write with no sharing, so the PDF stays locked
             ' until pdfReader is disposed.
-            pdfReader = New BinaryReader(File.Open(pdfFilename, FileMode.Open))
+            pdfReader = New BinaryReader(File.Open(pdfFilename, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
             PdfViewer1.Document = New Document(pdfReader.BaseStream, Nothing)
         Catch ex As Exception
-
+            MsgBox("Unable to open report file. Maybe the file is missing or already in use by another program.", MsgBoxStyle.OkOnly, "Problem opening file")
         End Try
 
 
@@ -115,10 +115,12 @@ Public Class ReportViewer
 
         End If
 
+        RemoveHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
         wizardForm.CloseAllForms()
     End Sub
 
     Public Sub ProcessCancelButton() Implements IsWizardForm.ProcessCancelButton
+        RemoveHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
         If pdfReader IsNot Nothing Then
             FarmReportBuilder.ReleaseDocument()
 
