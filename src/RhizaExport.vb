@@ -18,7 +18,12 @@ Public Class RhizaExport
 
     Private Sub EventInit()
         ' Re-renders whenever the customer selection changes.
+        RemoveHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
         AddHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
+    End Sub
+
+    Private Sub RhizaExport_Disposed(sender As Object, e As EventArgs) Handles MyBase.Disposed
+        RemoveHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
     End Sub
 
     Private Sub HandleCustomerStateChange(state As CustomerState)
@@ -44,8 +49,8 @@ Public Class RhizaExport
                 FieldSelectionLabel.ForeColor = Color.Green
                 FileListPanel.Visible = True
                 TableLayoutPanel2.Visible = True
-                UpdateFileList()
                 wizardForm.NextButton.Visible = True
+                UpdateFileList()
             End If
         Else
             FieldSelectionLabel.Text = "Please select a field from the panel on the left"
@@ -85,7 +90,10 @@ Public Class RhizaExport
         Try
             BBCoreWSHelper.GetListOfJobsAfterDate(CustomerStore.GetState().selectedField.Guid, startDate, endDate)
         Catch ex As Exception
-            ' If the fetch fails, the list keeps whatever it showed before.
+            ' If the fetch fails, the list is emptied and the Export button is hidden.
+            ListOfFiles.Items.Clear()
+            wizardForm.NextButton.Visible = False
+            MsgBox("The list of jobs could not be loaded: " & ex.Message)
             Return
         End Try
 
@@ -104,7 +112,7 @@ Public Class RhizaExport
     End Sub
     ''' <summary>
     ''' Takes the EndOfJob of the last scan job (type 8) in list order. With no scan job,
-    ''' scanDate.Value throws.
+    ''' returns Date.MinValue.
     ''' </summary>
     Private Function FindScanDate() As Date
         Dim scanDate As Date?
@@ -114,11 +122,11 @@ Public Class RhizaExport
                 scanDate = jobItem.EndOfJob
             End If
         Next
-        Return scanDate.Value
+        Return scanDate.GetValueOrDefault()
     End Function
     ''' <summary>
     ''' Returns Nothing if the name has fewer than four dash-separated parts, or if the last part
-    ''' does not contain exactly one dot.
+    ''' contains no dot.
     ''' </summary>
     Private Function BuildJsonFilename(jobToExport As Job, scanDate As Date?) As String
         ' e.g. 5058-ABCD-0134-3-Dry Spreader-Tines-20120102000000.ISO.XML
@@ -128,7 +136,7 @@ Public Class RhizaExport
         End If
 
         Dim extensionSplit As String() = stuffInXMLFilenameSplit.Last().Split(".")
-        If extensionSplit.Length <> 2 Then
+        If extensionSplit.Length < 2 Then
             Return Nothing
         End If
 
@@ -181,13 +189,14 @@ Public Class RhizaExport
         FileHelper.EmptyFolder(FileHelper.ExportFolder)
 
         Dim scanDate As Date = FindScanDate()
+        Dim foundScanDate As Date? = If(scanDate = Date.MinValue, CType(Nothing, Date?), scanDate)
         Dim nbExports As Integer = 0
         Dim exportfiles As New List(Of FTPAxFile)
 
         For Each jobItem As Job In CustomerData.Jobs
             ' Conversion reads from LocalStorage, so the job file must be fetched there first.
             WebSync.CheckLocalFileAndDownload(jobItem.XMLFilename, False)
-            Dim exportFilename As String = BuildJsonFilename(jobItem, scanDate)
+            Dim exportFilename As String = BuildJsonFilename(jobItem, foundScanDate)
             If PWXMLToGeoJson.ExportPWXMLToGeoJson(FileHelper.LocalStorage & jobItem.XMLFilename, FileHelper.ExportFolder & exportFilename, scanDate) = True Then
                 exportfiles.Add(New FTPAxFile(exportFilename, FileHelper.ExportFolder & exportFilename))
 
