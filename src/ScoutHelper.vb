@@ -117,8 +117,8 @@ Public Class ScoutHelper
                         If split(0) = "P" Then
                             ' A blank line marks a break, written for B records and between
                             ' fields. The point before it is stored twice: first with the switch
-                            ' off, then on. The last two lines never get the off copy.
-                            If j < FileData.Count - 2 Then
+                            ' off, then on. The last line never gets the off copy.
+                            If j < FileData.Count - 1 Then
                                 If FileData(j + 1) = "" Then
                                     'if next line is blank add a point record with the switch off
                                     ScoutXML.PWXMLPointCount += 1
@@ -170,6 +170,7 @@ Public Class ScoutHelper
             Loop Until DataStream.EndOfStream = True
 
         Catch ex As Exception
+            DataStream.Close()
             Return Nothing
         End Try
         DataStream.Close()
@@ -258,12 +259,12 @@ Public Class ScoutHelper
     End Function
 
     ''' <summary>
-    ''' Takes characters 1-2 as day, 4-5 as month and 7-10 as year, and returns them in month, day,
+    ''' Takes characters 1-2 as month, 4-5 as day and 7-10 as year, and returns them in month, day,
     ''' year order. Parse failures throw before the Try, and the caller then substitutes 01012006.
     ''' </summary>
     Private Shared Function ConvertScoutDateTimeToDateString(ByVal scoutdate As String) As String
-        Dim month As Int16 = Convert.ToInt16(Mid(scoutdate, 4, 2))
-        Dim day As Int16 = Convert.ToInt16(Left(scoutdate, 2))
+        Dim month As Int16 = Convert.ToInt16(Left(scoutdate, 2))
+        Dim day As Int16 = Convert.ToInt16(Mid(scoutdate, 4, 2))
         Dim year As Int16 = Convert.ToInt16(Mid(scoutdate, 7, 4))
         Try
             Return month.ToString("00") & day.ToString("00") & year.ToString("0000")
@@ -416,6 +417,10 @@ Public Class ScoutHelper
                 Next
                 TempFileStream.Close()
             Catch ex As Exception
+                Try
+                    If Not IsNothing(TempFileStream) Then TempFileStream.Close()
+                Catch
+                End Try
             End Try
 
         End If
