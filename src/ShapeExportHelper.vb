@@ -293,7 +293,7 @@ Public Class ShapeExportHelper
         shapeFile.PWShapeHeader.PWShapeMaxX = MAXX
         shapeFile.PWShapeHeader.PWShapeMaxY = MaxY
 
-        Dim bname As String = selectedFarm.Name + "-Boundary"
+        Dim bname As String = FileHelper.SanitizeFileName(selectedFarm.Name + "-Boundary", " ")
         Dim shpname As String = rootFolder & bname & ".shp"
         Dim dbfname As String = rootFolder & bname & ".dbf"
         Dim shxname As String = rootFolder & bname & ".shx"
@@ -356,6 +356,7 @@ Public Class ShapeExportHelper
                         Else
                             file = dbField.FieldName.Replace(" ", "") + "-BoundaryJob"
                         End If
+                        file = FileHelper.SanitizeFileName(file, " ")
                         Dim shpname = rootFolder & file & ".shp"
                         Dim dbfname = rootFolder & file & ".dbf"
                         Dim shxname = rootFolder & file & ".shx"
@@ -426,6 +427,7 @@ Public Class ShapeExportHelper
                             ' boundaries, "-pointjob" for samples and "-ZoneMap" for zones.
                             file = dbField.FieldName.Replace(" ", "") + "-pointjob"
                         End If
+                        file = FileHelper.SanitizeFileName(file, " ")
                         Dim shpname = rootFolder & file & ".shp"
                         Dim dbfname = rootFolder & file & ".dbf"
                         Dim shxname = rootFolder & file & ".shx"
@@ -561,7 +563,7 @@ Public Class ShapeExportHelper
         shapeFile.PWShapeHeader.PWShapeMaxY = MaxY
 
 
-        Dim Name As String = selectedFarm.Name + "-SoilSamples"
+        Dim Name As String = FileHelper.SanitizeFileName(selectedFarm.Name + "-SoilSamples", " ")
         Dim shpname = rootFolder & Name & ".shp"
         Dim dbfname = rootFolder & Name & ".dbf"
         Dim shxname = rootFolder & Name & ".shx"
@@ -686,7 +688,7 @@ Public Class ShapeExportHelper
         shapeFile.PWShapeHeader.PWShapeMaxY = MaxY
 
 
-        Dim Name As String = selectedFarm.Name + "-ZoneMap"
+        Dim Name As String = FileHelper.SanitizeFileName(selectedFarm.Name + "-ZoneMap", " ")
         Dim shpname = rootFolder & Name & ".shp"
         Dim dbfname = rootFolder & Name & ".dbf"
         Dim shxname = rootFolder & Name & ".shx"
@@ -755,6 +757,7 @@ Public Class ShapeExportHelper
                         Else
                             file = dbField.FieldName.Replace(" ", "") + "-ZoneMap"
                         End If
+                        file = FileHelper.SanitizeFileName(file, " ")
                         Dim shpname = rootFolder & file & ".shp"
                         Dim dbfname = rootFolder & file & ".dbf"
                         Dim shxname = rootFolder & file & ".shx"
@@ -930,7 +933,7 @@ Public Class ShapeExportHelper
 
 
         ' Combined rate maps are named by farm, product and year, for example "Home-TSP-1".
-        Dim Name As String = selectedFarm.Name + "-" + product + "-" + year.ToString()
+        Dim Name As String = FileHelper.SanitizeFileName(selectedFarm.Name + "-" + product + "-" + year.ToString(), " ")
         Dim shpname = rootFolder & Name & ".shp"
         Dim dbfname = rootFolder & Name & ".dbf"
         Dim shxname = rootFolder & Name & ".shx"
@@ -1002,9 +1005,8 @@ Public Class ShapeExportHelper
                         Else
                             file = dbField.FieldName.Replace(" ", "") + "-" + product + "-" + year.ToString()
                         End If
-                        ' Only per-field rate map names pass through SanitizeFileName, and only
-                        ' after the naming option has been applied. All other names go to disk as
-                        ' built.
+                        ' Names built by the template exports pass through SanitizeFileName, and
+                        ' only after the naming option has been applied.
                         file = FileHelper.SanitizeFileName(file, " ")
 
                         Dim shpname = rootFolder & file & ".shp"
