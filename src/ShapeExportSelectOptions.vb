@@ -52,6 +52,10 @@ Public Class ShapeExportSelectOptions
         AddHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
     End Sub
 
+    Private Sub ShapeExport_Disposed(sender As Object, e As EventArgs) Handles MyBase.Disposed
+        RemoveHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
+    End Sub
+
     Private Sub HandleCustomerStateChange(customerState As CustomerState)
         RenderLayout(customerState)
     End Sub
