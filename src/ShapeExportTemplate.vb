@@ -29,7 +29,12 @@ Public Class ShapeExportTemplateHelper
         Try
             ' Replaces the whole list. If reading or parsing throws, the previous list is kept
             ' and False is returned.
-            ShapeExportTemplates = JsonConvert.DeserializeObject(Of List(Of ShapeExportTemplate))(rdr.ReadToEnd())
+            Dim loaded As List(Of ShapeExportTemplate) = JsonConvert.DeserializeObject(Of List(Of ShapeExportTemplate))(rdr.ReadToEnd())
+            If loaded Is Nothing Then
+                rdr.Close()
+                Return False
+            End If
+            ShapeExportTemplates = loaded
         Catch ex As Exception
             rdr.Close()
             Return False
