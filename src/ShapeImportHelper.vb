@@ -92,7 +92,7 @@ Public Class ShapeImportHelper
         shapefile.ReadShapeFile(shapefilename)
 
         'read database file
-        p.DBFReadFile(shapefilename.Replace("shp", "dbf"))
+        p.DBFReadFile(System.IO.Path.ChangeExtension(shapefilename, "dbf"))
 
         'create the xml file using current information
         selectedCustomer = CustomerStore.GetState().selectedCustomer
@@ -372,7 +372,7 @@ Public Class ShapeImportHelper
         shapefile.ReadShapeFile(shapefilename)
 
         ' Same .dbf path rule as in ImportMultiFieldBoundary.
-        p.DBFReadFile(shapefilename.Replace("shp", "dbf"))
+        p.DBFReadFile(System.IO.Path.ChangeExtension(shapefilename, "dbf"))
 
 
         Dim columnName As String = p.DBFFields.Item(selectedColumn).FieldName.Replace(Chr(0), "")
@@ -515,7 +515,7 @@ Public Class ShapeImportHelper
         'read in the shape file
         shapefile.ReadShapeFile(shapefilename)
 
-        p.DBFReadFile(shapefilename.Replace("shp", "dbf"))
+        p.DBFReadFile(System.IO.Path.ChangeExtension(shapefilename, "dbf"))
 
         'create the xml file using current information
         Dim selectedCustomer As Customer = CustomerStore.GetState().selectedCustomer
@@ -590,7 +590,7 @@ Public Class ShapeImportHelper
         'read in the shape file
         shapefile.ReadShapeFile(shapefilename)
 
-        p.DBFReadFile(shapefilename.Replace("shp", "dbf"))
+        p.DBFReadFile(System.IO.Path.ChangeExtension(shapefilename, "dbf"))
 
         'create the xml file using current information
         Dim selectedCustomer As Customer = CustomerStore.GetState().selectedCustomer
