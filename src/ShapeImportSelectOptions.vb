@@ -11,6 +11,7 @@ Public Class ShapeImportSelectOptions
     Dim currentDBField1 As Short
     Dim currentDBField2 As Short
     Dim currentDBField3 As Short
+    Private columnsFileName As String
 
     Private Sub ShapeExportSelectFields_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
@@ -66,6 +67,10 @@ Public Class ShapeImportSelectOptions
         ' Every change to the customer store re-runs RenderLayout. This is how picking a farm or
         ' field in the tree reaches this step.
         AddHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
+    End Sub
+
+    Private Sub ShapeImportSelectOptions_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        RemoveHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
     End Sub
 
     Private Sub HandleCustomerStateChange(customerState As CustomerState)
@@ -241,6 +246,11 @@ Public Class ShapeImportSelectOptions
     Private Sub UpdateColumns()
 
         'Load the columns into the combo
+        If columnsFileName IsNot Nothing AndAlso columnsFileName = ShapeFilenameTextBox.Text Then
+            Return
+        End If
+        columnsFileName = ShapeFilenameTextBox.Text
+
         Dim pwDB As PWDBase
         pwDB = New PWDBase
         ' Column names come from the .dbf beside the .shp with the same base name. The combo
@@ -324,6 +334,16 @@ Public Class ShapeImportSelectOptions
         ' field.
         If Not (farmFieldieldSelected) Then
             ShowError("Select a farm or field to continue")
+            Return False
+        End If
+
+        If ShapeFilenameTextBox.Text = "" Then
+            ShowError("Select a shape file to continue")
+            Return False
+        End If
+
+        If DataTypeListBox.SelectedIndex = -1 Then
+            ShowError("Select a data type to continue")
             Return False
         End If
 
