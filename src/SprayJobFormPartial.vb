@@ -196,7 +196,7 @@ Public Class SprayJobFormPartial
             Me.sprayValidatorMain.addValidationError("No Target Rate can be greater than Water Rate", WaterRateGroupBox)
         End If
 
-        If SprayQualityComboBox.SelectedIndex = 0 Then
+        If Not isEdit AndAlso SprayQualityComboBox.SelectedIndex = 0 Then
             Me.sprayValidatorMain.addValidationError("Please select a Spray quality", SprayQualityGroupBox)
         End If
     End Sub
@@ -215,7 +215,7 @@ Public Class SprayJobFormPartial
     Private Sub IsForm_Validate() Implements IsForm.Validate
         Me.formValidatorMain.clearValidationErrors()
 
-        If ProductComboBox.SelectedIndex = 0 Then
+        If ProductComboBox.SelectedIndex <= 0 Then
             Me.formValidatorMain.addValidationError("Please select a product", ProductGroupBox)
         ElseIf Not ProductComboBox.SelectedValue.productType = RecordingWS.ProductTypes.SPRAY Then
             Me.formValidatorMain.addValidationError("Please select a fertiliser product", ProductGroupBox)
