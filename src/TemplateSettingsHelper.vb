@@ -39,7 +39,12 @@ Public Class TemplateSettingsHelper
         Try
             ' On a parse error the assignment never happens, so settings keeps its previous
             ' values.
-            settings = JsonConvert.DeserializeObject(Of TemplateSettings)(reader.ReadToEnd)
+            Dim loaded As TemplateSettings = JsonConvert.DeserializeObject(Of TemplateSettings)(reader.ReadToEnd)
+            If loaded Is Nothing Then
+                reader.Close()
+                Return False
+            End If
+            settings = loaded
         Catch ex As Exception
             reader.Close()
             Return False
