@@ -204,7 +204,7 @@ Public Class ZoneMapAsGrid
 
                 Do While search = True
                     If Forward = False Then Exit Do
-                    If nCount = 0 Then
+                    If nCount = 0 Or firstPass = False Then
 
                         ' The backward sweep reuses the point2/point3 edge and steps against the
                         ' heading. GridRef.X runs -1, -2, and so on from the row seed.
@@ -394,8 +394,8 @@ Public Class ZoneMapAsGrid
                 Dim lineMatch As Integer = 0
                 Dim Point1A As Integer
                 Dim Point1B As Integer
-                For p1A = 0 To PolysForMerging(i).points.Count - 2
-                    For p1b = 0 To FinalSquares(i2).points.Count - 2
+                For p1A = 0 To PolysForMerging(i).points.Count - 1
+                    For p1b = 0 To FinalSquares(i2).points.Count - 1
                         If CalcMapDistance(FinalSquares(i2).points(p1b).X, FinalSquares(i2).points(p1b).Y, PolysForMerging(i).points(p1A).X, PolysForMerging(i).points(p1A).Y) < 0.2 Then
                             lineMatch += 1
                             ' On the second close vertex, both matched vertices of the empty cell
@@ -459,7 +459,7 @@ Public Class ZoneMapAsGrid
 
                         For i3 As Integer = 0 To pwxmlPointJob.PWXMLPoints.Length - 1
 
-                            If _NewSubPoly.InPoly(pwxmlPointJob.PWXMLPoints(i3).GridX, pwxmlPointJob.PWXMLPoints(i3).GridY) = True Then
+                            If pwxmlPointJob.PWXMLPoints(i3).Use = True AndAlso _NewSubPoly.InPoly(pwxmlPointJob.PWXMLPoints(i3).GridX, pwxmlPointJob.PWXMLPoints(i3).GridY) = True Then
 
                                 newcheck = True
                                 Exit For
