@@ -130,20 +130,32 @@ Partial Public Class ZoneMapHelper
             Next
 
             ' The filtered points must form a closed ring, or the LinearRing constructor throws.
+            If ptList.Count < 4 OrElse Not ptList(0).Equals2D(ptList(ptList.Count - 1)) Then
+                Continue For
+            End If
             Dim polygon1 As NetTopologySuite.Geometries.Polygon = factory.CreatePolygon(New NetTopologySuite.Geometries.LinearRing(ptList.ToArray()))
             If polygon1.IsValid = False Then
                 ' Buffer(0) rebuilds an invalid ring, for example a self-crossing one, as a valid
-                ' geometry, and its coordinates include the closing vertex. GPS values are
-                ' recomputed from the grid values, the copy is appended and the original is
-                ' deleted.
-                polygon1 = polygon1.Buffer(0)
-                Dim ptPolygonIndex As Integer = ZoneMapHelper.AddNewPolygon(poly.Island)
-                For Each pt As NetTopologySuite.Geometries.Coordinate In polygon1.Coordinates
-                    Dim GPSLat As Double
-                    Dim GPSLng As Double
-                    GPSHelper.ConvertMapToGPS(pt.X, pt.Y, GPSLat, GPSLng)
-                    ZoneMapHelper.AddPointToPolygon(ptPolygonIndex, pt.X, pt.Y, GPSLat, GPSLng)
+                ' geometry, and its coordinates include the closing vertex. Only the outer ring of
+                ' the largest resulting piece is kept. GPS values are recomputed from the grid
+                ' values, the copy is appended and the original is deleted.
+                Dim repaired = polygon1.Buffer(0)
+                Dim largest As NetTopologySuite.Geometries.Polygon = Nothing
+                For g As Integer = 0 To repaired.NumGeometries - 1
+                    Dim piece As NetTopologySuite.Geometries.Polygon = TryCast(repaired.GetGeometryN(g), NetTopologySuite.Geometries.Polygon)
+                    If piece IsNot Nothing AndAlso (largest Is Nothing OrElse piece.Area > largest.Area) Then
+                        largest = piece
+                    End If
                 Next
+                Dim ptPolygonIndex As Integer = ZoneMapHelper.AddNewPolygon(poly.Island)
+                If largest IsNot Nothing Then
+                    For Each pt As NetTopologySuite.Geometries.Coordinate In largest.ExteriorRing.Coordinates
+                        Dim GPSLat As Double
+                        Dim GPSLng As Double
+                        GPSHelper.ConvertMapToGPS(pt.X, pt.Y, GPSLat, GPSLng)
+                        ZoneMapHelper.AddPointToPolygon(ptPolygonIndex, pt.X, pt.Y, GPSLat, GPSLng)
+                    Next
+                End If
                 ZoneMapHelper.DeletePolygon(polygonnumber)
             End If
         Next
