@@ -13,6 +13,7 @@ Public Class connectionErrorDialog
 
     Public Sub setMessage(message As String)
         ErrorMessageText.Text = message
+        shouldRetry = False
         ' Clears any earlier test result so a reused dialog does not show a stale status.
         TestResultLabel.Text = ""
     End Sub
