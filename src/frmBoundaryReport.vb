@@ -70,7 +70,9 @@ Public Class frmBoundaryReport
         '--- Draw Content
         ReportHelper.DrawCenterText(g, "Report Date: " + Now().ToShortDateString, 10, pagewidth / 2, 70, False)
 
-        g.DrawLine(New Pen(Color.Black, 2), 30, 100, pagewidth - 30, 100)
+        Using linePen As New Pen(Color.Black, 2)
+            g.DrawLine(linePen, 30, 100, pagewidth - 30, 100)
+        End Using
 
         '--- Draw logo
         Try
@@ -104,7 +106,7 @@ Public Class frmBoundaryReport
             rowEnd = 10 + rowsPerPage * (PageNumber - 1) - 1
 
             ' Clamps the last page, and HasMorePages goes false there.
-            If rowEnd > BoundaryFieldList.Count - 1 Then
+            If rowEnd >= BoundaryFieldList.Count - 1 Then
                 rowEnd = BoundaryFieldList.Count - 1
                 canPrintMoreRows = False
             Else
@@ -133,18 +135,18 @@ Public Class frmBoundaryReport
         ReportHelper.DrawCenterText(g, "Farm: " + BoundaryFarmName, 16, (pagewidth / 2), (recY - 5), True)
 
         '--- Draw Table Header
-        g.DrawLine(New Pen(Color.Black, 1), 100, recY + 19, pagewidth - 100, recY + 19)
+        g.DrawLine(Pens.Black, 100, recY + 19, pagewidth - 100, recY + 19)
 
         recY = recY + 20
 
         ReportHelper.DrawLeftText(g, "No.", 10, 120, recY)
         ReportHelper.DrawLeftText(g, "Field Name", 10, 250, recY)
         ReportHelper.DrawLeftText(g, "Boundary Size (ha)", 10, 550, recY)
-        g.DrawLine(New Pen(Color.Black, 1), 100, recY - 1, 100, recY + 19)
-        g.DrawLine(New Pen(Color.Black, 1), 230, recY - 1, 230, recY + 19)
-        g.DrawLine(New Pen(Color.Black, 1), 530, recY - 1, 530, recY + 19)
-        g.DrawLine(New Pen(Color.Black, 1), pagewidth - 100, recY - 1, pagewidth - 100, recY + 19)
-        g.DrawLine(New Pen(Color.Black, 1), 100, recY + 19, pagewidth - 100, recY + 19)
+        g.DrawLine(Pens.Black, 100, recY - 1, 100, recY + 19)
+        g.DrawLine(Pens.Black, 230, recY - 1, 230, recY + 19)
+        g.DrawLine(Pens.Black, 530, recY - 1, 530, recY + 19)
+        g.DrawLine(Pens.Black, pagewidth - 100, recY - 1, pagewidth - 100, recY + 19)
+        g.DrawLine(Pens.Black, 100, recY + 19, pagewidth - 100, recY + 19)
 
         recY = recY + 20
 
@@ -153,11 +155,11 @@ Public Class frmBoundaryReport
             ReportHelper.DrawLeftText(g, BoundaryFieldList(row).FieldNumber.ToString, 10, 120, recY)
             ReportHelper.DrawLeftText(g, BoundaryFieldList(row).FieldName, 10, 250, recY)
             ReportHelper.DrawLeftText(g, Math.Round(BoundaryFieldList(row).FieldSize, 3).ToString, 10, 550, recY)
-            g.DrawLine(New Pen(Color.Black, 1), 100, recY - 1, 100, recY + 19)
-            g.DrawLine(New Pen(Color.Black, 1), 230, recY - 1, 230, recY + 19)
-            g.DrawLine(New Pen(Color.Black, 1), 530, recY - 1, 530, recY + 19)
-            g.DrawLine(New Pen(Color.Black, 1), pagewidth - 100, recY - 1, pagewidth - 100, recY + 19)
-            g.DrawLine(New Pen(Color.Black, 1), 100, recY + 19, pagewidth - 100, recY + 19)
+            g.DrawLine(Pens.Black, 100, recY - 1, 100, recY + 19)
+            g.DrawLine(Pens.Black, 230, recY - 1, 230, recY + 19)
+            g.DrawLine(Pens.Black, 530, recY - 1, 530, recY + 19)
+            g.DrawLine(Pens.Black, pagewidth - 100, recY - 1, pagewidth - 100, recY + 19)
+            g.DrawLine(Pens.Black, 100, recY + 19, pagewidth - 100, recY + 19)
             recY = recY + 20
         Next
 
