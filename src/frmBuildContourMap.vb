@@ -238,6 +238,8 @@ Public Class frmBuildContourMap
             FileHelper.CopyFile(FileHelper.ReplaceFileExtention(outputFilepath, "ext"), FileHelper.ReplaceFileExtention(mydataxmlfile, "ext"))
             FileHelper.CopyFile(FileHelper.ReplaceFileExtention(outputFilepath, "grd"), FileHelper.ReplaceFileExtention(mydataxmlfile, "grd"))
             FileHelper.CopyFile(FileHelper.ReplaceFileExtention(outputFilepath, "png"), FileHelper.ReplaceFileExtention(mydataxmlfile, "png"))
+        Else
+            Return mynewxmlfile
         End If
 
         Dim zip = New C1ZipUtil
