@@ -32,6 +32,10 @@ Public Class frmEditFarm
             MsgBox("The farm name is too long")
             Exit Sub
         End If
+        If state.selectedCustomer Is Nothing OrElse state.selectedFarm Is Nothing Then
+            MsgBox("Please select a farm")
+            Exit Sub
+        End If
         NewFarmName = txtFarmName.Text
 
         If BBCoreWSHelper.EditFarm(state.selectedFarm.Guid, txtFarmName.Text) Then
