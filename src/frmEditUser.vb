@@ -24,7 +24,7 @@ Public Class frmEditUser
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
 
         If txtFriendlyName.Text = "" Then MsgBox("Please enter a frinedly name", MsgBoxStyle.OkOnly, "Problem") : Exit Sub
-        Dim currentUserIndex As Short = CShort(Users.FindUserIndexByUserName(Settings.username))
+        Dim currentUserIndex As Short = UserIndex
         ' With no matching user nothing is written, yet the dialog still returns OK.
         If currentUserIndex <> -1 Then
             Users.UserList(currentUserIndex).Name = txtFriendlyName.Text
