@@ -189,6 +189,12 @@ Public Class frmEditZoneMap
 
 
         '//////////////////////////////////////////
+        ' With no points placed the click just ends add mode and creates no polygon.
+        If SplitPointCount = 0 Then
+            CurrentEditZoneMapMode = EditZoneMapMode.Searching
+            UpdateDetails()
+            Exit Sub
+        End If
         Dim NewPolygon As Integer = AddNewPolygon(True)
         '//////////////////////// Adds all the points from the split list into the new polygon list
         Dim Counter As Long
