@@ -153,7 +153,6 @@ Public Class frmEnterpHResults
 
     Private Sub btnProcess_Click(sender As System.Object, e As System.EventArgs) Handles btnProcess.Click
         Dim i As Integer
-        Me.Cursor = Cursors.WaitCursor
         For i = 0 To gridResults.Rows.Count - 1
             ' CStr of an empty cell gives "", which fails IsNumeric. An empty grid passes this
             ' loop, and the sample job check below stops it instead.
@@ -199,6 +198,7 @@ Public Class frmEnterpHResults
             End If
         Next
 
+        Me.Cursor = Cursors.WaitCursor
         For i = 0 To gridResults.Rows.Count - 1
             ' The sample reference sent is the row position plus one, not the text in column 0, so
             ' row order must match sample order.
@@ -304,6 +304,7 @@ Public Class frmEnterpHResults
         frmBuildPlanFromField.ShowDialog()
         BBCoreWSHelper.GetListOfSamplePlans(selectedField.Guid)
         FillSamplePlanList()
+        SelectedSampleJobIndex = -1
     End Sub
 
 
