@@ -135,7 +135,13 @@ Public Class frmImportCSVConductivity
   End Sub
 
   Private Sub drpCustomers_SelectedIndexChanged(sender As Object, e As EventArgs) Handles drpCustomers.SelectedIndexChanged
+    Dim PreviousCustomer As Int16 = SelectedCustomer
     SelectedCustomer = drpCustomers.SelectedIndex - 1
+
+    ' A farm index picked under another customer does not apply to this one.
+    If SelectedCustomer <> PreviousCustomer Then
+      SelectedFarm = -1
+    End If
 
     If SelectedCustomer <> -1 Then
       ' Prepopulate the farm list so it displays instantly
