@@ -73,8 +73,8 @@ Public Class frmImportCSVData
                 mapUtils.ConvertGPSToMap(ImportHelper.CsvPWXML.PWXMLPoints(i).Longitude, ImportHelper.CsvPWXML.PWXMLPoints(i).Latitude, mapX, mapY)
                 mapUtils.ConvertMapToScreen(mapX, mapY, x, y)
                 Dim r As Rectangle
-                r.X = x - 2
-                r.Y = y - 2
+                r.X = x - 10
+                r.Y = y - 10
                 r.Height = 20
                 r.Width = 20
                 e.Graphics.DrawEllipse(Pens.Black, r)
@@ -133,6 +133,7 @@ Public Class frmImportCSVData
     Private Sub PopulateFieldDropDown()
 
         drpFields.Items.Clear()
+        SelectedField = -1
 
         If (SelectedFarm <> -1) Then
             drpFields.Items.Add("Please select a Field")
