@@ -201,6 +201,16 @@ Public Class frmImportShapeBoundaryPolygons
 			Return
 		End If
 
+		If SelectedDataType < 0 Then
+			MsgBox("Please select a data type", MsgBoxStyle.OkOnly, "Problem")
+			Return
+		End If
+
+		If SelectedDataType = 0 AndAlso ImportHelper.ShapeObject.PWShapePolygons.Count = 0 Then
+			MsgBox("The shape file contains no polygons", MsgBoxStyle.OkOnly, "Problem")
+			Return
+		End If
+
 		Dim PWXMLObject As New PWXML
 
 		' The header names the customer, farm and field. Every id is -1.
