@@ -125,7 +125,10 @@ Public Class frmImportShapeMultiBoundary
 
     Private Sub drpCustomers_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles drpCustomers.SelectedIndexChanged
         ' Index 0 is the "Please select" entry, so list position 1 maps to customer 0 and the
-        ' placeholder maps to -1.
+        ' placeholder maps to -1. A farm chosen for another customer does not carry over.
+        If drpCustomers.SelectedIndex - 1 <> SelectedCustomer Then
+            SelectedFarm = -1
+        End If
         SelectedCustomer = drpCustomers.SelectedIndex - 1
         If SelectedCustomer <> -1 Then
             BBCoreWSHelper.UpdateListOfFarmsFaster(CustomerData.Customers(SelectedCustomer).Guid)
