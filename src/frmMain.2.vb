@@ -107,11 +107,13 @@ Partial Public Class frmMain
             If username = "" And password = "" Then
                 MsgBox("No user selected. Application closing.")
                 Close()
+                Exit Sub
             End If
             'See if login works again with new user... if not, program won't work properly if a tablet is connected, so give up
             If BlackBoxCore.BBCoreWSHelper.Login() = "" Then
                 MsgBox("Login failed. Please contact Fernbrook.")
                 Close()
+                Exit Sub
             End If
         End If
 
