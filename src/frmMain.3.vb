@@ -122,7 +122,7 @@ Partial Public Class frmMain
             ImportHelper.ShapeObject.ReadShapeFile(openFile.FileName)
             ' The attribute table is expected beside the shape file, with the same name and a .dbf
             ' extension.
-            ImportHelper.DBaseObject.DBFReadFile(openFile.FileName.Replace("shp", "dbf"))
+            ImportHelper.DBaseObject.DBFReadFile(Path.ChangeExtension(openFile.FileName, "dbf"))
             ' ImportHelper holds the parsed file for the import dialog, so every field here must
             ' be set before the dialog is shown.
             ImportHelper.SelectedFilename = openFile.FileName
@@ -140,7 +140,7 @@ Partial Public Class frmMain
             ImportHelper.ShapeObject = New PWShape
             ImportHelper.DBaseObject = New PWDBase
             ImportHelper.ShapeObject.ReadShapeFile(openFile.FileName)
-            ImportHelper.DBaseObject.DBFReadFile(openFile.FileName.Replace("shp", "dbf"))
+            ImportHelper.DBaseObject.DBFReadFile(Path.ChangeExtension(openFile.FileName, "dbf"))
             ImportHelper.SelectedFilename = openFile.FileName
 
             frmImportShapeMultiBoundary.ShowDialog()
@@ -157,7 +157,7 @@ Partial Public Class frmMain
             ImportHelper.ShapeObject = New PWShape
             ImportHelper.DBaseObject = New PWDBase
             ImportHelper.ShapeObject.ReadShapeFile(openFile.FileName)
-            ImportHelper.DBaseObject.DBFReadFile(openFile.FileName.Replace("shp", "dbf"))
+            ImportHelper.DBaseObject.DBFReadFile(Path.ChangeExtension(openFile.FileName, "dbf"))
             ImportHelper.SelectedFilename = openFile.FileName
 
             frmImportShapePoints.ShowDialog()
@@ -173,7 +173,7 @@ Partial Public Class frmMain
             ImportHelper.ShapeObject = New PWShape
             ImportHelper.DBaseObject = New PWDBase
             ImportHelper.ShapeObject.ReadShapeFile(openFile.FileName)
-            ImportHelper.DBaseObject.DBFReadFile(openFile.FileName.Replace("shp", "dbf"))
+            ImportHelper.DBaseObject.DBFReadFile(Path.ChangeExtension(openFile.FileName, "dbf"))
             ImportHelper.SelectedFilename = openFile.FileName
 
             ' As-applied shape files use the same polygon import dialog as boundaries.
@@ -280,12 +280,14 @@ Partial Public Class frmMain
         myProcess.StartInfo.RedirectStandardOutput = True
         myProcess.StartInfo.FileName = FileHelper.ProgramFolder + "BlackBox_Core_pHMapping.exe"
         myProcess.Start()
+        myProcess.StandardOutput.ReadToEnd()
         ' Blocks this form until the pH mapping tool exits.
         myProcess.WaitForExit()
+        myProcess.Dispose()
 
         ' Jobs are reloaded after the tool exits so the grid shows any change it made, but only
         ' when a field with a non-empty Guid is selected.
-        If CustomerStore.GetState.selectedField.Guid <> "" Then
+        If CustomerStore.GetState.selectedField IsNot Nothing AndAlso CustomerStore.GetState.selectedField.Guid <> "" Then
             BBCoreWSHelper.GetListOfJobs(CustomerStore.GetState.selectedField.Guid)
             UpdateJobGrid()
         End If
