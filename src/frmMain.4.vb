@@ -30,7 +30,7 @@ Partial Public Class frmMain
                 If jobGuid <> "" Then
                     Dim jobIndex = CustomerData.FindJobIndexByGuid(jobGuid)
                     'only show non zone layers that are not null data layers
-                    If Not (CustomerData.Jobs(jobIndex).OperationTypeId = 3 Or CustomerData.Jobs(jobIndex).OperationTypeId = 8 Or CustomerData.Jobs(jobIndex).OperationTypeId = 6) Then
+                    If jobIndex <> -1 AndAlso Not (CustomerData.Jobs(jobIndex).OperationTypeId = 3 Or CustomerData.Jobs(jobIndex).OperationTypeId = 8 Or CustomerData.Jobs(jobIndex).OperationTypeId = 6) Then
                         If (jobIndex <> -1) Then
                             If WebSync.CheckLocalFileAndDownload(CustomerData.Jobs(jobIndex).XMLFilename, False) Then
                                 tempJobExtent = MapHelper.AddFileToMap(FileHelper.LocalStorage & CustomerData.Jobs(jobIndex).XMLFilename)
@@ -68,20 +68,22 @@ Partial Public Class frmMain
                 If jobGuid <> "" Then
                     Dim jobIndex = CustomerData.FindJobIndexByGuid(jobGuid)
                     'now draw zone layers only
-                    If ((CustomerData.Jobs(jobIndex).OperationTypeId = 3 Or CustomerData.Jobs(jobIndex).OperationTypeId = 8 Or CustomerData.Jobs(jobIndex).OperationTypeId = 6) And (ZoneMapHelper.CurrentZoneMapJobIndex <> jobIndex)) Then
+                    If jobIndex <> -1 AndAlso ((CustomerData.Jobs(jobIndex).OperationTypeId = 3 Or CustomerData.Jobs(jobIndex).OperationTypeId = 8 Or CustomerData.Jobs(jobIndex).OperationTypeId = 6) And (ZoneMapHelper.CurrentZoneMapJobIndex <> jobIndex)) Then
                         If (jobIndex <> -1) Then
                             If WebSync.CheckLocalFileAndDownload(CustomerData.Jobs(jobIndex).XMLFilename, False) Then
                                 tempJobExtent = MapHelper.AddFileToMap(FileHelper.LocalStorage & CustomerData.Jobs(jobIndex).XMLFilename)
-                                If ((jobExtent.MinX = 0 And jobExtent.MinY = 0 And jobExtent.MaxX = 0 And jobExtent.MaxY = 0)) Then
-                                    jobExtent.MinX = tempJobExtent.MinX
-                                    jobExtent.MinY = tempJobExtent.MinY
-                                    jobExtent.MaxX = tempJobExtent.MaxX
-                                    jobExtent.MaxY = tempJobExtent.MaxY
-                                Else
-                                    jobExtent.MinX = Math.Min(tempJobExtent.MinX, jobExtent.MinX)
-                                    jobExtent.MinY = Math.Min(tempJobExtent.MinY, jobExtent.MinY)
-                                    jobExtent.MaxX = Math.Max(tempJobExtent.MaxX, jobExtent.MaxX)
-                                    jobExtent.MaxY = Math.Max(tempJobExtent.MaxY, jobExtent.MaxY)
+                                If Not IsNothing(tempJobExtent) Then
+                                    If ((jobExtent.MinX = 0 And jobExtent.MinY = 0 And jobExtent.MaxX = 0 And jobExtent.MaxY = 0)) Then
+                                        jobExtent.MinX = tempJobExtent.MinX
+                                        jobExtent.MinY = tempJobExtent.MinY
+                                        jobExtent.MaxX = tempJobExtent.MaxX
+                                        jobExtent.MaxY = tempJobExtent.MaxY
+                                    Else
+                                        jobExtent.MinX = Math.Min(tempJobExtent.MinX, jobExtent.MinX)
+                                        jobExtent.MinY = Math.Min(tempJobExtent.MinY, jobExtent.MinY)
+                                        jobExtent.MaxX = Math.Max(tempJobExtent.MaxX, jobExtent.MaxX)
+                                        jobExtent.MaxY = Math.Max(tempJobExtent.MaxY, jobExtent.MaxY)
+                                    End If
                                 End If
                             End If
                         End If
@@ -516,18 +518,20 @@ Partial Public Class frmMain
         ' Any nonzero Selected bit in e.State gives True.
         Dim nodeSelected As Boolean = (e.State And TreeNodeStates.Selected)
 
-        ' Focus is taken from the form (Me), not from the tree view.
-        Dim treeFocus As Boolean = Me.Focused
+        ' Focus is taken from the tree view itself.
+        Dim treeFocus As Boolean = treFarmFieldList.Focused
         Dim textColor As Color = Color.Black
 
         ' A selected node is filled green with black text when focused, and with the highlight
         ' colour and white text otherwise. Unselected nodes get a white background.
-        If (nodeSelected And Me.Focused) Then
+        If (nodeSelected And treeFocus) Then
             Dim foreBrush As SolidBrush = New SolidBrush(foreBrushColor)
             e.Graphics.FillRectangle(foreBrush, e.Bounds)
+            foreBrush.Dispose()
         ElseIf (nodeSelected And treeFocus = False) Then
             Dim backBrush As SolidBrush = New SolidBrush(backBrushColor)
             e.Graphics.FillRectangle(backBrush, e.Bounds)
+            backBrush.Dispose()
             textColor = Color.White
         Else
             e.Graphics.FillRectangle(Brushes.White, e.Bounds)
