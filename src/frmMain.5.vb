@@ -29,7 +29,7 @@ Partial Public Class frmMain
                 If SelectedJobGuid <> "" Then
                     Dim SelectedJobIndex As Long = CustomerData.FindJobIndexByGuid(SelectedJobGuid)
 
-                    If CustomerData.Jobs(SelectedJobIndex).OperationTypeId <> 3 And CustomerData.Jobs(SelectedJobIndex).OperationTypeId <> 8 Then
+                    If SelectedJobIndex <> -1 AndAlso (CustomerData.Jobs(SelectedJobIndex).OperationTypeId <> 3 And CustomerData.Jobs(SelectedJobIndex).OperationTypeId <> 8) Then
                         If SelectedJobIndex <> -1 Then
                             ' A job is drawn only when its XML file is local or can be downloaded.
                             ' Otherwise the row is skipped with no message.
@@ -50,7 +50,7 @@ Partial Public Class frmMain
                 If SelectedJobGuid <> "" Then
                     Dim SelectedJobIndex As Long = CustomerData.FindJobIndexByGuid(SelectedJobGuid)
 
-                    If CustomerData.Jobs(SelectedJobIndex).OperationTypeId = 3 Or CustomerData.Jobs(SelectedJobIndex).OperationTypeId = 8 Then
+                    If SelectedJobIndex <> -1 AndAlso (CustomerData.Jobs(SelectedJobIndex).OperationTypeId = 3 Or CustomerData.Jobs(SelectedJobIndex).OperationTypeId = 8) Then
                         If SelectedJobIndex <> -1 Then
                             If WebSync.CheckLocalFileAndDownload(CustomerData.Jobs(SelectedJobIndex).XMLFilename, False) Then
                                 MapHelper.AddFileToMap(FileHelper.LocalStorage & CustomerData.Jobs(SelectedJobIndex).XMLFilename)
@@ -137,7 +137,7 @@ Partial Public Class frmMain
                 Dim SelectedJobGuid As String = grdJobs.Rows(i).Cells(6).Value
                 If SelectedJobGuid <> "" Then
                     Dim SelectedJobIndex As Long = CustomerData.FindJobIndexByGuid(SelectedJobGuid)
-                    If CustomerData.Jobs(SelectedJobIndex).OperationTypeId <> 7 Then
+                    If SelectedJobIndex <> -1 AndAlso CustomerData.Jobs(SelectedJobIndex).OperationTypeId <> 7 Then
 
                         hasNonPwiJobs = False
 
@@ -185,7 +185,7 @@ Partial Public Class frmMain
                 If SelectedJobGuid <> "" Then
                     Dim SelectedJobIndex As Long = CustomerData.FindJobIndexByGuid(SelectedJobGuid)
 
-                    If CustomerData.Jobs(SelectedJobIndex).OperationTypeId <> 3 And CustomerData.Jobs(SelectedJobIndex).OperationTypeId <> 8 Then
+                    If SelectedJobIndex <> -1 AndAlso (CustomerData.Jobs(SelectedJobIndex).OperationTypeId <> 3 And CustomerData.Jobs(SelectedJobIndex).OperationTypeId <> 8) Then
 
                         If SelectedJobIndex <> -1 Then
                             If WebSync.CheckLocalFileAndDownload(CustomerData.Jobs(SelectedJobIndex).XMLFilename, False) Then
@@ -203,7 +203,7 @@ Partial Public Class frmMain
                 If SelectedJobGuid <> "" Then
                     Dim SelectedJobIndex As Long = CustomerData.FindJobIndexByGuid(SelectedJobGuid)
 
-                    If CustomerData.Jobs(SelectedJobIndex).OperationTypeId = 3 Or CustomerData.Jobs(SelectedJobIndex).OperationTypeId = 8 Then
+                    If SelectedJobIndex <> -1 AndAlso (CustomerData.Jobs(SelectedJobIndex).OperationTypeId = 3 Or CustomerData.Jobs(SelectedJobIndex).OperationTypeId = 8) Then
 
                         If SelectedJobIndex <> -1 Then
                             If WebSync.CheckLocalFileAndDownload(CustomerData.Jobs(SelectedJobIndex).XMLFilename, False) Then
@@ -261,6 +261,7 @@ Partial Public Class frmMain
             For i As Integer = 0 To grdJobs.Rows.Count - 1
                 If grdJobs.Rows(i).Cells(0).Value = True Then
                     Dim JobIndex As Integer = CustomerData.FindJobIndexByGuid(grdJobs.Rows(i).Cells(6).Value)
+                    If JobIndex = -1 Then Continue For
 
                     If CustomerData.Jobs(JobIndex).OperationTypeId = 0 Then ' Boundary
                         ' The converters take the output folder as a prefix, so it must end with
