@@ -114,6 +114,7 @@ Partial Public Class frmMain
         Dim rect As New Rectangle(0, 0, MapHelper.MainMap.Width, MapHelper.MainMap.Height)
         MapHelper.MainMap.DrawToBitmap(bmap, rect)
         Clipboard.SetImage(bmap)
+        bmap.Dispose()
 
         MsgBox("Copies to clipboard", , "Done")
 
