@@ -194,10 +194,14 @@ Public Class frmMinMaxHistogram
                     myHistogram.value = RoundedValue - 1
                     myHistogram.count = CurrentCount
                     HistogramValuesList.Add(myHistogram)
-                    CurrentCount = 0
+                    CurrentCount = ValueFrequency(i)
                 End If
                 prevRoundedValue = RoundedValue
             Next
+            Dim lastHistogram As New Histogram
+            lastHistogram.value = prevRoundedValue
+            lastHistogram.count = CurrentCount
+            HistogramValuesList.Add(lastHistogram)
 
         Catch ex As Exception
             Return Nothing
@@ -278,10 +282,14 @@ Public Class frmMinMaxHistogram
                     myHistogram.value = RoundedValue - 1
                     myHistogram.count = CurrentCount
                     HistogramValuesList.Add(myHistogram)
-                    CurrentCount = 0
+                    CurrentCount = ValueFrequency(i)
                 End If
                 prevRoundedValue = RoundedValue
             Next
+            Dim lastHistogram As New Histogram
+            lastHistogram.value = prevRoundedValue
+            lastHistogram.count = CurrentCount
+            HistogramValuesList.Add(lastHistogram)
 
         Catch ex As Exception
             Return Nothing
