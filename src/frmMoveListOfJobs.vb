@@ -129,6 +129,8 @@ Public Class frmMoveListOfJobs
         Dim tbsIndex As Farm = drpFarm.SelectedItem()
         SelectedFarmIndex = CustomerData.GetFarmIndexFromGuid(SelectedCustomerGuid, tbsIndex.Guid)
         SelectedFarmGuid = tbsIndex.Guid
+        SelectedFieldGuid = ""
+        SelectedFieldIndex = -1
         FillFieldList()
 
     End Sub
