@@ -3,9 +3,12 @@ Public Class frmPKSummaryReportSelectPeriod
 
     Private Sub frmSummaryReport_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
 
-        Dim farm_id As String = CustomerStore.GetState().selectedFarm.Guid
-        Dim lstSamples = BBCoreWSHelper.GetListOfPHSummaryRecordsForFarm(farm_id)
-        Dim lstPKMGSamples = BBCoreWSHelper.GetListOfPKMgSummaryRecordsForFarm(farm_id)
+        Dim farm As Farm = CustomerStore.GetState().selectedFarm
+        If farm IsNot Nothing Then
+            Dim farm_id As String = farm.Guid
+            Dim lstSamples = BBCoreWSHelper.GetListOfPHSummaryRecordsForFarm(farm_id)
+            Dim lstPKMGSamples = BBCoreWSHelper.GetListOfPKMgSummaryRecordsForFarm(farm_id)
+        End If
 
         'Default selection is "Last Month"
         drpSamplePlan.SelectedIndex = 2
