@@ -4,7 +4,7 @@ Public Class frmSelectJobToReRunReport
     ''' Index into ReportHistoryHelper.ReportpHList; it changes only when the sample date selection
     ''' changes.
     ''' </summary>
-    Private SelectedReportRecord As Integer = 0
+    Private SelectedReportRecord As Integer = -1
     Private SelectedSampleJobIndex As Long = -1
 
     Private Sub frmSelectJobToReRunReport_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -39,6 +39,7 @@ Public Class frmSelectJobToReRunReport
 
     End Sub
     Private Sub btnShowReport_Click(sender As Object, e As EventArgs) Handles btnShowReport.Click
+        If SelectedReportRecord = -1 Then Exit Sub
         ReportHistoryHelper.ReportpHList(SelectedReportRecord).pHFilename = BBCoreWSHelper.GetFilenameForJob(ReportHistoryHelper.ReportpHList(SelectedReportRecord).phJobId)
         ReportHistoryHelper.ReportpHList(SelectedReportRecord).LimeFilename = BBCoreWSHelper.GetFilenameForJob(ReportHistoryHelper.ReportpHList(SelectedReportRecord).LimeJobId)
         ReportHistoryHelper.ReportpHList(SelectedReportRecord).LimeFilename2 = BBCoreWSHelper.GetFilenameForJob(ReportHistoryHelper.ReportpHList(SelectedReportRecord).LimeJobId2)
@@ -79,6 +80,9 @@ Public Class frmSelectJobToReRunReport
         Snapshot.CreateSnapshotFromPWXMLUsingMercator(strBasePHGridLocalFileName, strSoilSampleGridLocalFileName, 1000, 1000, False, "pH", Color.AliceBlue, "", Nothing)
         'No soil sample gap filling is needed on the lime required maps
         Snapshot.CreateSnapshotFromPWXMLUsingMercator(strBaseLimeRequiredGridLocalFileName, "", 1000, 1000, False, "Lime", Color.AliceBlue, "", Nothing)
+        If Not String.IsNullOrEmpty(ReportHistoryHelper.ReportpHList(SelectedReportRecord).LimeFilename2) Then
+            Snapshot.CreateSnapshotFromPWXMLUsingMercator(strBaseLimeRequiredGridLocalFileName2, "", 1000, 1000, False, "Lime", Color.AliceBlue, "", Nothing)
+        End If
 
         Dim strpHSnapShot As String
         strpHSnapShot = Snapshot.SnapShotFileNameFromFilename(strBasePHGridLocalFileName)
