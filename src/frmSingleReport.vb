@@ -77,7 +77,9 @@ Public Class frmSingleReport
 
         ReportHelper.DrawCenterText(g, "pH Report", 24, pagewidth / 2, 30, True)
         ReportHelper.DrawCenterText(g, "Report Date: " + Now.ToShortDateString, 10, pagewidth / 2, 70, True)
-        g.DrawLine(New Pen(Color.Black, 2), 30, 100, pagewidth - 10, 100)
+        Using linePen As New Pen(Color.Black, 2)
+            g.DrawLine(linePen, 30, 100, pagewidth - 10, 100)
+        End Using
 
         Try
             Dim img As System.Drawing.Bitmap
@@ -263,7 +265,9 @@ Public Class frmSingleReport
         ' Each colour is paired with the text at the same index, so the text list needs at least
         ' as many entries as the colour list.
         For c = 0 To legend.colors.Count - 1
-            g.FillRectangle(New SolidBrush(legend.colors(c)), 300, boxtop + 20 + c * 12, 12, 12)
+            Using colorBrush As New SolidBrush(legend.colors(c))
+                g.FillRectangle(colorBrush, 300, boxtop + 20 + c * 12, 12, 12)
+            End Using
             ReportHelper.DrawLeftText(g, legend.text(c).ToString, 7, 320, boxtop + 20 + c * 12)
         Next
 
@@ -277,7 +281,9 @@ Public Class frmSingleReport
 
 
         For c = 0 To legend.colors.Count - 1
-            g.FillRectangle(New SolidBrush(legend.colors(c)), 300, boxtop + 10 + c * 14, 14, 14)
+            Using colorBrush As New SolidBrush(legend.colors(c))
+                g.FillRectangle(colorBrush, 300, boxtop + 10 + c * 14, 14, 14)
+            End Using
             ReportHelper.DrawLeftText(g, legend.text(c).ToString, 7, 320, boxtop + 10 + c * 14)
         Next
 
