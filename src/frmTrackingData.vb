@@ -42,7 +42,7 @@ Public Class frmTrackingData
         ' There are no columns until Load has run SetupDeviceInfoGrid, and rows cannot be added
         ' before that.
         If grdInfo.Columns.Count > 0 Then
-            ' Any exception while filling the grid is swallowed, and the rows added so far stay.
+            ' Any exception while filling the grid is shown in an added row, after the rows added so far.
             Try
                 ' Find slected device
                 If SelectedDeviceIndex <> -1 Then
@@ -76,6 +76,7 @@ Public Class frmTrackingData
 
                 End If
             Catch ex As Exception
+                grdInfo.Rows.Add(New String() {"Error", ex.Message})
             End Try
         End If
     End Sub
