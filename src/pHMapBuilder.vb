@@ -16,7 +16,7 @@ Public Class pHMapBuilder
         pWC.InputFile = FileHelper.DataFolder & "sample.xml"
         pWC.FilterPercentage = 0
         pWC.DataColumn = "pH"
-        pWC.ColourCount = ColorRanges.ColorRangeList(ColourRec).IndicyValues.Count
+        If ColourRec <> -1 Then pWC.ColourCount = ColorRanges.ColorRangeList(ColourRec).IndicyValues.Count
         pWC.SizeFilter = 0
         pWC.Central3ColourPercentage = 0
         pWC.MostAgressiveFilter = False
