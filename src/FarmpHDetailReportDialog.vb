@@ -78,6 +78,11 @@ Public Class FarmpHDetailReportDialog
         CheckBoxUpdated()
     End Sub
 
+    Private Sub CheckedListBoxOfFields_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles CheckedListBoxOfFields.ItemCheck
+        ' ItemCheck is raised before the check state changes, so the refresh runs afterwards.
+        BeginInvoke(New MethodInvoker(AddressOf CheckBoxUpdated))
+    End Sub
+
     ''' <summary>
     ''' Fetches a map of the record into LocalStorage and draws its snapshot; returns its file name,
     ''' or "" when the record has no such map.
