@@ -25,6 +25,10 @@ Public Class FarmReportpHOnlySelectSections
         Me.Dock = DockStyle.Fill
     End Sub
 
+    Private Sub FarmReportpHOnlySelectSections_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        RemoveHandler CustomerStore.stateChange, AddressOf RenderLayout
+    End Sub
+
     ''' <summary>
     ''' The report is of the selected farm, so the options and Next show only while a farm is
     ''' selected.
