@@ -40,6 +40,10 @@ Public Class CSVExportSelectOptions
         AddHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
     End Sub
 
+    Private Sub CSVExport_Disposed(sender As Object, e As EventArgs) Handles MyBase.Disposed
+        RemoveHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
+    End Sub
+
     Private Sub HandleCustomerStateChange(customerState As CustomerState)
         RenderLayout(customerState)
     End Sub
