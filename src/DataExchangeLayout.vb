@@ -7,6 +7,7 @@ Public Class DataExchangeLayout : Implements HasForms
 
 
     Sub New()
+        InitializeComponent()
         ' Each view is added once here; switching screens only changes which one is visible.
         Me.Controls.Add(dataExchangeView)
         Me.Controls.Add(wizardView)
