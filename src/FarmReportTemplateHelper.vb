@@ -23,7 +23,9 @@ Public Class FarmReportTemplateHelper
     ''' </summary>
     Public Shared Function Load() As Boolean
         Try
-            FarmReportTemplates = JsonConvert.DeserializeObject(Of List(Of FarmReportTemplate))(File.ReadAllText(FarmReportTemplateFilename))
+            Dim loaded As List(Of FarmReportTemplate) = JsonConvert.DeserializeObject(Of List(Of FarmReportTemplate))(File.ReadAllText(FarmReportTemplateFilename))
+            If loaded Is Nothing Then Return False
+            FarmReportTemplates = loaded
         Catch ex As Exception
             Return False
         End Try
