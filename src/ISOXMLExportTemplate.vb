@@ -33,7 +33,12 @@ Public Class ISOXMLExportTemplateHelper
         End Try
 
         Try
-            ISOXMLExportTemplates = JsonConvert.DeserializeObject(Of List(Of ISOXMLExportTemplate))(sr.ReadToEnd)
+            Dim loaded As List(Of ISOXMLExportTemplate) = JsonConvert.DeserializeObject(Of List(Of ISOXMLExportTemplate))(sr.ReadToEnd)
+            If loaded Is Nothing Then
+                sr.Close()
+                Return False
+            End If
+            ISOXMLExportTemplates = loaded
         Catch ex As Exception
             sr.Close()
             Return False
