@@ -102,9 +102,9 @@ Public Class PKMapBuilder
         pkcontour.InputFile = FileHelper.DataFolder & "sample.xml"
         pkcontour.FilterPercentage = 0.0
         pkcontour.DataColumn = Nutrient
-        ' ColourCount reads ColorRangeList(colorIdx) before the -1 check below, so Nutrient must
-        ' have a colour range here.
-        pkcontour.ColourCount = ColorRanges.ColorRangeList(colorIdx).IndicyValues.Count
+        ' Without a colour range for Nutrient, ColourCount stays unset and the -1 check below
+        ' applies.
+        If colorIdx <> -1 Then pkcontour.ColourCount = ColorRanges.ColorRangeList(colorIdx).IndicyValues.Count
         pkcontour.SizeFilter = 0.0
         pkcontour.Central3ColourPercentage = 0.0
         pkcontour.MostAgressiveFilter = False
