@@ -42,7 +42,9 @@ Public Class frmSingleReportNoLime
 
         ReportHelper.DrawCenterText(g, "pH Report", 24, pagewidth / 2, 30, True)
         ReportHelper.DrawCenterText(g, "Report Date: " + Now.ToShortDateString, 10, pagewidth / 2, 70, True)
-        g.DrawLine(New Pen(Color.Black, 2), 30, 100, pagewidth - 10, 100)
+        Using linePen As New Pen(Color.Black, 2)
+            g.DrawLine(linePen, 30, 100, pagewidth - 10, 100)
+        End Using
         If IO.File.Exists(FileHelper.DataFolder & "logo.png") Then
             Using img As New Bitmap(FileHelper.DataFolder & "logo.png")
                 g.DrawImage(img, 100, 30, 100, 50)
@@ -65,7 +67,9 @@ Public Class frmSingleReportNoLime
             Dim legend As New SnapshotLegend(False)
             legend.ReadLegend(legend.LegendFileNameFromFilename(phFilename))
             For c = 0 To legend.colors.Count - 1
-                g.FillRectangle(New SolidBrush(legend.colors(c)), 300, boxtop2 + 10 + c * 14, 14, 14)
+                Using colorBrush As New SolidBrush(legend.colors(c))
+                    g.FillRectangle(colorBrush, 300, boxtop2 + 10 + c * 14, 14, 14)
+                End Using
                 ReportHelper.DrawLeftText(g, legend.text(c), 7, 320, boxtop2 + 10 + c * 14)
             Next
         End If
