@@ -67,7 +67,9 @@ Public Class frmPKReportOnly
     Protected Sub DrawHeader(g As Graphics, title As String)
         ReportHelper.DrawCenterText(g, title, 24, pagewidth / 2, 30, True)
         ReportHelper.DrawCenterText(g, "Report Date: " + Now.ToShortDateString, 10, pagewidth / 2, 70, True)
-        g.DrawLine(New Pen(Color.Black, 2), 30, 100, pagewidth - 10, 100)
+        Using linePen As New Pen(Color.Black, 2)
+            g.DrawLine(linePen, 30, 100, pagewidth - 10, 100)
+        End Using
         If IO.File.Exists(FileHelper.DataFolder & "logo.png") Then
             Using img As New Bitmap(FileHelper.DataFolder & "logo.png")
                 g.DrawImage(img, 100, 30, 100, 50)
@@ -90,7 +92,9 @@ Public Class frmPKReportOnly
         Dim legend As New SnapshotLegend(False)
         legend.ReadLegend(legend.LegendFileNameFromFilename(pngFilename))
         For c = 0 To legend.colors.Count - 1
-            g.FillRectangle(New SolidBrush(legend.colors(c)), x + side + 20, y + 25 + c * 12, 12, 12)
+            Using colorBrush As New SolidBrush(legend.colors(c))
+                g.FillRectangle(colorBrush, x + side + 20, y + 25 + c * 12, 12, 12)
+            End Using
             ReportHelper.DrawLeftText(g, legend.text(c), 7, x + side + 35, y + 25 + c * 12)
         Next
     End Sub
