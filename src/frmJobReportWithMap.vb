@@ -34,7 +34,9 @@ Public Class frmJobReportWithMap
 
         ReportHelper.DrawCenterText(g, Me.Text, 24, pagewidth / 2, 30, True)
         ReportHelper.DrawCenterText(g, "Report Date: " + Now.ToShortDateString, 10, pagewidth / 2, 70, True)
-        g.DrawLine(New Pen(Color.Black, 2), 30, 100, pagewidth - 10, 100)
+        Using linePen As New Pen(Color.Black, 2)
+            g.DrawLine(linePen, 30, 100, pagewidth - 10, 100)
+        End Using
         If IO.File.Exists(FileHelper.DataFolder & "logo.png") Then
             Using img As New Bitmap(FileHelper.DataFolder & "logo.png")
                 g.DrawImage(img, 100, 30, 100, 50)
