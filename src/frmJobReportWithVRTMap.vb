@@ -13,7 +13,9 @@ Public Class frmJobReportWithVRTMap
         For c = 0 To legend.colors.Count - 1
             Dim x As Single = 50 + (c Mod 10) * 70
             Dim rowY As Single = y + (c \ 10) * 14
-            g.FillRectangle(New SolidBrush(legend.colors(c)), x, rowY, 12, 12)
+            Using colorBrush As New SolidBrush(legend.colors(c))
+                g.FillRectangle(colorBrush, x, rowY, 12, 12)
+            End Using
             ReportHelper.DrawLeftText(g, legend.text(c), 7, x + 15, rowY)
         Next
         Return y + ((legend.colors.Count + 9) \ 10) * 14 + 4
