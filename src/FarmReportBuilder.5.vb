@@ -122,19 +122,19 @@ Partial Public Class FarmReportBuilder
             If nutrient = "P" Then
                 ' Point takes whole numbers, so titles, legends and figures land on whole units.
                 ' Map rectangles use RectangleF and keep fractions.
-                doc.DrawString("Phosphorous (P)", New Font("Arial", 12), blackBrush, New Point(x + fifthWidth, y), format)
+                doc.DrawString("Phosphorous (P)", mediumArialFont, blackBrush, New Point(x + fifthWidth, y), format)
             End If
 
             If nutrient = "K" Then
-                doc.DrawString("Potassium (K)", New Font("Arial", 12), blackBrush, New Point(x + fifthWidth, y), format)
+                doc.DrawString("Potassium (K)", mediumArialFont, blackBrush, New Point(x + fifthWidth, y), format)
             End If
 
             If nutrient = "Mg" Then
-                doc.DrawString("Magnesium (Mg)", New Font("Arial", 12), blackBrush, New Point(x + fifthWidth, y), format)
+                doc.DrawString("Magnesium (Mg)", mediumArialFont, blackBrush, New Point(x + fifthWidth, y), format)
             End If
 
             If nutrient = "pH" Then
-                doc.DrawString("Soil pH", New Font("Arial", 12), blackBrush, New Point(x + fifthWidth, y), format)
+                doc.DrawString("Soil pH", mediumArialFont, blackBrush, New Point(x + fifthWidth, y), format)
             End If
 
 
@@ -162,19 +162,19 @@ Partial Public Class FarmReportBuilder
 
             'Draw Title of the map
             If nutrient = "P" Then
-                doc.DrawString("Phosphorous (P)", New Font("Arial", 12), blackBrush, New Point(x + fifthWidth, y), format)
+                doc.DrawString("Phosphorous (P)", mediumArialFont, blackBrush, New Point(x + fifthWidth, y), format)
             End If
 
             If nutrient = "K" Then
-                doc.DrawString("Potassium (K)", New Font("Arial", 12), blackBrush, New Point(x + fifthWidth, y), format)
+                doc.DrawString("Potassium (K)", mediumArialFont, blackBrush, New Point(x + fifthWidth, y), format)
             End If
 
             If nutrient = "Mg" Then
-                doc.DrawString("Magnesium (Mg)", New Font("Arial", 12), blackBrush, New Point(x + fifthWidth, y), format)
+                doc.DrawString("Magnesium (Mg)", mediumArialFont, blackBrush, New Point(x + fifthWidth, y), format)
             End If
 
             If nutrient = "pH" Then
-                doc.DrawString("Soil pH", New Font("Arial", 12), blackBrush, New Point(x + fifthWidth, y), format)
+                doc.DrawString("Soil pH", mediumArialFont, blackBrush, New Point(x + fifthWidth, y), format)
             End If
 
 
@@ -200,19 +200,19 @@ Partial Public Class FarmReportBuilder
 
             'Draw Title of the map
             If nutrient = "P" Then
-                doc.DrawString("Phosphorous (P)", New Font("Arial", 12), blackBrush, New Point(x + fifthWidth, y), format)
+                doc.DrawString("Phosphorous (P)", mediumArialFont, blackBrush, New Point(x + fifthWidth, y), format)
             End If
 
             If nutrient = "K" Then
-                doc.DrawString("Potassium (K)", New Font("Arial", 12), blackBrush, New Point(x + fifthWidth, y), format)
+                doc.DrawString("Potassium (K)", mediumArialFont, blackBrush, New Point(x + fifthWidth, y), format)
             End If
 
             If nutrient = "Mg" Then
-                doc.DrawString("Magnesium (Mg)", New Font("Arial", 12), blackBrush, New Point(x + fifthWidth, y), format)
+                doc.DrawString("Magnesium (Mg)", mediumArialFont, blackBrush, New Point(x + fifthWidth, y), format)
             End If
 
             If nutrient = "pH" Then
-                doc.DrawString("Soil pH", New Font("Arial", 12), blackBrush, New Point(x + fifthWidth, y), format)
+                doc.DrawString("Soil pH", mediumArialFont, blackBrush, New Point(x + fifthWidth, y), format)
             End If
 
 
@@ -235,19 +235,19 @@ Partial Public Class FarmReportBuilder
 
             'Draw Title of the map
             If nutrient = "P" Then
-                doc.DrawString("Phosphorous (P)", New Font("Arial", 12), blackBrush, New Point(x + fifthWidth, y), format)
+                doc.DrawString("Phosphorous (P)", mediumArialFont, blackBrush, New Point(x + fifthWidth, y), format)
             End If
 
             If nutrient = "K" Then
-                doc.DrawString("Potassium (K)", New Font("Arial", 12), blackBrush, New Point(x + fifthWidth, y), format)
+                doc.DrawString("Potassium (K)", mediumArialFont, blackBrush, New Point(x + fifthWidth, y), format)
             End If
 
             If nutrient = "Mg" Then
-                doc.DrawString("Magnesium (Mg)", New Font("Arial", 12), blackBrush, New Point(x + fifthWidth, y), format)
+                doc.DrawString("Magnesium (Mg)", mediumArialFont, blackBrush, New Point(x + fifthWidth, y), format)
             End If
 
             If nutrient = "pH" Then
-                doc.DrawString("Soil pH", New Font("Arial", 12), blackBrush, New Point(x + fifthWidth, y), format)
+                doc.DrawString("Soil pH", mediumArialFont, blackBrush, New Point(x + fifthWidth, y), format)
             End If
 
 
