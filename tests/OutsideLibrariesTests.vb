@@ -62,6 +62,12 @@ Public Class OutsideLibrariesTests
         Assert.InRange(back.Lat, 51.477811 - 0.00003, 51.477811 + 0.00003)
         Assert.InRange(back.Lng, -0.001475 - 0.00004, -0.001475 + 0.00004)
         Assert.Throws(Of FormatException)(Function() GeoUKHelper.ConvertToEastingAndNorthing("T 123 456"))
+
+        ' Near the Lizard the northing has five digits; in Shetland the square letter is H.
+        Assert.Equal("SW 700 115", GeoUKHelper.ConvertToOSMapReference(New GeoUK.Coordinates.EastingNorthing(170000, 11500), 3))
+        Dim shetland = GeoUKHelper.ConvertToEastingAndNorthing("HU 39000 41000")
+        Assert.Equal(439000, shetland.Easting)
+        Assert.Equal(1141000, shetland.Northing)
     End Sub
 
 End Class

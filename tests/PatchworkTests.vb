@@ -60,6 +60,10 @@ Public Class PatchworkTests
         Assert.Contains("<coordinates>" & (-1.25).ToString() & "," & (52.5).ToString() & ",0</coordinates>", kml)
         Assert.Contains("<name>2</name>", kml)
         Assert.Contains("<coordinates>" & (-1.5).ToString() & "," & (52.75).ToString() & ",0</coordinates>", kml)
+        ' A field name with an ampersand still gives a well-formed file.
+        KMLHelper.ExportPointJobAsKML(Folder & name, Folder & "plan.kml", "Hill & Dale")
+        Assert.Contains("<name>Hill &amp; Dale</name>", File.ReadAllText(Folder & "plan.kml"))
+        System.Xml.Linq.XDocument.Load(Folder & "plan.kml")
         Dim loaded As New PWXML
         Assert.True(loaded.LoadXMLFile(Folder & name))
         loaded.ReadWholeJob()
