@@ -21,7 +21,7 @@ Public Class FarmBoundaryReportDialog
     Private startPoint As PointLatLng = New PointLatLng()
     Private startZoom As Double
 
-    Private Sub FarmpHMapReportDialog_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FarmBoundaryReportDialog_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         dialog.UpdateSizeAndPosition()
 

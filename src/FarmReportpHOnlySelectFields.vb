@@ -14,7 +14,7 @@ Public Class FarmReportpHOnlySelectFields
     Private reportFilename As String
     Private reportTemplate As FarmReportpHOnlyTemplate = New FarmReportpHOnlyTemplate()
 
-    Private Sub FarmReportSelectFields_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FarmReportpHOnlySelectFields_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         wizardForm = Parent
 
         TemplateSettingsHelper.Load()
@@ -47,7 +47,7 @@ Public Class FarmReportpHOnlySelectFields
     ''' Paint keeps the main farm tree disabled on every repaint; the list is built by Load and by
     ''' a change of farm, so the user's checks stay.
     ''' </summary>
-    Private Sub FarmReportSelectFields_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
+    Private Sub FarmReportpHOnlySelectFields_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
         frmMain.treFarmFieldList.Enabled = False
     End Sub
 
@@ -56,7 +56,7 @@ Public Class FarmReportpHOnlySelectFields
         AddHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
     End Sub
 
-    Private Sub FarmReportSelectFields_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+    Private Sub FarmReportpHOnlySelectFields_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
         RemoveHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
     End Sub
 
@@ -172,7 +172,8 @@ Public Class FarmReportpHOnlySelectFields
         End If
     End Sub
 
-    Private Sub CheckedListBoxOfFields_SelectedValueChanged(sender As Object, e As EventArgs) Handles CheckedListBoxOfFields.ItemCheck
+    Private Sub CheckedListBoxOfFields_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles CheckedListBoxOfFields.ItemCheck
+        ' ItemCheck is raised before the check state changes, so the refresh runs afterwards.
         BeginInvoke(New MethodInvoker(AddressOf CheckBoxUpdated))
     End Sub
 

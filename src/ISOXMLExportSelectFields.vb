@@ -21,7 +21,7 @@ Public Class ISOXMLExportSelectFields
 
     Dim exportTemplate As New ISOXMLExportTemplate
 
-    Private Sub ShapeExportSelectFields_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub ISOXMLExportSelectFields_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' This must run first, because UpdateButtons in InitForm reads wizardForm. DirectCast
         ' throws if the parent is not a WizardView.
         wizardForm = DirectCast(Me.Parent, WizardView)
@@ -65,7 +65,7 @@ Public Class ISOXMLExportSelectFields
     ''' <summary>
     ''' Paint keeps the main farm tree disabled on every repaint.
     ''' </summary>
-    Private Sub ShapeExportSelectFields_Paint(sender As Object, e As PaintEventArgs) Handles MyBase.Paint
+    Private Sub ISOXMLExportSelectFields_Paint(sender As Object, e As PaintEventArgs) Handles MyBase.Paint
         frmMain.treFarmFieldList.Enabled = False
     End Sub
 
@@ -73,7 +73,7 @@ Public Class ISOXMLExportSelectFields
         AddHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
     End Sub
 
-    Private Sub ShapeExportSelectFields_Disposed(sender As Object, e As EventArgs) Handles MyBase.Disposed
+    Private Sub ISOXMLExportSelectFields_Disposed(sender As Object, e As EventArgs) Handles MyBase.Disposed
         RemoveHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
     End Sub
 

@@ -19,7 +19,7 @@ Public Class ReportLayout
     End Sub
 
 
-    Private Sub DataExchangeLayout_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub ReportLayout_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         EventInit()
     End Sub
 

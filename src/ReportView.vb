@@ -9,7 +9,7 @@ Public Class ReportView
     Dim carbonView As CarbonReportView = New CarbonReportView()
     Dim previousControl As CanRender
 
-    Private Sub DataExchangeView_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub ReportView_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Dock = DockStyle.Fill
 
         'push the first button

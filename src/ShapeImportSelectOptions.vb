@@ -13,7 +13,7 @@ Public Class ShapeImportSelectOptions
     Dim currentDBField3 As Short
     Private columnsFileName As String
 
-    Private Sub ShapeExportSelectFields_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub ShapeImportSelectOptions_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
 
         ' The control must sit two levels below a WizardView, or DirectCast throws here.

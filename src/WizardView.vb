@@ -9,7 +9,7 @@ Public Class WizardView
 
     End Sub
 
-    Private Sub FormView_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub WizardView_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Dock = DockStyle.Fill
         ButtonHelper.UpdateGeneralButtonStyle(PreviousButton)
         ButtonHelper.UpdateSuccessButtonStyle(NextButton)

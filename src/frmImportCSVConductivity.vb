@@ -19,7 +19,7 @@ Public Class frmImportCSVConductivity
 
   Public dialog As New ModalHelper(Me) With {.anchorScope = frmMain}
 
-  Private Sub frmImportCSVData_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+  Private Sub frmImportCSVConductivity_Load(sender As Object, e As EventArgs) Handles MyBase.Load
     lblFilename.Text = ImportHelper.SelectedFilename
 
     PopulateDropDowns()

@@ -13,7 +13,7 @@ Public Class frmImportPWXMLPointValues
     ''' <summary>
     ''' thisxml must already be loaded when the form opens, because the labels read its header here.
     ''' </summary>
-    Private Sub frmImportShapePoints_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmImportPWXMLPointValues_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
 
         lblFilename.Text = ImportHelper.SelectedFilename
         lblCustomerName.Text = thisxml.PWXMLHeader.CustomerName

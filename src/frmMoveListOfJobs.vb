@@ -18,7 +18,7 @@ Public Class frmMoveListOfJobs
     ''' Clears any earlier choice so a reused form starts empty; with all indexes at -1 the farm and
     ''' field lists stay empty.
     ''' </summary>
-    Private Sub MoveSingleJob_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmMoveListOfJobs_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         SelectedCustomerGuid = ""
         SelectedCustomerIndex = -1
 

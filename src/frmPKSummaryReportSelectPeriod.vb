@@ -1,7 +1,7 @@
 Public Class frmPKSummaryReportSelectPeriod
     Public dialog As ModalHelper = New ModalHelper(Me) With {.anchorScope = frmMain}
 
-    Private Sub frmSummaryReport_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
+    Private Sub frmPKSummaryReportSelectPeriod_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
 
         Dim farm As Farm = CustomerStore.GetState().selectedFarm
         If farm IsNot Nothing Then
