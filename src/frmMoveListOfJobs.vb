@@ -113,9 +113,9 @@ Public Class frmMoveListOfJobs
     ''' never sent on the move.
     ''' </summary>
     Private Sub drpCustomer_SelectedIndexChanged(sender As Object, e As EventArgs) Handles drpCustomer.SelectedIndexChanged
-        Dim tbsIndex As Customer = drpCustomer.SelectedItem()
-        SelectedCustomerIndex = CustomerData.GetCustomerIndexFromGuid(tbsIndex.Guid)
-        SelectedCustomerGuid = tbsIndex.Guid
+        Dim pickedCustomer As Customer = drpCustomer.SelectedItem()
+        SelectedCustomerIndex = CustomerData.GetCustomerIndexFromGuid(pickedCustomer.Guid)
+        SelectedCustomerGuid = pickedCustomer.Guid
         SelectedFarmGuid = ""
         SelectedFarmIndex = -1
         SelectedFieldGuid = ""
@@ -126,9 +126,9 @@ Public Class frmMoveListOfJobs
     End Sub
 
     Private Sub drpFarm_SelectedIndexChanged(sender As Object, e As EventArgs) Handles drpFarm.SelectedIndexChanged
-        Dim tbsIndex As Farm = drpFarm.SelectedItem()
-        SelectedFarmIndex = CustomerData.GetFarmIndexFromGuid(SelectedCustomerGuid, tbsIndex.Guid)
-        SelectedFarmGuid = tbsIndex.Guid
+        Dim pickedFarm As Farm = drpFarm.SelectedItem()
+        SelectedFarmIndex = CustomerData.GetFarmIndexFromGuid(SelectedCustomerGuid, pickedFarm.Guid)
+        SelectedFarmGuid = pickedFarm.Guid
         SelectedFieldGuid = ""
         SelectedFieldIndex = -1
         FillFieldList()
@@ -136,9 +136,9 @@ Public Class frmMoveListOfJobs
     End Sub
 
     Private Sub drpField_SelectedIndexChanged(sender As Object, e As EventArgs) Handles drpField.SelectedIndexChanged
-        Dim tbsIndex As Field = drpField.SelectedItem()
-        SelectedFieldIndex = CustomerData.GetFieldIndexByGuid(SelectedCustomerIndex, SelectedFarmIndex, tbsIndex.Guid)
-        SelectedFieldGuid = tbsIndex.Guid
+        Dim pickedField As Field = drpField.SelectedItem()
+        SelectedFieldIndex = CustomerData.GetFieldIndexByGuid(SelectedCustomerIndex, SelectedFarmIndex, pickedField.Guid)
+        SelectedFieldGuid = pickedField.Guid
 
     End Sub
 
