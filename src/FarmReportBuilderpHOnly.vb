@@ -24,6 +24,7 @@ Public Class FarmReportBuilderpHOnly
     Private Shared backgroundBrush As New SolidBrush(Color.DarkGray)
     Private Shared smallArialFont As New Font("Arial", 10)
     Private Shared smallBoldArialFont As New Font("Arial", 10, FontStyle.Bold)
+    Private Shared mediumArialFont As New Font("Arial", 12)
     ''' <summary>
     ''' Sections are always emitted in this fixed order; the template only switches each one on or
     ''' off. Front pages must come first so they can use the page a new document starts with.
@@ -153,9 +154,9 @@ Public Class FarmReportBuilderpHOnly
         Dim colMove = 0
         For Each record As ReportingWS.FarmpHReportDTO In summaryRecords
             If colMove = 0 Then
-                doc.DrawString("• " & record.FieldName & " (" & Math.Round(record.FieldSize, 2).ToString & "Ha)", New Font("Arial", 12, FontStyle.Regular), New SolidBrush(Color.Black), New Point(margin * 2.6, (margin * 4.2) + y))
+                doc.DrawString("• " & record.FieldName & " (" & Math.Round(record.FieldSize, 2).ToString & "Ha)", mediumArialFont, blackBrush, New Point(margin * 2.6, (margin * 4.2) + y))
             Else
-                doc.DrawString("• " & record.FieldName & " (" & Math.Round(record.FieldSize, 2).ToString & "Ha)", New Font("Arial", 12, FontStyle.Regular), New SolidBrush(Color.Black), New Point(margin * 10, (margin * 4.2) + y))
+                doc.DrawString("• " & record.FieldName & " (" & Math.Round(record.FieldSize, 2).ToString & "Ha)", mediumArialFont, blackBrush, New Point(margin * 10, (margin * 4.2) + y))
             End If
             y += 18
             rows += 1
