@@ -89,6 +89,20 @@ Public Class ImportExportTests
         Assert.True(CSVData.ImportCSVData(csv))
         ImportHelper.CsvPWXML = CSVData.ConvertCSVDataToBoundaryPwxml()
 
+        ' In frmImportCSVData a field chosen under one farm is dropped when another farm, here one
+        ' without fields, is picked.
+        FarmInfoWS.AddFarmWithExternalId(customer.Guid, "Empty Farm", "")
+        BBCoreWSHelper.UpdateListOfFarmsFaster(customer.Guid)
+        Using form As New frmImportCSVData
+            form.Show()
+            Find(Of ComboBox)(form, "drpCustomers").SelectedIndex = CustomerData.GetCustomerIndexFromGuid(customer.Guid) + 1
+            Dim farms As ComboBox = Find(Of ComboBox)(form, "drpFarms")
+            farms.SelectedIndex = farms.Items.IndexOf(farm.Name)
+            Find(Of ComboBox)(form, "drpFields").SelectedIndex = 1
+            farms.SelectedIndex = farms.Items.IndexOf("Empty Farm")
+            Assert.Equal(-1, form.SelectedField)
+        End Using
+
         ' As frmImportCSVData's Import button does once a field is chosen.
         ImportHelper.CsvPWXML.PWXMLHeader.CustomerName = customer.CompanyName
         ImportHelper.CsvPWXML.PWXMLHeader.FarmName = farm.Name
