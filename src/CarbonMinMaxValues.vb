@@ -1,6 +1,6 @@
 ''' <summary>
-''' Holds one property's range. Both fields start at 0, which CalculateMinMax reads as "no value
-''' seen yet" only until it folds in the range's first value.
+''' Holds one property's range. Both fields start at 0 until CalculateMinMax takes them from the
+''' first record.
 ''' </summary>
 Public Class CarbonMinMax
     Public min As Single
@@ -23,8 +23,8 @@ Public Class CarbonMinMaxValues
     Public ActiveCarbonPercentMinMax As CarbonMinMax = New CarbonMinMax
     Public OCSTPerHaMinMax As CarbonMinMax = New CarbonMinMax
 
-    ' Ranges that have already taken at least one value in CalculateMinMax.
-    Private ReadOnly seenRanges As New HashSet(Of CarbonMinMax)
+    ' Set once CalculateMinMax has folded in a record; every record gives all ten ranges a value.
+    Private recordSeen As Boolean = False
 
     ''' <summary>
     ''' The return type is Object. A known column gives its CarbonMinMax, so callers must cast the
@@ -60,46 +60,47 @@ Public Class CarbonMinMaxValues
             ' Each column name here must match a Case in GetMinMaxForColumn, or that range cannot
             ' be looked up.
             value = CarbonMapBuilder.CalculateCarbonValueByColumn(carbonReult, "BulkDensityKgPerL")
-            ' A bound still at 0 that has seen no value takes the value outright, and later values are
-            ' folded in with Math.Min or Math.Max. For example, values 2.1, 1.4 and 3.0 give min 1.4 and max 3.0.
-            If Not seenRanges.Contains(BulkDensityKgPerLMinMax) AndAlso BulkDensityKgPerLMinMax.min = 0 Then BulkDensityKgPerLMinMax.min = value Else BulkDensityKgPerLMinMax.min = Math.Min(BulkDensityKgPerLMinMax.min, value)
-            If seenRanges.Add(BulkDensityKgPerLMinMax) AndAlso BulkDensityKgPerLMinMax.max = 0 Then BulkDensityKgPerLMinMax.max = value Else BulkDensityKgPerLMinMax.max = Math.Max(BulkDensityKgPerLMinMax.max, value)
+            ' The first record's value is taken outright, and later values are folded in with
+            ' Math.Min or Math.Max. For example, values 2.1, 1.4 and 3.0 give min 1.4 and max 3.0.
+            If Not recordSeen Then BulkDensityKgPerLMinMax.min = value Else BulkDensityKgPerLMinMax.min = Math.Min(BulkDensityKgPerLMinMax.min, value)
+            If Not recordSeen Then BulkDensityKgPerLMinMax.max = value Else BulkDensityKgPerLMinMax.max = Math.Max(BulkDensityKgPerLMinMax.max, value)
 
             value = CarbonMapBuilder.CalculateCarbonValueByColumn(carbonReult, "SICPercent")
-            If Not seenRanges.Contains(SICPercentMinMax) AndAlso SICPercentMinMax.min = 0 Then SICPercentMinMax.min = value Else SICPercentMinMax.min = Math.Min(SICPercentMinMax.min, value)
-            If seenRanges.Add(SICPercentMinMax) AndAlso SICPercentMinMax.max = 0 Then SICPercentMinMax.max = value Else SICPercentMinMax.max = Math.Max(SICPercentMinMax.max, value)
+            If Not recordSeen Then SICPercentMinMax.min = value Else SICPercentMinMax.min = Math.Min(SICPercentMinMax.min, value)
+            If Not recordSeen Then SICPercentMinMax.max = value Else SICPercentMinMax.max = Math.Max(SICPercentMinMax.max, value)
 
             value = CarbonMapBuilder.CalculateCarbonValueByColumn(carbonReult, "TotalCarbonPercent")
-            If Not seenRanges.Contains(TotalCarbonPercentMinMax) AndAlso TotalCarbonPercentMinMax.min = 0 Then TotalCarbonPercentMinMax.min = value Else TotalCarbonPercentMinMax.min = Math.Min(TotalCarbonPercentMinMax.min, value)
-            If seenRanges.Add(TotalCarbonPercentMinMax) AndAlso TotalCarbonPercentMinMax.max = 0 Then TotalCarbonPercentMinMax.max = value Else TotalCarbonPercentMinMax.max = Math.Max(TotalCarbonPercentMinMax.max, value)
+            If Not recordSeen Then TotalCarbonPercentMinMax.min = value Else TotalCarbonPercentMinMax.min = Math.Min(TotalCarbonPercentMinMax.min, value)
+            If Not recordSeen Then TotalCarbonPercentMinMax.max = value Else TotalCarbonPercentMinMax.max = Math.Max(TotalCarbonPercentMinMax.max, value)
 
             value = CarbonMapBuilder.CalculateCarbonValueByColumn(carbonReult, "TotalNitrogenPercent")
-            If Not seenRanges.Contains(TotalNitrogenPercentMinMax) AndAlso TotalNitrogenPercentMinMax.min = 0 Then TotalNitrogenPercentMinMax.min = value Else TotalNitrogenPercentMinMax.min = Math.Min(TotalNitrogenPercentMinMax.min, value)
-            If seenRanges.Add(TotalNitrogenPercentMinMax) AndAlso TotalNitrogenPercentMinMax.max = 0 Then TotalNitrogenPercentMinMax.max = value Else TotalNitrogenPercentMinMax.max = Math.Max(TotalNitrogenPercentMinMax.max, value)
+            If Not recordSeen Then TotalNitrogenPercentMinMax.min = value Else TotalNitrogenPercentMinMax.min = Math.Min(TotalNitrogenPercentMinMax.min, value)
+            If Not recordSeen Then TotalNitrogenPercentMinMax.max = value Else TotalNitrogenPercentMinMax.max = Math.Max(TotalNitrogenPercentMinMax.max, value)
 
             value = CarbonMapBuilder.CalculateCarbonValueByColumn(carbonReult, "CNRatio")
-            If Not seenRanges.Contains(CNRatioMinMax) AndAlso CNRatioMinMax.min = 0 Then CNRatioMinMax.min = value Else CNRatioMinMax.min = Math.Min(CNRatioMinMax.min, value)
-            If seenRanges.Add(CNRatioMinMax) AndAlso CNRatioMinMax.max = 0 Then CNRatioMinMax.max = value Else CNRatioMinMax.max = Math.Max(CNRatioMinMax.max, value)
+            If Not recordSeen Then CNRatioMinMax.min = value Else CNRatioMinMax.min = Math.Min(CNRatioMinMax.min, value)
+            If Not recordSeen Then CNRatioMinMax.max = value Else CNRatioMinMax.max = Math.Max(CNRatioMinMax.max, value)
 
             value = CarbonMapBuilder.CalculateCarbonValueByColumn(carbonReult, "OrganicMatterPercent")
-            If Not seenRanges.Contains(OrganicMatterPercentMinMax) AndAlso OrganicMatterPercentMinMax.min = 0 Then OrganicMatterPercentMinMax.min = value Else OrganicMatterPercentMinMax.min = Math.Min(OrganicMatterPercentMinMax.min, value)
-            If seenRanges.Add(OrganicMatterPercentMinMax) AndAlso OrganicMatterPercentMinMax.max = 0 Then OrganicMatterPercentMinMax.max = value Else OrganicMatterPercentMinMax.max = Math.Max(OrganicMatterPercentMinMax.max, value)
+            If Not recordSeen Then OrganicMatterPercentMinMax.min = value Else OrganicMatterPercentMinMax.min = Math.Min(OrganicMatterPercentMinMax.min, value)
+            If Not recordSeen Then OrganicMatterPercentMinMax.max = value Else OrganicMatterPercentMinMax.max = Math.Max(OrganicMatterPercentMinMax.max, value)
 
             value = CarbonMapBuilder.CalculateCarbonValueByColumn(carbonReult, "SOCPercent")
-            If Not seenRanges.Contains(SOCPercentMinMax) AndAlso SOCPercentMinMax.min = 0 Then SOCPercentMinMax.min = value Else SOCPercentMinMax.min = Math.Min(SOCPercentMinMax.min, value)
-            If seenRanges.Add(SOCPercentMinMax) AndAlso SOCPercentMinMax.max = 0 Then SOCPercentMinMax.max = value Else SOCPercentMinMax.max = Math.Max(SOCPercentMinMax.max, value)
+            If Not recordSeen Then SOCPercentMinMax.min = value Else SOCPercentMinMax.min = Math.Min(SOCPercentMinMax.min, value)
+            If Not recordSeen Then SOCPercentMinMax.max = value Else SOCPercentMinMax.max = Math.Max(SOCPercentMinMax.max, value)
 
             value = CarbonMapBuilder.CalculateCarbonValueByColumn(carbonReult, "ActiveCarbonMgPerKg")
-            If Not seenRanges.Contains(ActiveCarbonMgPerKgMinMax) AndAlso ActiveCarbonMgPerKgMinMax.min = 0 Then ActiveCarbonMgPerKgMinMax.min = value Else ActiveCarbonMgPerKgMinMax.min = Math.Min(ActiveCarbonMgPerKgMinMax.min, value)
-            If seenRanges.Add(ActiveCarbonMgPerKgMinMax) AndAlso ActiveCarbonMgPerKgMinMax.max = 0 Then ActiveCarbonMgPerKgMinMax.max = value Else ActiveCarbonMgPerKgMinMax.max = Math.Max(ActiveCarbonMgPerKgMinMax.max, value)
+            If Not recordSeen Then ActiveCarbonMgPerKgMinMax.min = value Else ActiveCarbonMgPerKgMinMax.min = Math.Min(ActiveCarbonMgPerKgMinMax.min, value)
+            If Not recordSeen Then ActiveCarbonMgPerKgMinMax.max = value Else ActiveCarbonMgPerKgMinMax.max = Math.Max(ActiveCarbonMgPerKgMinMax.max, value)
 
             value = CarbonMapBuilder.CalculateCarbonValueByColumn(carbonReult, "ActiveCarbonPercent")
-            If Not seenRanges.Contains(ActiveCarbonPercentMinMax) AndAlso ActiveCarbonPercentMinMax.min = 0 Then ActiveCarbonPercentMinMax.min = value Else ActiveCarbonPercentMinMax.min = Math.Min(ActiveCarbonPercentMinMax.min, value)
-            If seenRanges.Add(ActiveCarbonPercentMinMax) AndAlso ActiveCarbonPercentMinMax.max = 0 Then ActiveCarbonPercentMinMax.max = value Else ActiveCarbonPercentMinMax.max = Math.Max(ActiveCarbonPercentMinMax.max, value)
+            If Not recordSeen Then ActiveCarbonPercentMinMax.min = value Else ActiveCarbonPercentMinMax.min = Math.Min(ActiveCarbonPercentMinMax.min, value)
+            If Not recordSeen Then ActiveCarbonPercentMinMax.max = value Else ActiveCarbonPercentMinMax.max = Math.Max(ActiveCarbonPercentMinMax.max, value)
 
             value = CarbonMapBuilder.CalculateCarbonValueByColumn(carbonReult, "OCSTPerHa")
-            If Not seenRanges.Contains(OCSTPerHaMinMax) AndAlso OCSTPerHaMinMax.min = 0 Then OCSTPerHaMinMax.min = value Else OCSTPerHaMinMax.min = Math.Min(OCSTPerHaMinMax.min, value)
-            If seenRanges.Add(OCSTPerHaMinMax) AndAlso OCSTPerHaMinMax.max = 0 Then OCSTPerHaMinMax.max = value Else OCSTPerHaMinMax.max = Math.Max(OCSTPerHaMinMax.max, value)
+            If Not recordSeen Then OCSTPerHaMinMax.min = value Else OCSTPerHaMinMax.min = Math.Min(OCSTPerHaMinMax.min, value)
+            If Not recordSeen Then OCSTPerHaMinMax.max = value Else OCSTPerHaMinMax.max = Math.Max(OCSTPerHaMinMax.max, value)
+            recordSeen = True
         Next
     End Sub
 End Class

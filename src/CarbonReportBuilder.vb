@@ -57,11 +57,10 @@ Public Class CarbonReportBuilder
             AddFieldCarbonMap(carbonRecords, selectedCustomer, selectedFarm)
 
             Try
-                ' Only saving and releasing are inside the Try. An exception while drawing pages goes
-                ' to the caller without the message box.
+                ' Only saving is inside this Try. An exception while drawing pages goes to the
+                ' caller without the message box; either way the Finally below releases the document.
                 doc.Save(filename)
                 doc.Dispose()
-                ReleaseDocument()
             Catch ex As Exception
                 MsgBox("Unable to create the PDF file. The file maybe open in another application.")
             End Try
@@ -103,9 +102,6 @@ Public Class CarbonReportBuilder
         ' Resetting the flag lets the first page draw on the page the new document already has;
         ' later pages call NewPage first.
         firstPage = True
-        For Each image As Bitmap In images
-            image.Dispose()
-        Next
         images.Clear()
     End Sub
 

@@ -58,6 +58,10 @@ Public Class ReportViewer
         AddHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
     End Sub
 
+    Private Sub ReportViewer_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        RemoveHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
+    End Sub
+
     Private Sub HandleCustomerStateChange(customerState As CustomerState)
         RenderLayout(customerState)
     End Sub
@@ -115,12 +119,10 @@ Public Class ReportViewer
 
         End If
 
-        RemoveHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
         wizardForm.CloseAllForms()
     End Sub
 
     Public Sub ProcessCancelButton() Implements IsWizardForm.ProcessCancelButton
-        RemoveHandler CustomerStore.stateChange, AddressOf HandleCustomerStateChange
         If pdfReader IsNot Nothing Then
             FarmReportBuilder.ReleaseDocument()
 

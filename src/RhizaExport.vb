@@ -112,9 +112,9 @@ Public Class RhizaExport
     End Sub
     ''' <summary>
     ''' Takes the EndOfJob of the last scan job (type 8) in list order. With no scan job,
-    ''' returns Date.MinValue.
+    ''' returns Nothing.
     ''' </summary>
-    Private Function FindScanDate() As Date
+    Private Function FindScanDate() As Date?
         Dim scanDate As Date?
         For Each jobItem As Job In CustomerData.Jobs
             If jobItem.OperationTypeId = 8 Then
@@ -122,7 +122,7 @@ Public Class RhizaExport
                 scanDate = jobItem.EndOfJob
             End If
         Next
-        Return scanDate.GetValueOrDefault()
+        Return scanDate
     End Function
     ''' <summary>
     ''' Returns Nothing if the name has fewer than four dash-separated parts, or if the last part
@@ -188,16 +188,15 @@ Public Class RhizaExport
 
         FileHelper.EmptyFolder(FileHelper.ExportFolder)
 
-        Dim scanDate As Date = FindScanDate()
-        Dim foundScanDate As Date? = If(scanDate = Date.MinValue, CType(Nothing, Date?), scanDate)
+        Dim scanDate As Date? = FindScanDate()
         Dim nbExports As Integer = 0
         Dim exportfiles As New List(Of FTPAxFile)
 
         For Each jobItem As Job In CustomerData.Jobs
             ' Conversion reads from LocalStorage, so the job file must be fetched there first.
             WebSync.CheckLocalFileAndDownload(jobItem.XMLFilename, False)
-            Dim exportFilename As String = BuildJsonFilename(jobItem, foundScanDate)
-            If PWXMLToGeoJson.ExportPWXMLToGeoJson(FileHelper.LocalStorage & jobItem.XMLFilename, FileHelper.ExportFolder & exportFilename, scanDate) = True Then
+            Dim exportFilename As String = BuildJsonFilename(jobItem, scanDate)
+            If PWXMLToGeoJson.ExportPWXMLToGeoJson(FileHelper.LocalStorage & jobItem.XMLFilename, FileHelper.ExportFolder & exportFilename, scanDate.GetValueOrDefault()) = True Then
                 exportfiles.Add(New FTPAxFile(exportFilename, FileHelper.ExportFolder & exportFilename))
 
                 nbExports += 1
