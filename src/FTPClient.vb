@@ -135,9 +135,6 @@ Public Class FTPClient
 
             If currentDirectory <> remoteDirectory Then
                 ftpConnection.ChangeDirectory(remoteDirectory)
-                ' Re-read after the change so the comparison below uses the path the server
-                ' reports.
-                currentDirectory = GetCurrentDirectory()
             End If
 
         Catch ex As Exception
@@ -146,9 +143,7 @@ Public Class FTPClient
         End Try
 
         Try
-            If currentDirectory <> remoteDirectory Then
-                ftpConnection.PutFile(localFilename, remoteFileName)
-            End If
+            ftpConnection.PutFile(localFilename, remoteFileName)
         Catch ex As Exception
             MsgBox("Unable to send file: " & remoteFileName)
             Return False

@@ -25,7 +25,9 @@ Public Class OutsideLibrariesTests
         Assert.True(client.Connect("ftp.example", "user", "secret"))
         Assert.True(client.PutFile("/sampling/completed/", "job1.xml", local))
         Assert.Equal("job data", File.ReadAllText(Path.Combine(site, "sampling", "completed", "job1.xml")))
-        Assert.Equal({"job1.xml"}, client.GetDirectory("/sampling/completed/").ToArray())
+        ' A second file into the folder the client is now in, named as the server names it.
+        Assert.True(client.PutFile("/sampling/completed", "job2.xml", local))
+        Assert.Equal({"job1.xml", "job2.xml"}, client.GetDirectory("/sampling/completed/").ToArray())
 
         Dim fetched = Path.GetTempFileName()
         Assert.True(client.GetFile("/sampling/completed/", "job1.xml", fetched))
