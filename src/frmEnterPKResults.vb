@@ -123,6 +123,7 @@ Public Class frmEnterPKResults
         Dim i As Long
         Dim sPlan As SamplePlan
         sPlan = DirectCast(drpSamplePlan.SelectedItem, SamplePlan)
+        If sPlan Is Nothing Then Exit Sub
         ' The plan's own PlanIndex points into CustomerData.SamplePlans. The combo's SelectedIndex
         ' does not, because the combo lists only this field's plans, so its positions differ from
         ' the list's. Every later SamplePlans.Item(SelectedSampleJobIndex) depends on this value.
@@ -1101,6 +1102,7 @@ Public Class frmEnterPKResults
         frmBuildPlanFromField.ShowDialog()
         BBCoreWSHelper.GetListOfSamplePlans(selectedField.Guid)
         FillSamplePlanList()
+        SelectedSampleJobIndex = -1
     End Sub
 
     Private Sub btnBuildMapsOnly_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBuildMapsOnly.Click

@@ -322,19 +322,31 @@ Public Class ReportAndSamplingFormsTests
     End Sub
 
     <Fact>
-    Public Sub PKMgResultsWithAnEmptypHAreRefusedAsMissing()
-        Dim refusal As String = Nothing
+    Public Sub PKMgResultsWithAnEmptypHOrOfAPlanLeftForANewOneAreRefused()
+        Dim refusals As New List(Of String)
         Using form As frmEnterPKResults = ShowPKMgResults(Function(i) 20)
+            Dim build = Sub()
+                            WhenShown(Of Form)(Sub(message)
+                                                   refusals.Add(message.Text)
+                                                   message.Close()
+                                               End Sub, Function(open) open.Modal)
+                            Find(Of Button)(form, "btnBuildMapsOnly").PerformClick()
+                        End Sub
             ' The grid empties a pH of 0 typed in, after its range message.
             Find(Of DataGridView)(form, "gridResults").Rows(0).Cells(4).Value = ""
-            WhenShown(Of Form)(Sub(message)
-                                   refusal = message.Text
-                                   message.Close()
-                               End Sub, Function(open) open.Modal)
-            Find(Of Button)(form, "btnBuildMapsOnly").PerformClick()
+            build()
+
+            ' A new plan built from the form empties the grid, and no plan is picked.
+            WhenShown(Of frmBuildPlanFromField)(Sub(dialog)
+                                                    Find(Of TextBox)(dialog, "txtGridSize").Text = "50"
+                                                    Find(Of Button)(dialog, "btnBuild").PerformClick()
+                                                End Sub)
+            Find(Of Button)(form, "btnNew").PerformClick()
+            Assert.Equal(2, Find(Of ComboBox)(form, "drpSamplePlan").Items.Count)
+            build()
         End Using
 
-        Assert.Equal("Problem", refusal)
+        Assert.Equal({"Problem", "Problem"}, refusals)
         Assert.Empty(BBCoreWSHelper.GetListOfPKMgSummaryRecordsForFarm(CustomerStore.GetState().selectedFarm.Guid))
     End Sub
 
