@@ -97,7 +97,11 @@ Public Class frmMinMaxHistogram
 
     Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
         ' The caller receives the text box values, not the slider positions. Text that is not a
-        ' number throws here, before DialogResult is set.
+        ' number is refused here, before DialogResult is set.
+        If Not (IsNumeric(txtMinValueShallow.Text) And IsNumeric(txtMaxValueShallow.Text) And IsNumeric(txtMinValueDeep.Text) And IsNumeric(txtMaxValueDeep.Text)) Then
+            MsgBox("Please enter a number in each value box", MsgBoxStyle.OkOnly, "Problem")
+            Exit Sub
+        End If
         MinZShallow = Convert.ToDouble(txtMinValueShallow.Text)
         MaxZShallow = Convert.ToDouble(txtMaxValueShallow.Text)
         MinZDeep = Convert.ToDouble(txtMinValueDeep.Text)

@@ -105,22 +105,43 @@ Public Class MapToolFormsTests
         Assert.True(WebSync.CheckLocalFileAndDownload(job.XMLFilename, False))
 
         ' The job toolbar's Build Contour Map twice on one form: Cancel on the min/max dialog, then
-        ' OK. A form that never starts its work is closed after half a minute.
+        ' OK, first with a value that is not a number, which is refused. A form that never starts
+        ' its work is closed after half a minute.
         messageCloser.Stop()
-        Dim answers As New Queue(Of String)({"btnCancel", "btnOK"})
+        Dim answers As New Queue(Of String)({"btnCancel", "txtMinValueDeep", "btnOK"})
+        Dim refusal As String = Nothing
         Dim giveUp As Date = Now.AddSeconds(30)
         Dim form As New frmBuildContourMap With {.SelectedJobGUID = job.Guid}
-        Using clicker As New Timer With {.Interval = 100}
+        Using clicker As New Timer With {.Interval = 100}, refusalCloser As New Timer With {.Interval = 100}
             AddHandler clicker.Tick, Sub()
                                          Dim histogram = Application.OpenForms.OfType(Of frmMinMaxHistogram)().FirstOrDefault(Function(open) open.Visible)
-                                         If histogram IsNot Nothing AndAlso answers.Count > 0 Then Click(histogram, answers.Dequeue())
+                                         If histogram IsNot Nothing AndAlso answers.Count > 0 Then
+                                             Dim answer As String = answers.Dequeue()
+                                             If answer.StartsWith("txt") Then
+                                                 Dim box = Find(Of TextBox)(histogram, answer)
+                                                 Dim value As String = box.Text
+                                                 box.Text = "ten"
+                                                 Click(histogram, "btnOK")
+                                                 box.Text = value
+                                             Else
+                                                 Click(histogram, answer)
+                                             End If
+                                         End If
                                          If Now > giveUp Then form.Close()
                                      End Sub
+            AddHandler refusalCloser.Tick, Sub()
+                                               Dim message = Application.OpenForms.OfType(Of Form)().FirstOrDefault(Function(open) open.Modal AndAlso Not TypeOf open Is frmMinMaxHistogram AndAlso Not TypeOf open Is frmBuildContourMap)
+                                               If message Is Nothing Then Return
+                                               refusal = message.Text
+                                               message.Close()
+                                           End Sub
             clicker.Start()
+            refusalCloser.Start()
             form.ShowDialog()
             form.ShowDialog()
         End Using
 
+        Assert.Equal("Problem", refusal)
         BBCoreWSHelper.GetListOfJobs(field.Guid)
         Assert.Equal({"Altitude", "Deep", "Shallow", "Shallow3"}, CustomerData.Jobs.Where(Function(found) found.OperationTypeId = 9).Select(Function(found) found.LayerName).OrderBy(Function(name) name))
     End Sub
